@@ -1,0 +1,13 @@
+namespace SysaVo.ChartFX.Base
+{
+	/// <summary>
+	/// The four sides, with fixed values zero to three in the order top, bottom, left, right.
+	/// </summary>
+	internal enum Placement
+	{
+		Top = 0,
+		Bottom = 1,
+		Left = 2,
+		Right = 3
+	}
+}

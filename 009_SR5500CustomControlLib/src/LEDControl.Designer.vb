@@ -1,0 +1,26 @@
+Partial Class LEDControl
+    Inherits System.Windows.Forms.Control
+
+    'Control overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Component Designer.
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Component Designer.
+    'It can be modified using the Component Designer.  Do not modify it
+    'using the code editor.
+    <DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container
+    End Sub 'InitializeComponent
+
+End Class

@@ -1,0 +1,20 @@
+using System;
+using System.Runtime.InteropServices;
+using System.Reflection;
+
+namespace Miroria.WirelessChEmulator.DriverFunction
+{
+    [ClassInterface(ClassInterfaceType.None)]
+    public class SR5500DriverIdentity : DriverIdentity, _SR5500DriverIdentity
+    {
+        public override string DriverVersion
+        {
+            get
+            {
+                string s;
+                s = Assembly.GetAssembly(this.GetType()).GetName().Version.ToString();
+                return s;
+            }
+        }
+    }
+}

@@ -1,0 +1,36 @@
+using Miroria.WirelessChEmulator.Framework;
+using Miroria.WirelessChEmulator.Errors;
+using System.Runtime.InteropServices;
+
+namespace Miroria.WirelessChEmulator.DriverFunction
+{
+    [ClassInterface(ClassInterfaceType.None)]
+    public class SR5500DriverInterferer : DriverInterferer, _SR5500DriverInterferer
+    {
+        /// <summary>
+        /// No receive command is built; always returns null.
+        /// </summary>
+        internal override string CreateRcvCmd(ParamElement P)
+        {
+            return null;
+        }
+
+        /// <summary>
+        /// Always returns null, whatever string is given.
+        /// </summary>
+        internal override object ConvertCmdRcvd(ParamElement P, string str)
+        {
+            return null;
+        }
+
+        /// <summary>
+        /// U1 marshals the flag as a single byte.
+        /// </summary>
+        internal override void Update_CtoI_Range(double bwi, double rbw, double chPout,
+            object upptr, int chnum, [MarshalAs(UnmanagedType.U1)] bool enable_coupledParamMsg)
+        {
+            // Passes every argument through unchanged to Update_CtoI_Range2.
+            Update_CtoI_Range2(bwi, rbw, chPout, upptr, chnum, enable_coupledParamMsg);
+        }
+    }
+}

@@ -1,0 +1,56 @@
+Partial Class frmPowerMeterParms
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblCh1TrigThreshU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1NumAvgsU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1MeasTypeU4 As System.Windows.Forms.Label
+    Friend WithEvents grpCh2U4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbTypOutpCh2U4 As TestKitCustomControlLib.TestKitComboBox
+    Friend WithEvents cmbNumAveOutpCh2U4 As TestKitCustomControlLib.TestKitComboBox
+    Friend WithEvents LblTypOutpCh2U4 As System.Windows.Forms.Label
+    Friend WithEvents LblNumAveOutpCh2U4 As System.Windows.Forms.Label
+    Friend WithEvents LblOutputCh2U4 As System.Windows.Forms.Label
+    Friend WithEvents LblInputCh2U4 As System.Windows.Forms.Label
+    Friend WithEvents grpCh2DebugU4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdCh2DebugClearU4 As System.Windows.Forms.Button
+    Friend WithEvents cmdCh2DebugRefreshU4 As System.Windows.Forms.Button
+    Friend WithEvents lblCh2TrigThreshLblU4 As System.Windows.Forms.Label
+    Friend WithEvents cmdCh2TrigDownU4 As System.Windows.Forms.Button
+    Friend WithEvents cmdCh2TrigUpU4 As System.Windows.Forms.Button
+    Friend WithEvents txtCh2TrigThreshU4 As TestKitCustomControlLib.TestKitTextBox
+    Friend WithEvents cmbCh2NumAvgsU4 As TestKitCustomControlLib.TestKitComboBox
+    Friend WithEvents lblCh2TrigThreshU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2NumAvgsU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2MeasTypeU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugInputLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugInputLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputLblU3 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugInputLblU3 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputU3 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputLblU3 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputLblU3 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOutputLblU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugInputLblU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputLblU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugInputLblU4 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOverloadU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOverloadLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOverloadLblU1 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOverloadU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOverloadLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOutputU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh2DebugOverloadLblU2 As System.Windows.Forms.Label
+    Friend WithEvents lblCh1DebugOverloadU3 As System.Windows.Forms.Label
+End Class

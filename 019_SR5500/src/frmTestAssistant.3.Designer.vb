@@ -1,0 +1,4 @@
+Partial Class frmTestAssistant
+    Inherits System.Windows.Forms.Form
+
+End Class
