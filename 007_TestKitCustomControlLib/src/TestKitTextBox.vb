@@ -777,6 +777,7 @@ End Class
                 ' The first check always raises an event, whatever the result. Later checks raise
                 ' one only when the result differs from m_AmIValid.
                 If Not m_FirstValidityEventThrown Then
+                    m_AmIValid = True
                     RaiseEvent ValidityChanged(Me, New ValidityChangedEventArgs(True))
                     m_FirstValidityEventThrown = True
                 Else

@@ -372,6 +372,14 @@ Module RoundCorners
 
     Private Const pi As Double = 3.141592654
 
+    ' The corner numbers that addCurve takes as q.
+    Public Enum enumPos
+        TopRight = 1
+        TopLeft = 2
+        BottomLeft = 3
+        BottomRight = 4
+    End Enum
+
     ''' <summary>
     ''' Adds points every 15 degrees from a1 to a2 inclusive, so 0 to 90 adds 7 points. q picks the
     ''' corner: 1 top-right, 2 top-left, 3 bottom-left, 4 bottom-right. Screen y grows downward, so
