@@ -65,6 +65,9 @@ namespace SysaVo.ChartFX
 		Text = 3,
 		Bitmap = 4,
 		Metafile = 5,
+		Unknown = -1,
+		CFX5 = 8,
+		CFX504 = 9,
 	}
 
 	/* Event delegates */

@@ -57,6 +57,7 @@ namespace SysaVo.ChartFX
 			Horizontal = 1,
 			Secondary = 2,
 			Inverted = 4,
+			X1L = 8,
 		}
 	}
 

@@ -21,13 +21,22 @@ namespace SysaVo.ChartFX {
 		Locked = 8192,
 		Frozen = 16384,
 		Hidden = 32768,
+		Left = 1,
+		Right = 2,
+		Center = 4,
+		HitTrack = 8,
+		HitNumber = 16,
+		HitTitle = 32,
 	}
 
 	/// <exclude/>
-		internal enum Orientation : int
+		public enum Orientation : int
 	{
 		Horizontal = 1,
 		Vertical = 2,
+		Auto = 0,
+		LandScape = 1,
+		Portrait = 2,
 	}
 
 	/// <exclude/>
@@ -50,6 +59,12 @@ namespace SysaVo.ChartFX {
 		Dashed = 1048576,
 		Hidden = 2097152,
 		Locked = 4194304,
+		ScaleChanged = 2,
+		True = 4,
+		ClearHtml = 8,
+		NeedsReconfiguration = 16,
+		HTTP_URL = 512,
+		Layout = 1024,
 	}
 
 	/// <exclude/>
@@ -68,6 +83,17 @@ namespace SysaVo.ChartFX {
 		Shrink = 256,
 		Clip = 512,
 		Truncate = 1024,
+		HasData = 1,
+		KeepScale = 2,
+		Cleared = 4,
+		NoSeriesData = 8,
+		GrowPoints = 16,
+		BufferWrapped = 32,
+		LoopForward = 64,
+		LoopBackward = 128,
+		PointsChanged = 256,
+		SeriesChanged = 512,
+		UpdatePending = 1024,
 	}
 
 	/// <exclude/>
@@ -77,6 +103,11 @@ namespace SysaVo.ChartFX {
 		Top = 2,
 		Right = 4,
 		Bottom = 8,
+		DeleteAxis = 16,
+		AutoScaling = 32,
+		NoScaleReset = 64,
+		ClearScale = 128,
+		NoResults = 256,
 	}
 
 	/// <exclude/>
@@ -88,6 +119,8 @@ namespace SysaVo.ChartFX {
 		Wide = 3,
 		Tall = 4,
 		Custom = 5,
+		MouseX = 2,
+		Data = 4,
 	}
 
 	/// <exclude/>
@@ -98,6 +131,7 @@ namespace SysaVo.ChartFX {
 		/// Nothing is defined for zero, so "no change" has no named value.
 		/// </summary>
 		Changed = 1,
+		isCustom = 1,
 	}
 
 	/// <exclude/>
@@ -145,43 +179,45 @@ namespace SysaVo.ChartFX.Base {
 	/// <exclude/>
 		internal enum Capabilities : int
 	{
-		Option01 = 1,
-		Option02 = 2,
-		Option03 = 4,
-		Option04 = 8,
-		Option05 = 16,
-		Option06 = 32,
-		Option07 = 64,
-		Option08 = 128,
-		Option09 = 256,
-		Option10 = 512,
-		Option11 = 1024,
-		Option12 = 2048,
-		Option13 = 4096,
-		Option14 = 8192,
-		Option15 = 16384,
-		Option16 = 32768,
-		Option17 = 65536,
-		Option18 = 131072,
+		Date = 1,
+		IssueCode = 2,
+		Validity = 4,
+		ObsoleteDate = 8,
+		Product = 16,
+		Division = 32,
+		Extra = 64,
+		ExperimentalDate = 128,
+		TypeCode = 256,
+		Grace = 512,
+		Obsolete3 = 1024,
+		Obsolete2 = 2048,
+		User = 4096,
+		Signature = 8192,
+		Obsolete1 = 16384,
+		Mode = 32768,
+		BaseKey = 65536,
+		TrialKey = 131072,
 		/// <summary>
-		/// The values are not all single bits. Option19 jumps to bit 24, and Option26 and later are
+		/// The values are not all single bits. Temporary jumps to bit 24, and Unlic and later are
 		/// sums such as 1048576 + 2097152, so they overlap with earlier options.
 		/// </summary>
-		Option19 = 16777216,
-		Option20 = 33554432,
-		Option21 = 67108864,
-		Option22 = 134217728,
-		Option23 = 268435456,
-		Option24 = 1048576,
-		Option25 = 2097152,
-		Option26 = 3145728,
-		Option27 = 4194304,
-		Option28 = 5242880,
-		Option29 = 6291456,
-		Option30 = 7340032,
-		Option31 = 8388608,
-		Option32 = 9437184,
-		Option33 = 10485760,
-		Option34 = 11534336,
+		Temporary = 16777216,
+		Pending = 33554432,
+		Version = 67108864,
+		AlternateLicense = 134217728,
+		Unchecked = 268435456,
+		LicenseInvalid = 1048576,
+		Expired = 2097152,
+		Unlic = 3145728,
+		NotFound = 4194304,
+		NoAccess = 5242880,
+		LicenseInvalidKeyFormat = 6291456,
+		LicenseHashCreationFailure = 7340032,
+		LicenseNoCrypto = 8388608,
+		LicenseVerifyFailure = 9437184,
+		LicenseKeyCheckFailure = 10485760,
+		LicenseMissingSignature = 11534336,
+		None = 0,
+		OsVersion = 536870912,
 	}
 }

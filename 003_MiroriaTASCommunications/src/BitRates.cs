@@ -18,5 +18,7 @@ namespace Miroria.TASCommunications
 		tasBitRate19200bps = 19200,
 		tasBitRate38400bps = 38400,
 		tasBitRate115200bps = 115200,
+		Bit_115200 = tasBitRate115200bps,
+		BR115200 = tasBitRate115200bps,
 	}
 }

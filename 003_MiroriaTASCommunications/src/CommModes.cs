@@ -16,5 +16,8 @@ namespace Miroria.TASCommunications
 		tasCommModeGPIBDirect = 3,
 		tasCommModeGPIBInOut = 4,
 		tasCommModeEther = 5,
+		SerialPort = tasCommModeCRLFDirect,
+		SerialComm = tasCommModeCRLFDirect,
+		ccRemoteSocket = tasCommModeEther,
 	}
 }

@@ -27,5 +27,13 @@ namespace Miroria.TASCommunications
 		tasCommPort14 = 14,
 		tasCommPort15 = 15,
 		tasCommPort16 = 16,
+		CommPort1 = tasCommPort1,
+		CommPort2 = tasCommPort2,
+		CommPort3 = tasCommPort3,
+		CommPort4 = tasCommPort4,
+		ComPort1 = tasCommPort1,
+		ComPort2 = tasCommPort2,
+		ComPort3 = tasCommPort3,
+		ComPort4 = tasCommPort4,
 	}
 }

@@ -13,5 +13,7 @@ namespace Miroria.TASCommunications
 		/// </summary>
 		tasDataBits7 = 7,
 		tasDataBits8 = 8,
+		DataBits8 = tasDataBits8,
+		Bit8 = tasDataBits8,
 	}
 }

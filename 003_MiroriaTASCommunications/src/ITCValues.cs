@@ -15,5 +15,6 @@ namespace Miroria.TASCommunications
 		tasITC_CR = 2,
 		tasITC_LF = 3,
 		tasITC_CRLF = 4,
+		ccManualITC = tasITC_CRLF,
 	}
 }

@@ -1,6 +1,6 @@
 namespace Miroria.TASCommunications {
-    [System.Runtime.InteropServices.ComImport, System.Runtime.InteropServices.ComConversionLossAttribute, System.Runtime.InteropServices.GuidAttribute("9C93DDA7-ECA1-4561-8CB7-BB076BAC646C"), System.Runtime.InteropServices.TypeLibTypeAttribute((short)16)]
-    public interface TASTransaction___v1 {
+    [System.Runtime.InteropServices.ComImport, System.Runtime.InteropServices.ComConversionLossAttribute, System.Runtime.InteropServices.GuidAttribute("9C93DDA7-ECA1-4561-8CB7-BB076BAC646C"), System.Runtime.InteropServices.TypeLibTypeAttribute((short)16), System.Runtime.InteropServices.CoClassAttribute(typeof(TASTransactionClass))]
+    public interface TASTransaction {
         /// <summary>
         /// The DispIds on this interface run from 1745027072 to 1745027084. They must match the
         /// type library exactly, because late-bound calls are routed by these numbers and not by
@@ -100,6 +100,12 @@ namespace Miroria.TASCommunications {
     public enum TimeoutValues {
         tasShort = 10,
         
+        Tout_10 = tasShort,
+        
+        TIMEOUT_10 = tasShort,
+        
+        ccCmdResp = tasShort,
+        
         tasMedium = 30,
         
         tasLong = 60,
@@ -197,6 +203,10 @@ namespace Miroria.TASCommunications {
         void Halt();
     }
     
+    [System.Runtime.InteropServices.ComImport, System.Runtime.InteropServices.GuidAttribute("9C58710B-3311-11D5-BB9A-00104BD184C6")]
+    public interface TASProgress : _TASProgress {
+    }
+    
     [System.Runtime.InteropServices.ComImport, System.Runtime.InteropServices.GuidAttribute("3F057FBB-CF24-4044-9AEF-21677867F3C1"), System.Runtime.InteropServices.ComConversionLossAttribute, System.Runtime.InteropServices.TypeLibTypeAttribute((short)4304)]
     public interface _TASTransaction {
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall), System.Runtime.InteropServices.DispIdAttribute(1610809354)]
@@ -231,6 +241,16 @@ namespace Miroria.TASCommunications {
     /// </summary>
     [System.Runtime.InteropServices.ComVisible(false)]
     public delegate void __TASInterface_portResetEventHandler();
+    
+    /// <summary>
+    /// The events of the __TASInterface source interface, as TASInterface raises them.
+    /// </summary>
+    [System.Runtime.InteropServices.ComVisible(false)]
+    public interface __TASInterface_Event {
+        event __TASInterface_debugMonUpdateEventHandler debugMonUpdate;
+        
+        event __TASInterface_portResetEventHandler portReset;
+    }
     
     [System.Runtime.InteropServices.ComImport, System.Runtime.InteropServices.GuidAttribute("9C58710D-3311-11D5-BB9A-00104BD184C6"), System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch), System.Runtime.InteropServices.TypeLibTypeAttribute((short)4240)]
     public interface __TASProgress {

@@ -14,5 +14,7 @@ namespace Miroria.TASCommunications
 		tasParityNone = 1,
 		tasParityOdd = 2,
 		tasParityEven = 3,
+		PARITY_NONE = tasParityNone,
+		ParityNone = tasParityNone,
 	}
 }

@@ -13,5 +13,7 @@ namespace Miroria.TASCommunications
 		/// </summary>
 		tasStopBits1 = 1,
 		tasStopBits2 = 2,
+		StopBits1 = tasStopBits1,
+		Bit1 = tasStopBits1,
 	}
 }

@@ -8,7 +8,8 @@ namespace Miroria.TASCommunications;
 [System.Runtime.InteropServices.ComImportAttribute]
 [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
 [System.Runtime.InteropServices.GuidAttribute("9C58711E-3311-11D5-BB9A-00104BD184C6")]
-public interface TASInterface___v0 {
+[System.Runtime.InteropServices.CoClassAttribute(typeof(TASInterfaceClass))]
+public interface TASInterface : __TASInterface_Event {
     /// <summary>
     /// The getter and setter share one DispId, as COM property accessors do; the property object is
     /// passed as a COM interface in both directions.

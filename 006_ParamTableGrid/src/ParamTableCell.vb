@@ -22,6 +22,11 @@ Public Class ParamTableCell
         CheckBox = 9
         XCheckBox = 10
         None = 11
+        ' The names the table view uses for the same editors.
+        StaticText = DisplayOnly
+        EditText = TextBox
+        DialogBox = DisplayButton
+        CurrentValueText = DisplayButton
     End Enum
 
     Private m_ControlType As ParamTableControlTypes

@@ -9,6 +9,7 @@ Public NotInheritable Class ParamTableColorEffect
     Public Enum ColorForeBackSelection
         ForeColor = 0
         BackColor = 1
+        ForeColorSelect = ForeColor
     End Enum
     Private m_Which As ColorForeBackSelection
 

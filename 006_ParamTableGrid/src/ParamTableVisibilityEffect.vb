@@ -6,6 +6,8 @@ Public Class ParamTableVisibilityEffect
     Public Enum VisibilityEffects
         Hides
         Shows
+        Hide = Hides
+        Show = Shows
     End Enum
     Private m_When As String
     Private m_Which As VisibilityEffects

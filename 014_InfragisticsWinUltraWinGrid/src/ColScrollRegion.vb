@@ -1781,6 +1781,11 @@ Public NotInheritable Class ColScrollRegion
 	''' deducted only for the last visible region, and only when excludeVSBWidth is set or some
 	''' row region accepts a scrollbar. Unknown settings show it.
 	''' </summary>
+	Friend Overrides Function FixOriginEx(ByVal canScroll As Boolean) As Boolean
+		Me.MarkScrollbarDirty(False)
+		Return False
+	End Function
+
 	Friend Overrides Function ShowScrollbarResolved(ByVal excludeVSBWidth As Boolean) As Boolean
 		If Me.Layout.AutoFitColumns OrElse Me.Layout.Bands.Count < 1 OrElse Me.Layout.Bands(0).CardView Then
 			Return False

@@ -1327,6 +1327,21 @@ Public NotInheritable Class ColumnHeader
                 Return True
             End Get
         End Property
+
+        Private Sub OnListGotFocus() Implements IValueListOwner.OnListGotFocus
+        End Sub
+
+        Private Sub ResolveValueListAppearance(ByRef appData As AppearanceData, ByVal requestedProps As AppearancePropFlags) Implements IValueListOwner.ResolveValueListAppearance
+        End Sub
+
+        Private Sub OnCloseUp() Implements IValueListOwner.OnCloseUp
+        End Sub
+
+        Private Sub OnSelectedItemChanged() Implements IValueListOwner.OnSelectedItemChanged
+        End Sub
+
+        Private Sub OnSelectionChangeCommitted() Implements IValueListOwner.OnSelectionChangeCommitted
+        End Sub
     End Class
 
 #End Region ' FilterOwner

@@ -59,6 +59,28 @@ Public MustInherit Class HeaderBase
 	Friend Sub New()
 	End Sub
 
+	Friend Overridable Sub Resize()
+	End Sub
+
+	Friend Overridable Sub Resize2(ByRef runningOrigin As Integer, ByRef runningWidth As Integer)
+	End Sub
+
+	Friend Overridable Function GetColSpan(ByVal column As UltraGridColumn) As Integer
+		Return -1
+	End Function
+
+	Friend Overridable Function GetExclusiveSpan(ByVal csr As ColScrollRegion) As Integer
+		Return 0
+	End Function
+
+	Friend Overridable Sub SetExtent(ByVal extent As Integer, ByVal fromUserAction As Boolean)
+	End Sub
+
+	Friend Overridable Sub GetResizeRange(ByRef minExtent As Integer, ByRef maxExtent As Integer)
+		minExtent = 0
+		maxExtent = Integer.MaxValue
+	End Sub
+
 	<Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
 	Public Overrides ReadOnly Property IsTabStop() As Boolean
 		Get

@@ -2995,6 +2995,11 @@ Partial Public Class RowsCollection
             End Get
         End Property
 
+        Private Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
+            Dim result As Integer = System.Collections.Comparer.Default.Compare(DirectCast(x, UltraGridGroupByRow).Value, DirectCast(y, UltraGridGroupByRow).Value)
+            Return If(Me.Column IsNot Nothing AndAlso SortIndicator.Descending = Me.Column.SortIndicator, -result, result)
+        End Function
+
     End Class ' rowsComparer
 #End Region
 

@@ -628,6 +628,10 @@ Public MustInherit Class ScrollRegionBase
 
 	#End Region
 
+	Friend Overridable Function ShowScrollbarResolved(ByVal excludeVSBWidth As Boolean) As Boolean
+		Return Me.CanScrollbarBeShown
+	End Function
+
 	#Region "CanScrollbarBeShown"
 
 	Friend ReadOnly Property CanScrollbarBeShown() As Boolean

@@ -462,7 +462,7 @@ Public Class SummaryValue
             Me.calculator = summaryCalculator
         End Sub
 
-        Private Function AggregateRow(row As UltraGridRow) As Boolean Implements RowsCollection.IRowMatcher.__nbb77acee97f90d6ed0b5f173
+        Private Function AggregateRow(row As UltraGridRow) As Boolean Implements RowsCollection.IRowMatcher.IsRowContained
             If GetType(UltraGridRow) Is row.GetType() Then
                 Dim parentIsHidden As Boolean = row.Hidden
 

@@ -24,6 +24,7 @@ End Interface
 
 Friend Enum RowMode
     [Default] = 0
+    None = 0
 End Enum
 
 Friend Enum ToggleState
@@ -40,6 +41,7 @@ End Enum
 Friend Enum ActivityState
     Inactive = 0
     Active = 1
+    Right = 1
 End Enum
 
 Friend Enum SlotKind
@@ -51,6 +53,20 @@ Friend Enum SlotKind
     Option5 = 5
     Option6 = 6
     Option7 = 7
+    First = 0
+    Last = 1
+    ToRight = 1
+    [Next] = 2
+    Previous = 3
+    Prev = 3
+    Above = 4
+    PreviousInBand = 4
+    Below = 5
+    NextInBand = 5
+    Top = 6
+    Bottom = 7
+    NextInGroup = 8
+    PreviousInGroup = 9
 End Enum
 
 ''' <summary>
@@ -64,6 +80,10 @@ Friend Enum RowSpecialFlags
     Flag4 = &H4
     Flag8 = &H8
     AllFlags = Byte.MaxValue
+    None = 0
+    MergeTopBorder = Flag1
+    ShowConnector = Flag2
+    FlatLayout = Flag4
 End Enum
 
 ''' <summary>
@@ -75,6 +95,7 @@ Friend Enum RowRegionPart
     Selector = 1
     Cells = 2
     CellsWithBorder = 3
+    IncludeFixedHeadersInScrollArea = Selector
 End Enum
 
 Friend Enum PhaseKind
@@ -84,6 +105,8 @@ Friend Enum PhaseKind
     Phase3 = 3
     Phase4 = 4
     Phase5 = 5
+    Column = 2
+    Group = 3
 End Enum
 
 Friend Enum StepKind
@@ -95,6 +118,9 @@ Friend Enum StepKind
     Step5 = 5
     Step6 = 6
     Step7 = 7
+    None = 0
+    HeaderColumnArea = 2
+    VisiblePosition = 3
 End Enum
 
 ''' <summary>
@@ -105,4 +131,11 @@ Friend Enum ColumnPlacement
     Fixed = 1
     Origin = 2
     Offset = 3
+    HorizontalScroll = Fixed
+    SplitArea = Origin
+    Absolute = Scrolled
+    AbsoluteWithOffsets = Offset
+    ColScrollRegionArea = Origin
+    StyleLineAdjusted = Origin
+    ExtendBeyondRowColRegionIntersection = Origin
 End Enum

@@ -1,3 +1,4 @@
+using System.Runtime.InteropServices;
 using System;
 using System.Collections.Specialized;
 using System.Collections;
@@ -84,6 +85,24 @@ namespace Miroria.WirelessChEmulator
 			set { _rangeChecker = value; }
 			get { return _rangeChecker; }
 		}
+
+        public virtual double Bandwidth
+        {
+            get { NotImplemented("Bandwidth"); return default(double); }
+            set { NotImplemented("Bandwidth"); }
+        }
+
+        public virtual double CToIRatio
+        {
+            get { NotImplemented("CToIRatio"); return default(double); }
+            set { NotImplemented("CToIRatio"); }
+        }
+
+        public virtual InterfererModeType Mode
+        {
+            get { NotImplemented("Mode"); return default(InterfererModeType); }
+            set { NotImplemented("Mode"); }
+        }
 	}
 
 	// Describes the interface IDriverCorrelation
@@ -117,6 +136,44 @@ namespace Miroria.WirelessChEmulator
 			set { _rangeChecker = value; }
 			get { return _rangeChecker; }
 		}
+
+        public virtual double[] AWGNCorrVec
+        {
+            set { NotImplemented("AWGNCorrVec"); }
+        }
+
+        public virtual double[] CorrelationVec
+        {
+            set { NotImplemented("CorrelationVec"); }
+        }
+
+        public virtual bool IsAWGNCorrValid
+        {
+            get { NotImplemented("IsAWGNCorrValid"); return default(bool); }
+        }
+
+        public virtual bool IsCorrelationValid
+        {
+            get { NotImplemented("IsCorrelationValid"); return default(bool); }
+        }
+
+        public virtual CorrModeType RayleighCorrMode
+        {
+            get { NotImplemented("RayleighCorrMode"); return default(CorrModeType); }
+            set { NotImplemented("RayleighCorrMode"); }
+        }
+
+        public virtual double get_CorrelationParam(int index)
+        {
+            NotImplemented("get_CorrelationParam");
+            return default(double);
+        }
+
+        public virtual double this[int index]
+        {
+            get { NotImplemented("this"); return default(double); }
+            set { NotImplemented("this"); }
+        }
 	}
 
 	/// <summary>
@@ -161,7 +218,256 @@ namespace Miroria.WirelessChEmulator
         internal ChannelObj()
         {
         }
- 	}
+
+        public virtual void AutoSet()
+        {
+            NotImplemented("AutoSet");
+        }
+
+        public virtual double[] BDDelayBins
+        {
+            set { NotImplemented("BDDelayBins"); }
+        }
+
+        public virtual double BDStateDuration
+        {
+            get { NotImplemented("BDStateDuration"); return default(double); }
+            set { NotImplemented("BDStateDuration"); }
+        }
+
+        public virtual void BeginAutoSet()
+        {
+            NotImplemented("BeginAutoSet");
+        }
+
+        public virtual void CancelAutoSet()
+        {
+            NotImplemented("CancelAutoSet");
+        }
+
+        public virtual double CarrierFrequency
+        {
+            get { NotImplemented("CarrierFrequency"); return default(double); }
+            set { NotImplemented("CarrierFrequency"); }
+        }
+
+        public virtual double ChanCrestFactor
+        {
+            get { NotImplemented("ChanCrestFactor"); return default(double); }
+            set { NotImplemented("ChanCrestFactor"); }
+        }
+
+        public virtual double ChanDutyCycle
+        {
+            get { NotImplemented("ChanDutyCycle"); return default(double); }
+            set { NotImplemented("ChanDutyCycle"); }
+        }
+
+        public virtual int ChanIndex
+        {
+            get { NotImplemented("ChanIndex"); return default(int); }
+        }
+
+        public virtual double ChanInputLevel
+        {
+            get { NotImplemented("ChanInputLevel"); return default(double); }
+            set { NotImplemented("ChanInputLevel"); }
+        }
+
+        public virtual double ChanOutputLevel
+        {
+            get { NotImplemented("ChanOutputLevel"); return default(double); }
+            set { NotImplemented("ChanOutputLevel"); }
+        }
+
+        public virtual double ChanRelPowerCombine
+        {
+            get { NotImplemented("ChanRelPowerCombine"); return default(double); }
+            set { NotImplemented("ChanRelPowerCombine"); }
+        }
+
+        public virtual void ClearOverloadStatus()
+        {
+            NotImplemented("ClearOverloadStatus");
+        }
+
+        public virtual void ConfigurePaths()
+        {
+            NotImplemented("ConfigurePaths");
+        }
+
+        public virtual object ConvertCmdRcvd(ParamElement P,string str)
+        {
+            NotImplemented("ConvertCmdRcvd");
+            return default(object);
+        }
+
+        public virtual double[] CorrCoeff
+        {
+            get { NotImplemented("CorrCoeff"); return default(double[]); }
+            set { NotImplemented("CorrCoeff"); }
+        }
+
+        public virtual void CreateChannelConfCmd(int chanIndex, byte[] buf)
+        {
+            NotImplemented("CreateChannelConfCmd");
+        }
+
+        public virtual void CreateCmd(ParamElement P)
+        {
+            NotImplemented("CreateCmd");
+        }
+
+        public virtual string CreateRcvCmd(ParamElement P)
+        {
+            NotImplemented("CreateRcvCmd");
+            return default(string);
+        }
+
+        public virtual double CurrMeasInputLevel
+        {
+            get { NotImplemented("CurrMeasInputLevel"); return default(double); }
+        }
+
+        public virtual double CurrMeasOutputLevel
+        {
+            get { NotImplemented("CurrMeasOutputLevel"); return default(double); }
+        }
+
+        public virtual void ExposeAllParams()
+        {
+            NotImplemented("ExposeAllParams");
+        }
+
+        public virtual void ExposeDirtyParams()
+        {
+            NotImplemented("ExposeDirtyParams");
+        }
+
+        public virtual void FillCmdQueue()
+        {
+            NotImplemented("FillCmdQueue");
+        }
+
+        public virtual double IFCenterFreq
+        {
+            get { NotImplemented("IFCenterFreq"); return default(double); }
+            set { NotImplemented("IFCenterFreq"); }
+        }
+
+        public virtual ChanInputSourceType InputSource
+        {
+            get { NotImplemented("InputSource"); return default(ChanInputSourceType); }
+        }
+
+        public virtual DriverInterferer Interferer
+        {
+            get { return _interferer; }
+        }
+
+        public virtual bool IsByPassed
+        {
+            get { NotImplemented("IsByPassed"); return default(bool); }
+            set { NotImplemented("IsByPassed"); }
+        }
+
+        public virtual bool IsConfigured
+        {
+            get { return _isConfigured; }
+            set { _isConfigured = value; }
+        }
+
+        public virtual bool IsOverloaded
+        {
+            get { NotImplemented("IsOverloaded"); return default(bool); }
+        }
+
+        public virtual MeasurementModeType MeasMode
+        {
+            get { NotImplemented("MeasMode"); return default(MeasurementModeType); }
+            set { NotImplemented("MeasMode"); }
+        }
+
+        public virtual int MeasNumAveragesExponent
+        {
+            get { NotImplemented("MeasNumAveragesExponent"); return default(int); }
+            set { NotImplemented("MeasNumAveragesExponent"); }
+        }
+
+        public virtual int MeasOutputNumAvgsExponent
+        {
+            get { NotImplemented("MeasOutputNumAvgsExponent"); return default(int); }
+            set { NotImplemented("MeasOutputNumAvgsExponent"); }
+        }
+
+        public virtual double MeasTrigThreshold
+        {
+            get { NotImplemented("MeasTrigThreshold"); return default(double); }
+            set { NotImplemented("MeasTrigThreshold"); }
+        }
+
+        public virtual int NumActiveDelayBins
+        {
+            get { NotImplemented("NumActiveDelayBins"); return default(int); }
+            set { NotImplemented("NumActiveDelayBins"); }
+        }
+
+        public virtual int NumLNPathsEnabled
+        {
+            get { NotImplemented("NumLNPathsEnabled"); return default(int); }
+        }
+
+        public virtual int NumPaths
+        {
+            get { NotImplemented("NumPaths"); return default(int); }
+        }
+
+        public virtual double OutputLevelOffset
+        {
+            get { NotImplemented("OutputLevelOffset"); return default(double); }
+            set { NotImplemented("OutputLevelOffset"); }
+        }
+
+        public virtual OutputPowerMeasModeType OutputPowerMeasMode
+        {
+            get { NotImplemented("OutputPowerMeasMode"); return default(OutputPowerMeasModeType); }
+            set { NotImplemented("OutputPowerMeasMode"); }
+        }
+
+        public virtual int OutputPowerMeasTimeout
+        {
+            get { NotImplemented("OutputPowerMeasTimeout"); return default(int); }
+            set { NotImplemented("OutputPowerMeasTimeout"); }
+        }
+
+        public virtual ChanOutputSinkType OutputSink
+        {
+            get { NotImplemented("OutputSink"); return default(ChanOutputSinkType); }
+        }
+
+        public virtual DriverRangeChecker RangeChecker
+        {
+            get { NotImplemented("RangeChecker"); return default(DriverRangeChecker); }
+            set { NotImplemented("RangeChecker"); }
+        }
+
+        public virtual double ReceiverBandwidth
+        {
+            get { NotImplemented("ReceiverBandwidth"); return default(double); }
+            set { NotImplemented("ReceiverBandwidth"); }
+        }
+
+        public virtual void ResetToDefault()
+        {
+            NotImplemented("ResetToDefault");
+        }
+
+        public virtual PathObj get_Path(int i)
+        {
+            NotImplemented("get_Path");
+            return default(PathObj);
+        }
+	}
 
 	/// <summary>
 	/// Summary description for DriverChannelList.
@@ -180,6 +486,79 @@ namespace Miroria.WirelessChEmulator
 		// Do not call new ChannelList
 		internal ChannelList() 
 		{
+		}
+
+		public virtual void CopyTo(Array myArr, int index)
+		{
+			List.CopyTo(myArr, index);
+		}
+
+		public virtual IEnumerator GetEnumerator()
+		{
+			return new ArrayListEnumerator(List);
+		}
+
+		[return: MarshalAs(UnmanagedType.VariantBool)]
+		public virtual bool get_IsSynchronized()
+		{
+			return false;
+		}
+
+		public virtual object SyncRoot
+		{
+			get { return this; }
+		}
+
+		public virtual int get_Count()
+		{
+			return List.Count;
+		}
+
+		int ICollection.Count
+		{
+			get { return get_Count(); }
+		}
+
+		bool ICollection.IsSynchronized
+		{
+			get { return get_IsSynchronized(); }
+		}
+
+		internal void Add(ChannelObj val)
+		{
+			Insert(List.Count, val);
+		}
+
+		internal virtual void Clear()
+		{
+			List.Clear();
+		}
+
+		internal virtual void Insert(int index, ChannelObj val)
+		{
+			List.Insert(index, val);
+		}
+
+		internal virtual void Remove(ChannelObj obj)
+		{
+			List.Remove(obj);
+		}
+
+		internal virtual void RemoveAt(int index)
+		{
+			List.RemoveAt(index);
+		}
+
+		internal virtual ChannelObj this[int index]
+		{
+			get { return List[index] as ChannelObj; }
+			set { List[index] = value; }
+		}
+
+		internal virtual object UpPtr
+		{
+			get { return _upPtr; }
+			set { _upPtr = value; }
 		}
 	}
 }

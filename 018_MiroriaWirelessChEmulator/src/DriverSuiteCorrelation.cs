@@ -19,5 +19,44 @@ namespace Miroria.WirelessChEmulator {
         {
             _upPtr = upPtr;
         }
-    }
+
+        public virtual double[] CorrMatrix
+        {
+            set { NotImplemented("CorrMatrix"); }
+        }
+
+        public virtual SuiteCorrelMode CorrMode
+        {
+            get { NotImplemented("CorrMode"); return default(SuiteCorrelMode); }
+            set { NotImplemented("CorrMode"); }
+        }
+
+        public virtual Miroria.WirelessChEmulator.Framework.RangeContainer CorrRange(double[] corrMatrix)
+        {
+            NotImplemented("CorrRange");
+            return default(Miroria.WirelessChEmulator.Framework.RangeContainer);
+        }
+
+        public virtual bool IsSuiteCorrValid
+        {
+            get { NotImplemented("IsSuiteCorrValid"); return default(bool); }
+        }
+
+        public virtual int NumCorrElements
+        {
+            get { NotImplemented("NumCorrElements"); return default(int); }
+        }
+
+        public virtual SuiteCorrelType SuiteCorrType
+        {
+            get { NotImplemented("SuiteCorrType"); return default(SuiteCorrelType); }
+            set { NotImplemented("SuiteCorrType"); }
+        }
+
+        public virtual double this[int index]
+        {
+            get { NotImplemented("this"); return default(double); }
+            set { NotImplemented("this"); }
+        }
+	}
 }

@@ -19,5 +19,30 @@ namespace Miroria.WirelessChEmulator {
         {
             _upPtr = upPtr;
         }
-    }
+
+        public virtual void SetSuiteDEEPlayMode(DEEPlayModeType playMode)
+        {
+            NotImplemented("SetSuiteDEEPlayMode");
+        }
+
+        public virtual SuiteDEEEnabledStateType SuiteDEEEnableState
+        {
+            get { NotImplemented("SuiteDEEEnableState"); return default(SuiteDEEEnabledStateType); }
+        }
+
+        public virtual SuiteDEEPlayModeType SuiteDEEPlayMode
+        {
+            get { NotImplemented("SuiteDEEPlayMode"); return default(SuiteDEEPlayModeType); }
+        }
+
+        public virtual void SuiteDisableDEE()
+        {
+            NotImplemented("SuiteDisableDEE");
+        }
+
+        public virtual void SuiteEnableDEE()
+        {
+            NotImplemented("SuiteEnableDEE");
+        }
+	}
 }

@@ -19,5 +19,25 @@ namespace Miroria.WirelessChEmulator {
         {
             _upPtr = upPtr;
         }
-    }
+
+        public virtual SuiteEmulationStateType SuiteEmulationState
+        {
+            get { NotImplemented("SuiteEmulationState"); return default(SuiteEmulationStateType); }
+        }
+
+        public virtual void SuitePause()
+        {
+            NotImplemented("SuitePause");
+        }
+
+        public virtual void SuitePlay()
+        {
+            NotImplemented("SuitePlay");
+        }
+
+        public virtual void SuiteStop()
+        {
+            NotImplemented("SuiteStop");
+        }
+	}
 }

@@ -11,7 +11,6 @@ using Miroria.Communication;
 using Miroria.TASCommunications;
 using Miroria.WirelessChEmulator.DriverFunction;
 using Miroria.WirelessChEmulator.Framework;
-using Miroria.WirelessChEmulator.Processing;
 using Miroria.WirelessChEmulator.Errors;
 using Miroria.WirelessChEmulator.RealTime;
 
@@ -163,5 +162,271 @@ namespace Miroria.WirelessChEmulator
         internal DriverAsyncCmdInfo _asyncCmdInfo;
         #endregion Provide a "foundation" for all OnCoupledParamChange Events
         #endregion Events
-    }
+
+        public virtual void AbortRTServer()
+        {
+            NotImplemented("AbortRTServer");
+        }
+
+        public virtual void AddChannel(ChanInputSourceType inputSource, ChanOutputSinkType outputSink, int numPaths)
+        {
+            NotImplemented("AddChannel");
+        }
+
+        public virtual int AsyncCmdTimeInterval
+        {
+            get { NotImplemented("AsyncCmdTimeInterval"); return default(int); }
+            set { NotImplemented("AsyncCmdTimeInterval"); }
+        }
+
+        public virtual int AsyncCmdTimeout
+        {
+            get { NotImplemented("AsyncCmdTimeout"); return default(int); }
+            set { NotImplemented("AsyncCmdTimeout"); }
+        }
+
+        public virtual void CancelAsyncCmd()
+        {
+            NotImplemented("CancelAsyncCmd");
+        }
+
+        public virtual void ClearChannels()
+        {
+            NotImplemented("ClearChannels");
+        }
+
+        public virtual Miroria.Communication.DriverComm Comm
+        {
+            get { return _comm; }
+        }
+
+        public virtual void ConfigureChannels()
+        {
+            NotImplemented("ConfigureChannels");
+        }
+
+        public virtual object ConvertCmdRcvd(Miroria.WirelessChEmulator.Framework.ParamElement P, string str)
+        {
+            NotImplemented("ConvertCmdRcvd");
+            return default(object);
+        }
+
+        public virtual DriverCorrelation Correlation
+        {
+            get { return _correlation; }
+        }
+
+        public virtual void CreateCmd(Miroria.WirelessChEmulator.Framework.ParamElement P)
+        {
+            NotImplemented("CreateCmd");
+        }
+
+        public virtual string CreateRcvCmd(Miroria.WirelessChEmulator.Framework.ParamElement P)
+        {
+            NotImplemented("CreateRcvCmd");
+            return default(string);
+        }
+
+        public virtual void CreateStateCmd()
+        {
+            NotImplemented("CreateStateCmd");
+        }
+
+        public virtual DriverDEE DEE
+        {
+            get { return _dee; }
+        }
+
+        public virtual void DisableParamDownload()
+        {
+            NotImplemented("DisableParamDownload");
+        }
+
+        public virtual DriverEmulation Emulation
+        {
+            get { return _emulation; }
+        }
+
+        public virtual void EnableParamDownload()
+        {
+            NotImplemented("EnableParamDownload");
+        }
+
+        public virtual void ExposeAllParams()
+        {
+            NotImplemented("ExposeAllParams");
+        }
+
+        public virtual void ExposeDirtyParams()
+        {
+            NotImplemented("ExposeDirtyParams");
+        }
+
+        public virtual void FillChanOutputLvl(System.Byte[] buf, ref bool force)
+        {
+            NotImplemented("FillChanOutputLvl");
+        }
+
+        public virtual void FillCmdQueue()
+        {
+            NotImplemented("FillCmdQueue");
+        }
+
+        public virtual Miroria.WirelessChEmulator.DriverFunction.DriverIdentity Identity
+        {
+            get { return _identity; }
+        }
+
+        public virtual bool IsActiveInSuite
+        {
+            get { return _isActiveInSuite; }
+            set { _isActiveInSuite = value; }
+        }
+
+        public virtual bool IsConfigured
+        {
+            get { return _isConfigured; }
+            set { _isConfigured = value; }
+        }
+
+        public virtual bool IsExtFreqRangeAvailable
+        {
+            get { NotImplemented("IsExtFreqRangeAvailable"); return default(bool); }
+            set { NotImplemented("IsExtFreqRangeAvailable"); }
+        }
+
+        public virtual bool IsMidFreqRangeAvailable
+        {
+            get { NotImplemented("IsMidFreqRangeAvailable"); return default(bool); }
+        }
+
+        public virtual void LaunchAPIFrontPanel()
+        {
+            NotImplemented("LaunchAPIFrontPanel");
+        }
+
+        public virtual void LaunchAPIFrontPanelDebug(string pword)
+        {
+            NotImplemented("LaunchAPIFrontPanelDebug");
+        }
+
+        public virtual void LaunchAPIFrontPanelDebug_2(string pword, string title)
+        {
+            NotImplemented("LaunchAPIFrontPanelDebug_2");
+        }
+
+        public virtual void LaunchAPIFrontPanel_2(string title)
+        {
+            NotImplemented("LaunchAPIFrontPanel_2");
+        }
+
+        public virtual int NumChannels
+        {
+            get { return _channels.Count; }
+        }
+
+        public virtual Miroria.WirelessChEmulator.DriverFunction.DriverOperation Operation
+        {
+            get { return _operation; }
+        }
+
+        public virtual RFFrequencyModeType RFFrequencyMode
+        {
+            get { NotImplemented("RFFrequencyMode"); return default(RFFrequencyModeType); }
+            set { NotImplemented("RFFrequencyMode"); }
+        }
+
+        public virtual Miroria.WirelessChEmulator.Framework.DriverRangeChecker RangeChecker
+        {
+            get { return _rangechecker; }
+        }
+
+        public virtual void ReCalcPathLoss()
+        {
+            NotImplemented("ReCalcPathLoss");
+        }
+
+        public virtual Miroria.WirelessChEmulator.RealTime.DriverRealTime RealTime
+        {
+            get { return _realTime; }
+        }
+
+        public virtual RefStatusType RefStatus
+        {
+            get { NotImplemented("RefStatus"); return default(RefStatusType); }
+        }
+
+        public virtual void ResetToDefault()
+        {
+            NotImplemented("ResetToDefault");
+        }
+
+        public virtual void RestartRTServer()
+        {
+            NotImplemented("RestartRTServer");
+        }
+
+        public virtual bool ShouldConnectOnError
+        {
+            get { NotImplemented("ShouldConnectOnError"); return default(bool); }
+            set { NotImplemented("ShouldConnectOnError"); }
+        }
+
+        public virtual bool SyncState
+        {
+            get { NotImplemented("SyncState"); return default(bool); }
+            set { NotImplemented("SyncState"); }
+        }
+
+        public virtual Miroria.WirelessChEmulator.DriverFunction.DriverUtility Utility
+        {
+            get { return _utility; }
+        }
+
+        [System.Runtime.CompilerServices.IndexerName("Channel")]
+        public virtual Miroria.WirelessChEmulator.ChannelObj this[int index]
+        {
+            get { return _channels[index]; }
+        }
+
+        /// <summary>
+        /// The owner of this unit (the suite), or null for a unit on its own.
+        /// </summary>
+        internal virtual object UpPtr
+        {
+            get { return _upPtr; }
+            set { _upPtr = value; }
+        }
+
+        internal int _unitNum;
+
+        /// <summary>
+        /// Position of this unit in its suite.
+        /// </summary>
+        internal int UnitNum
+        {
+            get { return _unitNum; }
+            set { _unitNum = value; }
+        }
+
+        public virtual void LaunchAPIFrontPanel(string title)
+        {
+            NotImplemented("LaunchAPIFrontPanel");
+        }
+
+        public virtual void LaunchAPIFrontPanelDebug(string pword, string title)
+        {
+            NotImplemented("LaunchAPIFrontPanelDebug");
+        }
+
+        public virtual void Fire_OnCoupledParamChange(object sender, CoupledParamEventArgs args)
+        {
+            raise_OnCoupledParamChange(sender, args);
+        }
+
+        public virtual void Fire_OnAutosetProgressChange(object sender, AutosetProgressEventArgs args)
+        {
+            raise_OnAutosetProgressChange(sender, args);
+        }
+	}
 }

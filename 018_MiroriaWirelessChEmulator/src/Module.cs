@@ -3,33 +3,59 @@ using System.Security;
 using SCmd = WirelessChemulatorManager.IQScmd.IQScmd;
 
 internal class Module {
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double ceil(double x);
+    // The C runtime maths functions, on System.Math (there is no native runtime to call here).
+    public static double ceil(double x) { return System.Math.Ceiling(x); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double floor(double x);
+    public static double floor(double x) { return System.Math.Floor(x); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double sqrt(double x);
+    public static double sqrt(double x) { return System.Math.Sqrt(x); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double pow(double x, double y);
+    public static double pow(double x, double y) { return System.Math.Pow(x, y); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double log10(double x);
+    public static double log10(double x) { return System.Math.Log10(x); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern double cos(double x);
+    public static double cos(double x) { return System.Math.Cos(x); }
 
-    [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.Unmanaged),
-     SuppressUnmanagedCodeSecurity]
-    public static extern unsafe int dxu(void* p0, uint p1, void* p2);
+    /// <summary>
+    /// dB offset taken off the real-time power readings, which are relative to full scale.
+    /// </summary>
+    internal const double dhf = 0.0;
+
+    /// <summary>
+    /// Text of an out-of-range value: the value, then every range it may take.
+    /// </summary>
+    public static string CreateValueMessage(Miroria.WirelessChEmulator.Framework.RangeListContainer range, string value) {
+        System.Text.StringBuilder sb = new System.Text.StringBuilder("Value " + value + " is not in range:");
+        foreach (Miroria.WirelessChEmulator.Framework.RangeContainer r in range.List)
+            sb.Append(" [" + r.MinVal + ", " + r.MaxVal + "]");
+        return sb.ToString();
+    }
+
+    /// <summary>
+    /// The messages of the errors the instrument reported, one a line.
+    /// </summary>
+    public static string createInstrCmdExceptionMsg(System.Collections.ArrayList exceptions) {
+        return "Instrument command error:" + joinMessages(exceptions);
+    }
+
+    public static string createConnectionExceptionMsg(System.Collections.ArrayList exceptions) {
+        return "Connection error:" + joinMessages(exceptions);
+    }
+
+    static string joinMessages(System.Collections.ArrayList exceptions) {
+        System.Text.StringBuilder sb = new System.Text.StringBuilder();
+        if (exceptions != null)
+            foreach (object e in exceptions)
+                sb.Append(System.Environment.NewLine + (e is System.Exception ? ((System.Exception)e).Message : System.Convert.ToString(e)));
+        return sb.ToString();
+    }
+
+    /// <summary>
+    /// Message for a feature the unit does not have, named by the caller.
+    /// </summary>
+    public static string GetFeatureAbsentName(string s) {
+        return s + " Feature Missing";
+    }
 
     /// <summary>
     /// Ids 10 and 12 mean different things here than in GetCommFailureName.

@@ -1,3 +1,4 @@
+using System.Runtime.InteropServices;
 using System;
 using System.Collections.Specialized;
 using System.Collections;
@@ -39,7 +40,179 @@ namespace Miroria.WirelessChEmulator
 		{
 			
 		}
+
+        public virtual object ConvertCmdRcvd(Miroria.WirelessChEmulator.Framework.ParamElement P, string str)
+        {
+            NotImplemented("ConvertCmdRcvd");
+            return default(object);
+        }
+
+        public virtual void CreateCmd(Miroria.WirelessChEmulator.Framework.ParamElement P)
+        {
+            NotImplemented("CreateCmd");
+        }
+
+        public virtual string CreateRcvCmd(Miroria.WirelessChEmulator.Framework.ParamElement P)
+        {
+            NotImplemented("CreateRcvCmd");
+            return default(string);
+        }
+
+        public virtual double Delay
+        {
+            get { NotImplemented("Delay"); return default(double); }
+            set { NotImplemented("Delay"); }
+        }
+
+        public virtual DelayModeType DelayMode
+        {
+            get { NotImplemented("DelayMode"); return default(DelayModeType); }
+            set { NotImplemented("DelayMode"); }
+        }
+
+        public virtual double DelayOscAmpl
+        {
+            get { NotImplemented("DelayOscAmpl"); return default(double); }
+            set { NotImplemented("DelayOscAmpl"); }
+        }
+
+        public virtual double DelayOscFreq
+        {
+            get { NotImplemented("DelayOscFreq"); return default(double); }
+            set { NotImplemented("DelayOscFreq"); }
+        }
+
+        public virtual void ExposeAllParams()
+        {
+            NotImplemented("ExposeAllParams");
+        }
+
+        public virtual void ExposeDirtyParams()
+        {
+            NotImplemented("ExposeDirtyParams");
+        }
+
+        public virtual double FadingDoppFrequency
+        {
+            get { NotImplemented("FadingDoppFrequency"); return default(double); }
+        }
+
+        public virtual double FadingDoppVelocity
+        {
+            get { NotImplemented("FadingDoppVelocity"); return default(double); }
+            set { NotImplemented("FadingDoppVelocity"); }
+        }
+
+        public virtual double FadingFreqShift
+        {
+            get { NotImplemented("FadingFreqShift"); return default(double); }
+            set { NotImplemented("FadingFreqShift"); }
+        }
+
+        public virtual double FadingLOSAOA
+        {
+            get { NotImplemented("FadingLOSAOA"); return default(double); }
+            set { NotImplemented("FadingLOSAOA"); }
+        }
+
+        public virtual NakagamiMType FadingNakagamiM
+        {
+            get { NotImplemented("FadingNakagamiM"); return default(NakagamiMType); }
+            set { NotImplemented("FadingNakagamiM"); }
+        }
+
+        public virtual double FadingPhaseShift
+        {
+            get { NotImplemented("FadingPhaseShift"); return default(double); }
+            set { NotImplemented("FadingPhaseShift"); }
+        }
+
+        public virtual double FadingRicianK
+        {
+            get { NotImplemented("FadingRicianK"); return default(double); }
+            set { NotImplemented("FadingRicianK"); }
+        }
+
+        public virtual FadingSpectrumShapeType FadingSpectrumShape
+        {
+            get { NotImplemented("FadingSpectrumShape"); return default(FadingSpectrumShapeType); }
+            set { NotImplemented("FadingSpectrumShape"); }
+        }
+
+        public virtual void FillCmdQueue()
+        {
+            NotImplemented("FillCmdQueue");
+        }
+
+        public virtual void FillStateConfCmd()
+        {
+            NotImplemented("FillStateConfCmd");
+        }
+
+        public virtual double GetFadingDoppFrequency()
+        {
+            NotImplemented("GetFadingDoppFrequency");
+            return default(double);
+        }
+
+        public virtual bool IsEnabled
+        {
+            get { NotImplemented("IsEnabled"); return default(bool); }
+            set { NotImplemented("IsEnabled"); }
+        }
+
+        public virtual bool IsLNEnabled
+        {
+            get { NotImplemented("IsLNEnabled"); return default(bool); }
+            set { NotImplemented("IsLNEnabled"); }
+        }
+
+        public virtual double LNRate
+        {
+            get { NotImplemented("LNRate"); return default(double); }
+            set { NotImplemented("LNRate"); }
+        }
+
+        public virtual double LNStdDev
+        {
+            get { NotImplemented("LNStdDev"); return default(double); }
+            set { NotImplemented("LNStdDev"); }
+        }
+
+        public virtual ModulationType ModType
+        {
+            get { NotImplemented("ModType"); return default(ModulationType); }
+            set { NotImplemented("ModType"); }
+        }
+
+        public virtual int PathIndex
+        {
+            get { NotImplemented("PathIndex"); return default(int); }
+        }
+
+        public virtual Miroria.WirelessChEmulator.Framework.DriverRangeChecker RangeChecker
+        {
+            get { NotImplemented("RangeChecker"); return default(Miroria.WirelessChEmulator.Framework.DriverRangeChecker); }
+            set { NotImplemented("RangeChecker"); }
+        }
+
+        public virtual double RelPathLoss
+        {
+            get { NotImplemented("RelPathLoss"); return default(double); }
+            set { NotImplemented("RelPathLoss"); }
+        }
+
+        public virtual void ResetToDefault()
+        {
+            NotImplemented("ResetToDefault");
+        }
 	}	
+
+	[System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]
+	public interface _ArrayListEnumerator
+	{
+		object Current { get; }
+	}
 
 	// This is the enumerator class for both ChannelList and PathList
 	[System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]
@@ -60,6 +233,11 @@ namespace Miroria.WirelessChEmulator
 			// The cursor starts before the first element, so the first MoveNext moves it to index
 			// 0.
 			Cursor = -1;
+		}
+
+		public object Current
+		{
+			get { return List[Cursor]; }
 		}
 
 		// reset the enumerator to begiining of list
@@ -100,6 +278,79 @@ namespace Miroria.WirelessChEmulator
 		internal PathList()
 		{
 			
+		}
+
+		public virtual void CopyTo(Array myArr, int index)
+		{
+			List.CopyTo(myArr, index);
+		}
+
+		public virtual IEnumerator GetEnumerator()
+		{
+			return new ArrayListEnumerator(List);
+		}
+
+		[return: MarshalAs(UnmanagedType.VariantBool)]
+		public virtual bool get_IsSynchronized()
+		{
+			return false;
+		}
+
+		public virtual object SyncRoot
+		{
+			get { return this; }
+		}
+
+		public virtual int get_Count()
+		{
+			return List.Count;
+		}
+
+		int ICollection.Count
+		{
+			get { return get_Count(); }
+		}
+
+		bool ICollection.IsSynchronized
+		{
+			get { return get_IsSynchronized(); }
+		}
+
+		internal void Add(PathObj val)
+		{
+			Insert(List.Count, val);
+		}
+
+		internal virtual void Clear()
+		{
+			List.Clear();
+		}
+
+		internal virtual void Insert(int index, PathObj val)
+		{
+			List.Insert(index, val);
+		}
+
+		internal virtual void Remove(PathObj obj)
+		{
+			List.Remove(obj);
+		}
+
+		internal virtual void RemoveAt(int index)
+		{
+			List.RemoveAt(index);
+		}
+
+		internal virtual PathObj this[int index]
+		{
+			get { return List[index] as PathObj; }
+			set { List[index] = value; }
+		}
+
+		internal virtual object UpPtr
+		{
+			get { return _upPtr; }
+			set { _upPtr = value; }
 		}
 	}
 }

@@ -32,5 +32,108 @@ namespace Miroria.WirelessChEmulator {
             if (OnCoupledParamChange != null) OnCoupledParamChange(i1, i2);
         }
         #endregion OnCoupledParamChange Event
-    }
+
+        public virtual void AddUnit()
+        {
+            NotImplemented("AddUnit");
+        }
+
+        public virtual void ClearLastSystem()
+        {
+            NotImplemented("ClearLastSystem");
+        }
+
+        public virtual void ClearUnits()
+        {
+            NotImplemented("ClearUnits");
+        }
+
+        public virtual bool IsInSync
+        {
+            get { NotImplemented("IsInSync"); return default(bool); }
+        }
+
+        public virtual void LoadSuiteConfigFile(string fileName, string instrHandleRoot)
+        {
+            NotImplemented("LoadSuiteConfigFile");
+        }
+
+        public virtual int NumUnits
+        {
+            get { NotImplemented("NumUnits"); return default(int); }
+        }
+
+        public virtual void RenumberSystem(int startNum)
+        {
+            NotImplemented("RenumberSystem");
+        }
+
+        public virtual void SaveSuiteConfigFile(string fileName, string instrHandleRoot)
+        {
+            NotImplemented("SaveSuiteConfigFile");
+        }
+
+        public virtual void SaveSuiteConfigFile(string fileName, string instrHandleRoot, Miroria.WirelessChEmulator.MiroriaSystemSchema sch)
+        {
+            NotImplemented("SaveSuiteConfigFile");
+        }
+
+        public virtual void SetLastSystem(int unitNum)
+        {
+            NotImplemented("SetLastSystem");
+        }
+
+        public virtual void SuiteConnect()
+        {
+            NotImplemented("SuiteConnect");
+        }
+
+        public virtual SuiteConnectionStateType SuiteConnectionState
+        {
+            get { NotImplemented("SuiteConnectionState"); return default(SuiteConnectionStateType); }
+        }
+
+        public virtual DriverSuiteCorrelation SuiteCorrelation
+        {
+            get { NotImplemented("SuiteCorrelation"); return default(DriverSuiteCorrelation); }
+        }
+
+        public virtual DriverSuiteDEE SuiteDEE
+        {
+            get { NotImplemented("SuiteDEE"); return default(DriverSuiteDEE); }
+        }
+
+        public virtual void SuiteDisconnect()
+        {
+            NotImplemented("SuiteDisconnect");
+        }
+
+        public virtual DriverSuiteEmulation SuiteEmulation
+        {
+            get { NotImplemented("SuiteEmulation"); return default(DriverSuiteEmulation); }
+        }
+
+        public virtual bool Sync()
+        {
+            NotImplemented("Sync");
+            return default(bool);
+        }
+
+        public virtual bool Sync( bool runTest)
+        {
+            NotImplemented("Sync");
+            return default(bool);
+        }
+
+        public virtual void Unsync()
+        {
+            NotImplemented("Unsync");
+        }
+
+        public virtual Instrument this[int index]
+        {
+            get { NotImplemented("this"); return default(Instrument); }
+            set { NotImplemented("this"); }
+        }
+	}
 }

@@ -705,4 +705,9 @@ Public Class APIConv
 #End Region
 
 
+#Region "Boolean"
+    Public Shared Function BoolToString(ByVal bValue As Boolean) As String
+        Return bValue.ToString
+    End Function
+#End Region
 End Class

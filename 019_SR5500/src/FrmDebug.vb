@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 Public Class frmDebug
     Inherits System.Windows.Forms.Form
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
 	''' <summary>
 	''' Fills the dialog from the current settings; only OK writes them back, and Cancel just

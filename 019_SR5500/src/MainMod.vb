@@ -21,6 +21,7 @@ Public Module MainMod
     ''' </summary>
     Public Const PASS_MULTI_INS_SYNC As String = "MultiInstSyncAct"
     Public Const PASS_API_FRONT_PANEL As String = "APIFrontPanel"
+    Public Const APPLICATION_NAME As String = "SR5500 TestKit"
     ''' <summary>
     ''' Test assistant keys whose stored revision is lower than this are deleted on load.
     ''' </summary>

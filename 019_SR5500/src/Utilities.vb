@@ -140,7 +140,7 @@ Public Class Utilities
     ''' prefix and 100 means all units. The prefix is added only when more than one unit is
     ''' configured.
     ''' </summary>
-    Public Shared Sub MiroriaErrorMessage(ByVal iUnitNum As Integer, ByVal sErrMsg As String, ByVal bDetailed As Boolean, Optional ByVal sStackTraceMsg As String = "", Optional ByVal sCommTrace As String = "")
+    Public Shared Sub MiroriaErrorMessage(ByVal iUnitNum As Integer, ByVal sErrMsg As String, Optional ByVal bDetailed As Boolean = False, Optional ByVal sStackTraceMsg As String = "", Optional ByVal sCommTrace As String = "")
         If iUnitNum <> -1 And MainMod.NumberOfUnits > 1 Then
             If iUnitNum = 100 Then
                 sErrMsg = "All Units : " + sErrMsg

@@ -23,8 +23,8 @@ Partial Public Class clsCalcChParam
         Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
        1, m_MinOutputPow, m_MaxOutputPow, -1)
 
-        m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 1, -1))
-        m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 1, -1))
+        m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 1, -1))
+        m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 1, -1))
         ' A zero bandwidth would divide by zero in the power factor, and empty range arrays leave
         ' nothing to check. Returning True rejects the entry.
         If (m_MinOutputPow Is Nothing) OrElse _
@@ -76,8 +76,8 @@ Partial Public Class clsCalcChParam
         Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
        1, m_MinOutputPow, m_MaxOutputPow, -1)
 
-        m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 1, -1))
-        m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 1, -1))
+        m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 1, -1))
+        m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 1, -1))
         If (m_MinOutputPow Is Nothing) OrElse _
             (m_MaxOutputPow Is Nothing) OrElse _
             (m_MinOutputPow.Length = 0) OrElse (m_MaxOutputPow.Length = 0) OrElse _
@@ -90,19 +90,19 @@ Partial Public Class clsCalcChParam
         End If
 
         ' The output limits depend on the FaderRFFreqMode setting.
-        Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.get_Parameter("FaderRFFreqMode", -1))
+        Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.Parameter("FaderRFFreqMode", -1))
         Dim InterfLossInterf1 As Double
         Dim Crest As Double
         Dim LNheadroom As Double
 
-        InterfLossInterf1 = CDbl(localAPIinterface.get_ChannelParameter("ChanCableLoss", 1, -1))
+        InterfLossInterf1 = CDbl(localAPIinterface.ChannelParameter("ChanCableLoss", 1, -1))
         ' Only the exact string "True" enables the headroom. Any other value gives 0 dB.
-        If localAPIinterface.get_ChannelParameter("ChanLNEnable", 1, -1) = "True" Then
+        If localAPIinterface.ChannelParameter("ChanLNEnable", 1, -1) = "True" Then
             LNheadroom = LN_HEADROOM
         Else
             LNheadroom = 0
         End If
-        Crest = CDbl(localAPIinterface.get_ChannelParameter("ChanCrestFactor", 1, -1))
+        Crest = CDbl(localAPIinterface.ChannelParameter("ChanCrestFactor", 1, -1))
 
         ' Every limit is lowered by the channel cable loss before any comparison. A loss of 3 dB
         ' turns an AveMax of 0 into -3.
@@ -169,8 +169,8 @@ Partial Public Class clsCalcChParam
         Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
        1, m_MinOutputPow, m_MaxOutputPow, -1)
 
-        m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 1, -1))
-        m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 1, -1))
+        m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 1, -1))
+        m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 1, -1))
         If (m_MinOutputPow Is Nothing) OrElse _
             (m_MaxOutputPow Is Nothing) OrElse _
             (m_MinOutputPow.Length = 0) OrElse (m_MaxOutputPow.Length = 0) OrElse _
@@ -223,8 +223,8 @@ Partial Public Class clsCalcChParam
         Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
       1, m_MinOutputPow, m_MaxOutputPow, -1)
 
-        m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 1, -1))
-        m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 1, -1))
+        m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 1, -1))
+        m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 1, -1))
         If (m_MinOutputPow Is Nothing) OrElse _
             (m_MaxOutputPow Is Nothing) OrElse _
             (m_MinOutputPow.Length = 0) OrElse (m_MaxOutputPow.Length = 0) OrElse _
@@ -241,18 +241,18 @@ Partial Public Class clsCalcChParam
 
         End If
 
-        Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.get_Parameter("FaderRFFreqMode", -1))
+        Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.Parameter("FaderRFFreqMode", -1))
         Dim InterfLossInterf1 As Double
         Dim Crest As Double
         Dim LNheadroom As Double
 
-        InterfLossInterf1 = CDbl(localAPIinterface.get_ChannelParameter("ChanCableLoss", 1, -1))
-        If localAPIinterface.get_ChannelParameter("ChanLNEnable", 1, -1) = "True" Then
+        InterfLossInterf1 = CDbl(localAPIinterface.ChannelParameter("ChanCableLoss", 1, -1))
+        If localAPIinterface.ChannelParameter("ChanLNEnable", 1, -1) = "True" Then
             LNheadroom = LN_HEADROOM
         Else
             LNheadroom = 0
         End If
-        Crest = CDbl(localAPIinterface.get_ChannelParameter("ChanCrestFactor", 1, -1))
+        Crest = CDbl(localAPIinterface.ChannelParameter("ChanCrestFactor", 1, -1))
 
         ChOutputLim.AveMax = ChOutputLim.AveMax - InterfLossInterf1
         Dim PeakMax As Double = ChOutputLim.PeakMax - InterfLossInterf1
@@ -389,7 +389,7 @@ Partial Public Class clsCalcChParam
     Friend Function dual_rx_ChEq3_RangeCheck_C1_Old(ByVal strC1 As String, ByVal strN1 As String, ByRef localAPIinterface As APIInterface) As Boolean
 
         'Changed for In Band (INBand) option
-        If localAPIinterface.get_InterferenceParameter("InterfMode", 0, -1) = APIConv.InterfModeToString(InterfererModeType.imInBand) Then
+        If localAPIinterface.InterferenceParameter("InterfMode", 0, -1) = APIConv.InterfModeToString(InterfererModeType.imInBand) Then
             'use the same function as dual rx eq0.
             Return dual_rx_ChEq1_RangeCheck_C1(strC1, localAPIinterface)
         Else
@@ -400,8 +400,8 @@ Partial Public Class clsCalcChParam
             Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
            0, m_MinOutputPow, m_MaxOutputPow, -1)
 
-            m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 0, -1))
-            m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 0, -1))
+            m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 0, -1))
+            m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 0, -1))
             If (m_MinOutputPow Is Nothing) OrElse _
                 (m_MaxOutputPow Is Nothing) OrElse _
                 (m_MinOutputPow.Length = 0) OrElse (m_MaxOutputPow.Length = 0) OrElse _
@@ -463,7 +463,7 @@ Partial Public Class clsCalcChParam
 
         'Changed for In Band (INBand) option
         'receiver 0 
-        If localAPIinterface.get_InterferenceParameter("InterfMode", 0, -1) = APIConv.InterfModeToString(InterfererModeType.imInBand) Then
+        If localAPIinterface.InterferenceParameter("InterfMode", 0, -1) = APIConv.InterfModeToString(InterfererModeType.imInBand) Then
 
             'use the same function as dual rx eq 0
             Return dual_rx_ChEq1_RangeCheck_C1(strC1, localAPIinterface)
@@ -475,8 +475,8 @@ Partial Public Class clsCalcChParam
             Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
                 0, m_MinOutputPow, m_MaxOutputPow, -1)
 
-            m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 0, -1))
-            m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 0, -1))
+            m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 0, -1))
+            m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 0, -1))
 
 
             If (m_MinOutputPow Is Nothing) OrElse _
@@ -493,19 +493,19 @@ Partial Public Class clsCalcChParam
             Dim C1 As Double = CDbl(strC1)
             Dim N1 As Double = CDbl(strN1)
 
-            Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.get_Parameter("FaderRFFreqMode", -1))
+            Dim ChOutputLim As OutputPowerLimits = getOutputPowerLimits(localAPIinterface.Parameter("FaderRFFreqMode", -1))
             Dim InterfLossInterf1 As Double
             Dim Crest As Double
             Dim LNheadroom As Double
 
 
-            InterfLossInterf1 = CDbl(localAPIinterface.get_ChannelParameter("ChanCableLoss", 0, -1))
-            If localAPIinterface.get_ChannelParameter("ChanLNEnable", 0, -1) = "True" Then
+            InterfLossInterf1 = CDbl(localAPIinterface.ChannelParameter("ChanCableLoss", 0, -1))
+            If localAPIinterface.ChannelParameter("ChanLNEnable", 0, -1) = "True" Then
                 LNheadroom = LN_HEADROOM
             Else
                 LNheadroom = 0
             End If
-            Crest = CDbl(localAPIinterface.get_ChannelParameter("ChanCrestFactor", 0, -1))
+            Crest = CDbl(localAPIinterface.ChannelParameter("ChanCrestFactor", 0, -1))
             ChOutputLim.AveMax = ChOutputLim.AveMax - InterfLossInterf1
             Dim PeakMax As Double = ChOutputLim.PeakMax - InterfLossInterf1
             ChOutputLim.AveMin = ChOutputLim.AveMin - InterfLossInterf1
@@ -635,8 +635,8 @@ Partial Public Class clsCalcChParam
         Call localAPIinterface.GetChannelParameterRanges("ChanSetOutputLevel", _
        0, m_MinOutputPow, m_MaxOutputPow, -1)
 
-        m_NoiseBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfAWGNBandWidth", 0, -1))
-        m_ReceiveBW = CDbl(localAPIinterface.get_InterferenceParameter("InterfReceiverBandWidth", 0, -1))
+        m_NoiseBW = CDbl(localAPIinterface.InterferenceParameter("InterfAWGNBandWidth", 0, -1))
+        m_ReceiveBW = CDbl(localAPIinterface.InterferenceParameter("InterfReceiverBandWidth", 0, -1))
         If (m_MinOutputPow Is Nothing) OrElse _
             (m_MaxOutputPow Is Nothing) OrElse _
             (m_MinOutputPow.Length = 0) OrElse (m_MaxOutputPow.Length = 0) OrElse _

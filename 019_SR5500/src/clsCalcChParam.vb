@@ -206,8 +206,8 @@ Partial Public Class clsCalcChParam
 
         ' In AWGN mode the plain output-level range applies, with no reduction for the noise
         ' share.
-        If localAPIinterface.InterferenceParameter(APIConst.InterfMode) = APIConv.InterfModeToString(InterfererModeType.AWGN) Then '            ChanSetOutputLevel
-            localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_minVal, m_maxVal)
+        If localAPIinterface.InterferenceParameter(APIConst.INTERF_MODE, 0) = APIConv.InterfModeToString(InterfererModeType.AWGN) Then '            ChanSetOutputLevel
+            localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_minVal, m_maxVal)
 
             m_IsOutOfRange = (RangeCheck(dC1, "C ", m_minVal, m_maxVal))
             Return m_IsOutOfRange
@@ -219,16 +219,16 @@ Partial Public Class clsCalcChParam
         Dim dC1_Min, dC1_Max As Double
 
 
-        strCNRatio = localAPIinterface.InterferenceParameter(APIConst.InterfCNRatio)
+        strCNRatio = localAPIinterface.InterferenceParameter(APIConst.INTERF_CN_RATIO, 0)
 
         dCNRatio = CType(strCNRatio, Double)
         dC1_Max = dC1 - dCNRatio
         strCNRatio = CType(dC1_Max, String)
-        localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_MinOutputPow, m_MaxOutputPow)
+        localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_MinOutputPow, m_MaxOutputPow)
 
 
-        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfAWGNBandWidth), Double)
-        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfReceiverBandWidth), Double)
+        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_AWGN_BANDWIDTH, 0), Double)
+        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_RECEIVER_BW, 0), Double)
 
         ' A zero bandwidth would divide by zero in PowerFactor. Empty or missing range arrays
         ' leave nothing to check. Both cases report an error and return True, so the value counts
@@ -280,8 +280,8 @@ Partial Public Class clsCalcChParam
 
         ' In AWGN mode the plain output-level range applies, with no reduction for the noise
         ' share.
-        If localAPIinterface.InterferenceParameter(APIConst.InterfMode) = APIConv.InterfModeToString(InterfererModeType.AWGN) Then '            ChanSetOutputLevel
-            localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_minVal, m_maxVal)
+        If localAPIinterface.InterferenceParameter(APIConst.INTERF_MODE, 0) = APIConv.InterfModeToString(InterfererModeType.AWGN) Then '            ChanSetOutputLevel
+            localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_minVal, m_maxVal)
 
             m_IsOutOfRange = (RangeCheck(dC1, "C1 ", m_minVal, m_maxVal))
             Return m_IsOutOfRange
@@ -291,7 +291,7 @@ Partial Public Class clsCalcChParam
         Dim dCNRatio As Double
         Dim strCNRatio As String
 
-        strCNRatio = localAPIinterface.InterferenceParameter(APIConst.InterfCNRatio)
+        strCNRatio = localAPIinterface.InterferenceParameter(APIConst.INTERF_CN_RATIO, 0)
 
         dCNRatio = CType(strCNRatio, Double)
 
@@ -299,11 +299,11 @@ Partial Public Class clsCalcChParam
         dC1_max = dC1 - dCNRatio
         strCNRatio = CType(dC1_max, String)
 
-        localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_MinOutputPow, m_MaxOutputPow)
+        localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_MinOutputPow, m_MaxOutputPow)
 
 
-        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfAWGNBandWidth), Double)
-        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfReceiverBandWidth), Double)
+        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_AWGN_BANDWIDTH, 0), Double)
+        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_RECEIVER_BW, 0), Double)
 
         If m_MinOutputPow Is Nothing OrElse m_MaxOutputPow Is Nothing OrElse m_MinOutputPow.Length = 0 OrElse m_MaxOutputPow.Length = 0 _
          OrElse m_NoiseBW = 0 OrElse m_ReceiveBW = 0 Then
@@ -319,18 +319,18 @@ Partial Public Class clsCalcChParam
         ' get frequency mode: range 70-2500 or 4000-6000
         Dim OutPowLimits As OutputPowerLimits
 
-        OutPowLimits = getOutputPowerLimits(localAPIinterface.Parameter(APIConst.FaderRFFreqMode))
+        OutPowLimits = getOutputPowerLimits(localAPIinterface.Parameter(APIConst.FADER_RF_FREQ_MODE))
 
-        CableLoss = CType(localAPIinterface.ChannelParameter(APIConst.ChanCableLoss), Double)
+        CableLoss = CType(localAPIinterface.ChannelParameter(APIConst.CHAN_CABLE_LOSS, 0), Double)
 
-        strLN = localAPIinterface.ChannelParameter(APIConst.ChanLNEnable)
+        strLN = localAPIinterface.ChannelParameter(APIConst.CHAN_LN_ENABLE, 0)
         ' Only the exact text "True" enables LN. Any other value means no headroom.
         If strLN = "True" Then
             dLN = LN_HEADROOM
         Else
             dLN = 0
         End If
-        dCrestFactor = CType(localAPIinterface.ChannelParameter(APIConst.ChanCrestFactor), Double)
+        dCrestFactor = CType(localAPIinterface.ChannelParameter(APIConst.CHAN_CREST_FAC, 0), Double)
 
         ' Cable loss lowers every limit by the same number of dB. For example, AveMax -30 with a 2
         ' dB loss becomes -32.
@@ -407,7 +407,7 @@ Partial Public Class clsCalcChParam
 
         ' The C/N range comes from the interferer ranges alone. The current carrier level does not
         ' narrow it.
-        localAPIinterface.GetInterfererParameterRanges(APIConst.InterfCNRatio, 0, m_minVal, m_maxVal) '            ChanSetOutputLevel
+        localAPIinterface.GetInterfererParameterRanges(APIConst.INTERF_CN_RATIO, 0, m_minVal, m_maxVal) '            ChanSetOutputLevel
 
         m_IsOutOfRange = (RangeCheck(dCNRatio, "C/N Ratio", m_minVal, m_maxVal))
         Return m_IsOutOfRange
@@ -421,10 +421,10 @@ Partial Public Class clsCalcChParam
         dCNRatio = CType(strC1_N1, Double)
 
 
-        localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_MinOutputPow, m_MaxOutputPow)
+        localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_MinOutputPow, m_MaxOutputPow)
 
-        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfAWGNBandWidth), Double)
-        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfReceiverBandWidth), Double)
+        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_AWGN_BANDWIDTH, 0), Double)
+        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_RECEIVER_BW, 0), Double)
         If m_MinOutputPow Is Nothing OrElse m_MaxOutputPow Is Nothing OrElse m_MinOutputPow.Length = 0 OrElse m_MaxOutputPow.Length = 0 _
          OrElse m_NoiseBW = 0 OrElse m_ReceiveBW = 0 Then
             MessageBox.Show("Error in Claculate Range Checking", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -463,10 +463,10 @@ Partial Public Class clsCalcChParam
         dCNRatio = CType(strC1_N1, Double)
 
 
-        localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_MinOutputPow, m_MaxOutputPow)
+        localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_MinOutputPow, m_MaxOutputPow)
 
-        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfAWGNBandWidth), Double)
-        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfReceiverBandWidth), Double)
+        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_AWGN_BANDWIDTH, 0), Double)
+        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_RECEIVER_BW, 0), Double)
         If m_MinOutputPow Is Nothing OrElse m_MaxOutputPow Is Nothing OrElse m_MinOutputPow.Length = 0 OrElse m_MaxOutputPow.Length = 0 _
          OrElse m_NoiseBW = 0 OrElse m_ReceiveBW = 0 Then
             MessageBox.Show("Error in Claculate Range Checking", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -476,17 +476,17 @@ Partial Public Class clsCalcChParam
 
         Dim OutPowLimits As OutputPowerLimits
 
-        OutPowLimits = getOutputPowerLimits(localAPIinterface.Parameter(APIConst.FaderRFFreqMode))
+        OutPowLimits = getOutputPowerLimits(localAPIinterface.Parameter(APIConst.FADER_RF_FREQ_MODE))
 
-        CableLoss = CType(localAPIinterface.ChannelParameter(APIConst.ChanCableLoss), Double)
+        CableLoss = CType(localAPIinterface.ChannelParameter(APIConst.CHAN_CABLE_LOSS, 0), Double)
 
-        strLN = localAPIinterface.ChannelParameter(APIConst.ChanLNEnable)
+        strLN = localAPIinterface.ChannelParameter(APIConst.CHAN_LN_ENABLE, 0)
         If strLN = "True" Then
             dLN = LN_HEADROOM
         Else
             dLN = 0
         End If
-        dCrestFactor = CType(localAPIinterface.ChannelParameter(APIConst.ChanCrestFactor), Double)
+        dCrestFactor = CType(localAPIinterface.ChannelParameter(APIConst.CHAN_CREST_FAC, 0), Double)
 
         OutPowLimits.AveMax = OutPowLimits.AveMax - CableLoss
         dMaxOutputPower = OutPowLimits.PeakMax - CableLoss
@@ -540,10 +540,10 @@ Partial Public Class clsCalcChParam
         dCNRatio = CType(strC1_N1, Double)
 
 
-        localAPIinterface.GetChannelParameterRanges(APIConst.ChanSetOutputLevel, 0, m_MinOutputPow, m_MaxOutputPow)
+        localAPIinterface.GetChannelParameterRanges(APIConst.CHAN_SET_OUTPUT_LEVEL, 0, m_MinOutputPow, m_MaxOutputPow)
 
-        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfAWGNBandWidth), Double)
-        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.InterfReceiverBandWidth), Double)
+        m_NoiseBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_AWGN_BANDWIDTH, 0), Double)
+        m_ReceiveBW = CType(localAPIinterface.InterferenceParameter(APIConst.INTERF_RECEIVER_BW, 0), Double)
         If m_MinOutputPow Is Nothing OrElse m_MaxOutputPow Is Nothing OrElse m_MinOutputPow.Length = 0 OrElse m_MaxOutputPow.Length = 0 _
          OrElse m_NoiseBW = 0 OrElse m_ReceiveBW = 0 Then
             MessageBox.Show("Error in Claculate Range Checking", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

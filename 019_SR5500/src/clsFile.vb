@@ -7,6 +7,7 @@ Imports Miroria.WirelessChEmulator
 Imports Miroria.WirelessChEmulator.Errors
 
 Public Class clsFile
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
     ''' <summary>
     ''' Raised after Save As and after a successful Open, once the recent list has been updated.

@@ -1,3 +1,4 @@
+Imports SR5500.Utilities
 Imports Miroria.WirelessChEmulator
 Imports Miroria.WirelessChEmulator.DriverFunction
 Imports Miroria.WirelessChEmulator.Errors

@@ -1,3 +1,4 @@
+Imports SR5500.Utilities
 Imports SR5500CustomControlLib.LEDControl
 Imports Miroria.WirelessChEmulator
 
@@ -275,6 +276,15 @@ Public Class clsPeriodicUpdate
                       "PeriodicUpdateThread: " & ex.ToString(), TraceLevels.Medium)
             End If
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Called when the thread body starts: the measured values go to the main window's
+    ''' refreshMeasuredvalues through BeginInvoke.
+    ''' </summary>
+    Friend Sub setDelegateFunc()
+        m_ptrMainForm = MainForm
+        m_dlgtRefreshMeasuredValuse = AddressOf MainForm.refreshMeasuredvalues
     End Sub
 
     ''' <summary>

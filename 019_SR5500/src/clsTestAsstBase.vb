@@ -2,6 +2,7 @@
 ''' Summary description for clsTestAsstBase.
 ''' </summary>
 Public MustInherit Class clsTestAsstBase
+    Protected ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
 	Public Enum RFFreqBand
 		LowerBand = 0

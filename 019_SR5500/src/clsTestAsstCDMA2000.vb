@@ -549,6 +549,11 @@ Public Class clsTestAsstCDMA2000
     End Function
 
     ''' <summary>
+    ''' One entry per path of a channel, paths 0 to 11, so UBound gives the last path index.
+    ''' </summary>
+    Private Shared ReadOnly PathParameterCodes() As String = {"Path1", "Path2", "Path3", "Path4", "Path5", "Path6", "Path7", "Path8", "Path9", "Path10", "Path11", "Path12"}
+
+    ''' <summary>
     ''' Every profile first switches the fader to dual channel if it is single, resets both
     ''' channels, then writes identical settings to channels 0 and 1. Path indices above those the
     ''' profile uses are disabled up to UBound(PathParameterCodes).

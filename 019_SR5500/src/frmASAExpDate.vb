@@ -1,6 +1,7 @@
 Imports System.Windows.Forms.Design
 Public Class frmASAExpDate
     Inherits System.Windows.Forms.Form
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
 #Region " Windows Form Designer generated code "
 

@@ -3,8 +3,10 @@ Option Explicit On
 Option Strict On
 
 Imports SR5500.clsTestAsstBase.RFFreqBand
+Imports SR5500.Utilities
 #End Region
 Public Class frmAdjustCarrier
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
 	''' <summary>
 	''' m_objTestManager is not loaded from the global object until the Load event.
@@ -220,7 +222,7 @@ Public Class frmAdjustCarrier
 	End Sub
 	
 #Region "Textbox verification functions"
-	Dim DecimalChar As Char = Format(0.0, "0.0").Chars(1)
+	Dim DecimalChar As Char = Strings.Format(0.0, "0.0").Chars(1)
     Public m_objTestManager As New clsTestManager
 	
 	Private m_bSetEnable As Boolean

@@ -46,7 +46,7 @@ Partial Public Class frmCommunicationSettings
             cmbCommPort.SelectedIndex = 0
 
             ' This loads the current address so IPAddConfig has a value before any change is made.
-            m_IpAddress = APIInterface.get_CommParameter("IPAddress", -1)
+            m_IpAddress = MainMod.APIInterface.CommParameter("IPAddress", -1)
             m_bSetEnable = False
 
         Catch m_Exception As Exception

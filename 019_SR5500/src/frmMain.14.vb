@@ -67,7 +67,7 @@ Partial Public Class frmMain
 
                 'set the unit in NPLAY once mode
                 Try
-                    m_APIInterface.SuiteParameter("SuiteDEEPlayMode") = APIConv.SuiteDEEPlayModeToString(SuiteDEEPlayModeType.SuiteDeePlayModeSingle)
+                    m_APIInterface.SuiteParamete("SuiteDEEPlayMode") = APIConv.SuiteDEEPlayModeToString(SuiteDEEPlayModeType.SuiteDeePlayModeSingle)
                     ' This flag is set only when the play mode write succeeded. On failure the
                     ' error is shown and the flag keeps its previous value.
                     MainMod.IsDEEInPlayOnceMode = True
@@ -138,7 +138,7 @@ Partial Public Class frmMain
 
                 'set the unit in NPLAY once mode
                 Try
-                    m_APIInterface.SuiteParameter("SuiteDEEPlayMode") = APIConv.SuiteDEEPlayModeToString(SuiteDEEPlayModeType.SuiteDeePlayModeSingle)
+                    m_APIInterface.SuiteParamete("SuiteDEEPlayMode") = APIConv.SuiteDEEPlayModeToString(SuiteDEEPlayModeType.SuiteDeePlayModeSingle)
 
                 Catch ex As Exception
                     Dim strErrMsg As String
@@ -224,7 +224,7 @@ Partial Public Class frmMain
                         Dim fileName As String = fdlgOpenSettings.FileName
 
                         'Clear out the player view before reloading async commands (for DP subcriptions)
-                        m_RealTimeManager.Item(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
+                        m_RealTimeManager(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
                         fdlgOpenSettings.Dispose()
 
                         ' Repaints the form at once so the area under the closed dialog is redrawn
@@ -311,7 +311,7 @@ Partial Public Class frmMain
 
             Case "MenuConfigSystem" 'Config system
                 'Clear out the player view before reloading async commands (for DP subcriptions)
-                m_RealTimeManager.Item(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
+                m_RealTimeManager(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
 
 
                 Dim configSystemForm As New frmSystemConfig(APIInterface)
@@ -391,7 +391,7 @@ Partial Public Class frmMain
             Case "MenuToolsTestAssistant"
 
                 'Clear out the player view before reloading async commands (for DP subcriptions)
-                m_RealTimeManager.Item(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
+                m_RealTimeManager(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
 
                 Dim testAssistantForm As New frmTestAssistant(m_HardwareManager, MainMod.NumberOfUnits)
 
@@ -489,7 +489,7 @@ Partial Public Class frmMain
                     End If
 
                     'Clear out the player view before reloading async commands (for DP subcriptions)
-                    m_RealTimeManager.Item(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
+                    m_RealTimeManager(APIInterface.UnitNum).PlayerView.tabChannelsTabChanged()
 
                     ' stop the system
                     If m_HardwareManager.IsConnected Then

@@ -265,6 +265,31 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' A unit button was clicked (tool bar sbtnUnitN, on-form btnUN); iUnit is 0-based. Only the
+    ''' configured units can be selected.
+    ''' </summary>
+    Private Sub sbtnUnitClicked(ByVal iUnit As Integer)
+        If iUnit < 0 OrElse iUnit >= NumberOfUnits Then Exit Sub
+        SwitchUnit(iUnit)
+    End Sub
+
+    ''' <summary>
+    ''' Makes iUnit (0-based) the unit that the API, the real-time threads and this window work on,
+    ''' then redraws the channel frames, the status bar, the unit buttons and the view for it. The
+    ''' player view is the unit's own form, so RefreshView swaps it.
+    ''' </summary>
+    Private Sub SwitchUnit(ByVal iUnit As Integer)
+        m_APIInterface.UnitNum = iUnit
+        m_HardwareManager.CurrentUnitNumber = iUnit
+        refreshCh1Frame()
+        refreshCh2Frame()
+        Chan2FrameState()
+        refreshStatusBar()
+        UnitSelectedChanged(iUnit)
+        RefreshView()
+    End Sub
+
+    ''' <summary>
     ''' Entry point for callers outside this form. It goes through sbtnUnitClicked rather than
     ''' UnitSelectedChanged, and it does nothing at all while IsMainFormOpen is False. The request
     ''' is dropped, not queued.

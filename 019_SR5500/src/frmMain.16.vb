@@ -194,7 +194,7 @@ Partial Public Class frmMain
         End Select
     End Function
 
-    Private Sub frmShow(ByVal iFormType As LogForm_Type, ByVal RelatedUnitNum As Integer)
+    Private Sub frmShow(ByVal iFormType As LogForm_Type, Optional ByVal RelatedUnitNum As Integer = -1)
         ' m_frmShow slots are laid out as follows: 0-3 hold the per-unit trace logs, 4-7 the
         ' per-unit comm logs, 8 the all-units trace log and 9 the all-units comm log.
         ' RelatedUnitNum is 1-based for the per-unit types, so the unit 2 comm log goes to slot 2

@@ -59,6 +59,29 @@ Partial Public Class frmMain
         StopButton
     End Enum
 
+    ''' <summary>
+    ''' The images setLockPlayer gives the player buttons, by their index in ImageList2.
+    ''' </summary>
+    Private Enum ButtonImages
+        Play = PlayerButtonImageIndex.CyanPlayButton
+        PlayDown = PlayerButtonImageIndex.GreenPlayButton
+        PlayLocked = PlayerButtonImageIndex.GrayPlayButton
+        PauseUpEnabled = PlayerButtonImageIndex.CyanPauseButton
+        PauseDown = PlayerButtonImageIndex.YellowPauseButton
+        PauseLocked = PlayerButtonImageIndex.GrayPauseButton
+        StopDownEnabled = PlayerButtonImageIndex.CyanStopButton
+        StopUpEnabled = PlayerButtonImageIndex.RedStopButton
+        StopLocked = PlayerButtonImageIndex.GrayStopButton
+    End Enum
+
+    ''' <summary>
+    ''' The two channels of a unit, as the test assistant's CarrierFreq indexes them.
+    ''' </summary>
+    Private Enum RFChan
+        ChannelL = 0
+        ChannelH = 1
+    End Enum
+
 
 #End Region
 

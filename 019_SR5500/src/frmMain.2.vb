@@ -11,12 +11,13 @@ Imports SR5500.frmMain.MenuCommands
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
 #Region " frmMain Data for wireless "
 
 #Region " Data for wireless and associated accessor "
 
-    Private m_CurrChView As Int32 = 0   'used to store current channel view
+    Friend m_CurrChView As Int32 = 0   'used to store current channel view
 
     Private m_bInDEEMode As Boolean = False
 
@@ -45,6 +46,8 @@ Partial Public Class frmMain
     ''' </summary>
     Private m_CableLossValHolderCh1(3) As String
     Private m_CableLossValHolderCh2(3) As String
+    Private m_iPrevCh1CableEqualizerLed As SR5500CustomControlLib.LEDControl.LEDStates
+    Private m_iPrevCh2CableEqualizerLed As SR5500CustomControlLib.LEDControl.LEDStates
 
 #End Region
 
@@ -95,7 +98,7 @@ Partial Public Class frmMain
 
         ' Bound Length - 1 gives exactly Length slots, so 2 hardware entries give indices 0 and 1.
         ' A Length of 0 gives an empty array, and the loop below then never runs.
-        ReDim m_RealTimeManager(m_HardwareManager.Length - 1)
+        ReDim m_RealTimeManager(NUM_OF_UNIT_SUPPORTED - 1)
         For index As Int32 = 0 To m_RealTimeManager.Length - 1
             ' Each slot takes the hardware manager's item at the same index, so slot order follows
             ' the hardware manager's order.

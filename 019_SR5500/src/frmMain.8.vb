@@ -171,7 +171,7 @@ Partial Public Class frmMain
     Friend Property UILock() As Boolean
         Get
             ' The reader lock guards m_bUILock across threads. Infinite waits with no timeout.
-            UILock_ReadWriteLock.AcquireReaderLock(ReaderWriterLock.Infinite)
+            UILock_ReadWriteLock.AcquireReaderLock(Timeout.Infinite)
             Try
                 Return m_bUILock
             Finally
@@ -182,7 +182,7 @@ Partial Public Class frmMain
         Set(ByVal Value As Boolean)
 
             Try
-                UILock_ReadWriteLock.AcquireWriterLock(ReaderWriterLock.Infinite)
+                UILock_ReadWriteLock.AcquireWriterLock(Timeout.Infinite)
 
                 ' While the main form is not open, the new value is neither applied nor stored,
                 ' and the lock state stays as it was.
@@ -546,6 +546,23 @@ Partial Public Class frmMain
     ''' Shows or hides the debug menu and the debug buttons together, then refreshes the current
     ''' view.
     ''' </summary>
+    ''' <summary>
+    ''' Shows the Tools menu's API Front Panel tool when the API front panel password is set.
+    ''' </summary>
+    Public Sub launchAPIFrontPanel(ByVal bShow As Boolean)
+        UltraToolbarsManager1.Tools("ClientAPIFrontPanel").SharedProps.Visible = bShow
+        UltraToolbarsManager1.Tools("ClientAPIFrontPanel").SharedProps.Enabled = bShow
+    End Sub
+
+    ''' <summary>
+    ''' Places the window where RegistrySettingsLoad found it (Window Size key).
+    ''' </summary>
+    Private Sub windowSize()
+        If m_windowWidth > 0 AndAlso m_windowHeight > 0 Then
+            Me.SetBounds(m_windowLeft, m_windowTop, m_windowWidth, m_windowHeight)
+        End If
+    End Sub
+
     Public Sub setDebugMode(ByVal bDebugMode As Boolean)
         If bDebugMode Then
             UltraToolbarsManager1.Tools("menuDebug").SharedProps.Visible = True

@@ -58,7 +58,7 @@ Partial Public Class frmMain
 
         ' In single-channel mode the ch2 controls keep whatever Chan2FrameState set, so
         ' Chan2FrameState alone decides ch2's look in that mode.
-        If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.SingleChannel Then
+        If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.SingleChannel Then
             Exit Sub
         End If
 
@@ -70,7 +70,7 @@ Partial Public Class frmMain
 
             ' Each diversity mode enables only the side of ch2 it uses. Autoset follows the input
             ' side, and cable loss follows the output side.
-            If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
+            If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
                 txtCh2SetInput.Enabled = True
                 txtCh2SetOutput.Enabled = False
                 cmdCh2InputDown.Enabled = True
@@ -79,7 +79,7 @@ Partial Public Class frmMain
                 cmdCh2OutputDown.Enabled = False
                 cmdNRBCh2CableLoss.Enabled = False
                 cmdCh2Autoset.Enabled = True
-            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
+            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
                 txtCh2SetInput.Enabled = False
                 txtCh2SetOutput.Enabled = True
                 cmdCh2InputDown.Enabled = False
@@ -88,7 +88,7 @@ Partial Public Class frmMain
                 cmdCh2OutputUp.Enabled = True
                 cmdNRBCh2CableLoss.Enabled = True
                 cmdCh2Autoset.Enabled = False
-            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.DualChannel Then
+            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.DualChannel Then
                 txtCh2SetInput.Enabled = True
                 txtCh2SetOutput.Enabled = True
                 cmdCh2InputDown.Enabled = True
@@ -205,7 +205,7 @@ Partial Public Class frmMain
     ''' setCh2BypassState.
     ''' </summary>
     Friend Sub Chan2FrameState()
-        If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.SingleChannel Then
+        If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.SingleChannel Then
             ' Single channel forces the view back to ch1 and shows ch2 as bypassed.
             m_CurrChView = 0
             fraCh2.Enabled = (False)
@@ -228,7 +228,7 @@ Partial Public Class frmMain
 
             cmdCh2Bypass.Checked = True
             LedCh2Bypass.LEDState = LEDControl.LEDStates.OnGreen
-        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
+        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
             ' Tx diversity uses only ch2's input side, so the output side is dashed and locked.
             fraCh2.Enabled = (True)
             cmdCh2Bypass.Enabled = (True)
@@ -242,7 +242,7 @@ Partial Public Class frmMain
             lblCh2MeasC_N.Text = ("---")
             cmdNRBCh2CableLoss.Enabled = (False)
             led5500Ch2CableLoss.LEDState = LEDControl.LEDStates.Off
-        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
+        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
             ' Rx diversity uses only ch2's output side, so the input side is dashed and locked.
             fraCh2.Enabled = True
             cmdCh2Bypass.Enabled = True
@@ -254,7 +254,7 @@ Partial Public Class frmMain
             txtCh2SetInput.Text = ("---")
             lblCh2MeasInput.Text = ("---")
             cmdNRBCh2CableLoss.Enabled = (True)
-        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.DualChannel Then
+        ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.DualChannel Then
             fraCh2.Enabled = (True)
             cmdCh2Bypass.Enabled = (True)
             cmdCh2Autoset.Enabled = (True)
@@ -499,7 +499,7 @@ Partial Public Class frmMain
     Friend Sub refreshCh2SetValues()
         ' Channel config is read here as an API string and compared with the converted enum, not
         ' through m_HardwareManager.ChannelConfig.
-        If APIInterface.Parameter("FaderChanConfig", -1) = APIConv.ChanConfigToString(Hardware.clsHardwareManager.ChannelConfigModes.SingleChannel) Then
+        If APIInterface.Parameter("FaderChanConfig", -1) = APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.SingleChannel) Then
             'If ch 2 is off, there's no need to update ch2 set values
             Exit Sub
         End If
@@ -509,14 +509,14 @@ Partial Public Class frmMain
 
             ' If the configuration matches none of these, the ch2 set-value texts are left
             ' unchanged.
-            If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
+            If m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.TxDiversityChannel Then
                 txtCh2SetInput.RefreshValue()
                 txtCh2SetOutput.Text = "---"
-            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
+            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.RxDiversityChannel Then
                 txtCh2SetInput.Text = "---"
                 txtCh2SetOutput.RefreshValue()
 
-            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = Hardware.clsHardwareManager.ChannelConfigModes.DualChannel Then
+            ElseIf m_HardwareManager.ChannelConfig(m_APIInterface.UnitNum) = clsHardwareManager.ChannelConfigModes.DualChannel Then
                 txtCh2SetInput.RefreshValue()
                 txtCh2SetOutput.RefreshValue()
             End If
@@ -547,7 +547,7 @@ Partial Public Class frmMain
     End Sub
 
     Friend Sub refreshCh2CableLoss()
-        If m_APIInterface.Parameter("FaderChanConfig", -1) <> APIConv.ChanConfigToString(Hardware.clsHardwareManager.ChannelConfigModes.SingleChannel) Then    'If ch 2 is off, there's no need to update ch2 set values
+        If m_APIInterface.Parameter("FaderChanConfig", -1) <> APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.SingleChannel) Then    'If ch 2 is off, there's no need to update ch2 set values
             If CDbl(m_APIInterface.ChannelParameter("ChanCableLoss", 1, -1)) = 0 Then
                 led5500Ch2CableLoss.LEDState = LEDControl.LEDStates.Off
             Else
@@ -560,6 +560,17 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Holders are indexed by unit number and keep the raw API string, unconverted.
     ''' </summary>
+    ''' <summary>
+    ''' frmCableLoss's OK keeps the channel's new cable loss for the selected unit.
+    ''' </summary>
+    Friend Sub CableLossValHolderCh1(ByVal sCableLoss As String)
+        m_CableLossValHolderCh1(m_APIInterface.UnitNum) = sCableLoss
+    End Sub
+
+    Friend Sub CableLossValHolderCh2(ByVal sCableLoss As String)
+        m_CableLossValHolderCh2(m_APIInterface.UnitNum) = sCableLoss
+    End Sub
+
     Friend Sub refreshChsCableLossValueHolder()
 
         ' Update the m_CableLossValHolder variables.  This only affects the 
@@ -569,7 +580,7 @@ Partial Public Class frmMain
         m_CableLossValHolderCh1(m_APIInterface.UnitNum) = m_APIInterface.ChannelParameter("ChanCableLoss", 0, -1)
 
         ' ch2
-        If m_APIInterface.Parameter("FaderChanConfig", -1) <> APIConv.ChanConfigToString(Hardware.clsHardwareManager.ChannelConfigModes.SingleChannel) Then    'If ch 2 is off, there's no need to update ch2 set values
+        If m_APIInterface.Parameter("FaderChanConfig", -1) <> APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.SingleChannel) Then    'If ch 2 is off, there's no need to update ch2 set values
             ' In single-channel mode the ch2 holder keeps its previous value for this unit.
             m_CableLossValHolderCh2(m_APIInterface.UnitNum) = m_APIInterface.ChannelParameter("ChanCableLoss", 1, -1)
         End If

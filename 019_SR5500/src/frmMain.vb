@@ -194,6 +194,14 @@ Partial Public Class frmMain
     Private Const PLAYER_PANEL_HEIGHT As Integer = 56
     Private Const MENUBAR_PLUS_TOOLBAR_HEIGHT As Integer = 48
     Private Const STATUSBAR_HEIGHT As Integer = 24
+    ' The MDI client's sunken border takes these pixels from the child view's size.
+    Private Const MDI_CLIENT_RIGHT_OFFSET As Integer = 4
+    Private Const MDI_CLIENT_BOTTOM_OFFSET As Integer = 4
+    ' One cable-loss holder per unit, one RealTimeManager per unit.
+    Private Const MAX_ATTENUATORS As Integer = NUM_OF_UNIT_SUPPORTED
+    Private Const MAX_NODES_NUM As Integer = NUM_OF_UNIT_SUPPORTED
+    ' The wait per unit for a tilt command, in ms (TimerUILock: 500 ms with 2 units gives 1500 ms).
+    Private Const NUM_MSEC_TO_WAIT_FOR_TILT_CMD As Integer = 500
     Private m_APIInterface As APIInterface
     ''' <summary>
     ''' The full namespace is written here because both Miroria.WirelessChEmulator and

@@ -1,6 +1,7 @@
 Option Strict On
 Option Explicit On
 Imports System
+Imports SR5500.Utilities
 Imports Miroria.WirelessChEmulator.Errors
 Imports System.Threading
 Public Class frmProgress
@@ -254,7 +255,7 @@ Public Class frmProgress
             Dim lastError As String
             ' The error queue is read through APIInterface rather than the cleared
             ' m_HardwareManager; a failure is reported but closing goes on.
-            lastError = APIInterface.EnqueueAndSendCmd("err?", m_iUnitNum)
+            lastError = MainMod.APIInterface.EnqueueAndSendCmd("err?", m_iUnitNum)
             Trace(m_iUnitNum, True, lastError, TraceLevels.Medium)
         Catch ex As Exception
             MiroriaErrorMessage(m_iUnitNum, ex.Message, True, ex.ToString(), "")

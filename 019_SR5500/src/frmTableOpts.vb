@@ -4,6 +4,7 @@ Option Strict On
 ''' combo box whose selected index doubles as the stored flag: 0 is Show, 1 is Hide.
 ''' </summary>
 Public Class frmTableOpts
+    Private ReadOnly Property APIInterface As APIInterface = MainMod.APIInterface
 
     Dim m_TableConfig As clsTableConfiguration
     Dim m_TableConfigSummary As clsTableConfigurationSummary

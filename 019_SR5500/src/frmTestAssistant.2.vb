@@ -453,7 +453,7 @@ Partial Public Class frmTestAssistant
                 Exit Function
             End Try
 
-            APIInterface.GetChannelParameterRanges("ChanCarrierFreq", 0, dblMins, dblMaxs, iUnitNum)
+            MainMod.APIInterface.GetChannelParameterRanges("ChanCarrierFreq", 0, dblMins, dblMaxs, iUnitNum)
             If (dblMins Is Nothing) Or (dblMaxs Is Nothing) Then
                 MsgBox("frmAdjustCarrier.CheckFreqRange: Internal error: API returned empty ranges.  Couldn't verify range of value.")
                 Return False

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Partial Public Class frmViewDEE
     Inherits System.Windows.Forms.Form
 

@@ -145,8 +145,8 @@ Public Class frmViewInterferer
                 ' The noise level always uses the C/N ratio, whatever units are selected.
                 ' Bandwidths are in MHz and are scaled to Hz. The getN0 result is drawn as series
                 ' 0 (Noise) and the getC0 result as series 1 (Carrier).
-                dSignalLevel = m_APIInterface.IEEE16x16ChanEmulator(m_iCurrChan, m_APIInterface.UnitNum).getN0(CDbl(m_APIInterface.InterferenceParameter("InterfCNRatio", m_iCurrChan)), CDbl(m_APIInterface.ChannelParameter("ChanSetOutputLevel", m_iCurrChan)), (CDbl(m_APIInterface.InterferenceParameter("InterfAWGNBandWidth", m_iCurrChan)) * 10 ^ 6))
-                dNoiseLevel = m_APIInterface.IEEE16x16ChanEmulator(m_iCurrChan, m_APIInterface.UnitNum).getC0(CDbl(m_APIInterface.ChannelParameter("ChanSetOutputLevel", m_iCurrChan)), (CDbl(m_APIInterface.InterferenceParameter("InterfReceiverBandWidth", m_iCurrChan)) * 10 ^ 6))
+                dSignalLevel = m_APIInterface.Interferer(m_iCurrChan, m_APIInterface.UnitNum).getN0(CDbl(m_APIInterface.InterferenceParameter("InterfCNRatio", m_iCurrChan)), CDbl(m_APIInterface.ChannelParameter("ChanSetOutputLevel", m_iCurrChan)), (CDbl(m_APIInterface.InterferenceParameter("InterfAWGNBandWidth", m_iCurrChan)) * 10 ^ 6))
+                dNoiseLevel = m_APIInterface.Interferer(m_iCurrChan, m_APIInterface.UnitNum).getC0(CDbl(m_APIInterface.ChannelParameter("ChanSetOutputLevel", m_iCurrChan)), (CDbl(m_APIInterface.InterferenceParameter("InterfReceiverBandWidth", m_iCurrChan)) * 10 ^ 6))
 
                 ' Out-of-band points sit 20 dB below the lower of the two levels.
                 If dSignalLevel < dNoiseLevel Then

@@ -27,7 +27,7 @@ Partial Public Class frmViewSystemMode
                     ' Continuous. In that case the C/N check on txtbChPra1_2 decides the result,
                     ' and a pass there returns True.
                     If Not bCheckResult Then
-                        If localAPIInterface.InterferenceParameter("InterfMode") <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
+                        If localAPIInterface.InterferenceParameter("InterfMode", 0) <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
                             Return bCheckResult
                         End If
                         bCheckResult = m_CalcChParam.singleChEq1_RangeCheck_C1_N1(txtbChPra1_2.Text, localAPIInterface)
@@ -40,7 +40,7 @@ Partial Public Class frmViewSystemMode
                 Case APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.DualChannel), APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.RxDiversityChannel)
                     bCheckResult = m_CalcChParam.dual_rx_ChEq1_RangeCheck_C1(txtbChPra1_1.Text, localAPIInterface)
                     If Not bCheckResult Then
-                        If localAPIInterface.InterferenceParameter("InterfMode") <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
+                        If localAPIInterface.InterferenceParameter("InterfMode", 0) <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
                             Return bCheckResult
                         End If
                         bCheckResult = m_CalcChParam.dual_rx_ChEq1_RangeCheck_C1_N1(txtbChPra1_2.Text, localAPIInterface)
@@ -51,7 +51,7 @@ Partial Public Class frmViewSystemMode
                 Case APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.TxDiversityChannel)
                     bCheckResult = m_CalcChParam.txChEq1_RangeCheck_C(txtbChPra1_1.Text, localAPIInterface)
                     If Not bCheckResult Then
-                        If localAPIInterface.InterferenceParameter("InterfMode") <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
+                        If localAPIInterface.InterferenceParameter("InterfMode", 0) <> APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous) Then
                             Return bCheckResult
                         End If
                         bCheckResult = m_CalcChParam.txChEq1_RangeCheck_C_N(txtbChPra1_2.Text, localAPIInterface)
@@ -261,14 +261,14 @@ Partial Public Class frmViewSystemMode
         Dim strNo As String
 
         'N0 for channel1
-        strNo = Format(m_CalcChParam.getN0(CType(m_APIInterface.InterferenceParameter("InterfCNRatio"), Double), _
-                                           CType(m_APIInterface.ChannelParameter("ChanSetOutputLevel"), Double), _
-                                           CType(m_APIInterface.InterferenceParameter("InterfReceiverBandWidth"), Double)), _
+        strNo = Format(m_CalcChParam.getN0(CType(m_APIInterface.InterferenceParameter("InterfCNRatio", 0), Double), _
+                                           CType(m_APIInterface.ChannelParameter("ChanSetOutputLevel", 0), Double), _
+                                           CType(m_APIInterface.InterferenceParameter("InterfReceiverBandWidth", 0), Double)), _
                       "0.0")
 
         ' getN0 always runs, but its result is shown only in Continuous mode; otherwise "..."
         ' replaces it.
-        If (m_APIInterface.InterferenceParameter("InterfMode") = APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous)) Then
+        If (m_APIInterface.InterferenceParameter("InterfMode", 0) = APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Continuous)) Then
             lblNo1Val.Text = strNo
             ToolTip1.SetToolTip(m_txtbChParam(2, 1), "Ch1: No = " & strNo)
             ToolTip1.SetToolTip(m_txtbChParam(3, 2), "Ch1: No = " & strNo)

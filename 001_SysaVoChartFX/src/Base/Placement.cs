@@ -8,6 +8,10 @@ namespace SysaVo.ChartFX.Base
 		Top = 0,
 		Bottom = 1,
 		Left = 2,
-		Right = 3
+		Right = 3,
+		None = 0,
+		Grace = 4,
+		Regular = 8,
+		Both = 12
 	}
 }

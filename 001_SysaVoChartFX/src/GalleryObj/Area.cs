@@ -39,6 +39,20 @@ namespace SysaVo.ChartFX.GalleryObj
 			return null;
 		}
 
+		void IGalleryType.Paint(int nSide, PaintMarkBase df, out int nIncX, out int nIncY)
+		{
+			nIncX = 0;
+			nIncY = 0;
+			// Each point closes the segment from the previous point of the same series.
+			if (df.m_bPaint && !df.m_bFirst && lastIndex == df.m_nCurVal - 1)
+				DrawAreaSegment(df, lastX, lastY, df.m_xyIndex, df.m_xyValue, lastZeroY, df.m_xyZero, Face.FrontBack);
+			lastX = df.m_xyIndex;
+			lastY = df.m_xyValue;
+			lastZeroY = df.m_xyZero;
+			lastIndex = df.m_nCurVal;
+			lastValue = df.m_dValue;
+		}
+
 		/// <summary>
 		/// Draws the area between two consecutive points; the zero line may differ at each end, so
 		/// it is passed as nZeroY1 and nZeroY2.

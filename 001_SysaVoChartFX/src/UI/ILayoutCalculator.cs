@@ -9,6 +9,6 @@ namespace SysaVo.ChartFX.UI
 	/// </summary>
 	internal interface ILayoutCalculator
 	{
-		ChartTabPage[] CalculateLayouts(PropertyDialogs src, LayoutOptions dst);
+		ChartTabPage[] CalculateLayouts(PropertyDialogs src, aj dst);
 	}
 }

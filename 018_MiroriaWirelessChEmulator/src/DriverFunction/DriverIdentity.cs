@@ -44,5 +44,49 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 
         }
 
-    }
+        public virtual string ASAExpiration
+        {
+            get { NotImplemented("ASAExpiration"); return default(string); }
+        }
+
+        public virtual string ASAPassword
+        {
+            get { NotImplemented("ASAPassword"); return default(string); }
+        }
+
+        public virtual string DriverVersion
+        {
+            get { return _driverVersion; }
+        }
+
+        public virtual string FWReleaseDate
+        {
+            get { NotImplemented("FWReleaseDate"); return default(string); }
+        }
+
+        public virtual string InstrumentSWVersion
+        {
+            get { NotImplemented("InstrumentSWVersion"); return default(string); }
+        }
+
+        public virtual bool IsASAValid
+        {
+            get { NotImplemented("IsASAValid"); return default(bool); }
+        }
+
+        public virtual string MACAddress
+        {
+            get { NotImplemented("MACAddress"); return default(string); }
+        }
+
+        public virtual string ModuleVersions
+        {
+            get { NotImplemented("ModuleVersions"); return default(string); }
+        }
+
+        public virtual string SWReleaseDate
+        {
+            get { NotImplemented("SWReleaseDate"); return default(string); }
+        }
+	}
 }

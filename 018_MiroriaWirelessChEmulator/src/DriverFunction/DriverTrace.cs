@@ -279,5 +279,34 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 		/// </summary>
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized), System.Runtime.CompilerServices.SpecialName]
 		protected void raise_OnProgressWrite(object i1, ProgressEventArgs i2) { if (OnProgressWrite!= null) OnProgressWrite(i1, i2); }
+
+        public virtual bool IsCacheEnabled
+        {
+            get { return _isCacheEnabled; }
+            set { _isCacheEnabled = value; }
+        }
+
+        public virtual bool IsDriverTraceEnabled
+        {
+            get { return _isDriverTraceEnabled; }
+            set { _isDriverTraceEnabled = value; }
+        }
+
+        public virtual bool IsRangeCheckEnabled
+        {
+            get { return _isRangeCheckEnabled; }
+            set { _isRangeCheckEnabled = value; }
+        }
+
+        public virtual bool IsSimulationEnabled
+        {
+            get { return _isSimulationEnabled; }
+            set { _isSimulationEnabled = value; }
+        }
+
+        public virtual void TraceWrite( bool flag, string s)
+        {
+            NotImplemented("TraceWrite");
+        }
 	}
 }

@@ -32,5 +32,10 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 		{
 			
 		}
+
+        public virtual void ResetToDefault()
+        {
+            NotImplemented("ResetToDefault");
+        }
 	}
 }

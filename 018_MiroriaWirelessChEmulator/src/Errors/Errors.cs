@@ -29,7 +29,7 @@ namespace Miroria.WirelessChEmulator.Errors
 		/// NumUnits-1, or the array access throws IndexOutOfRangeException.
 		/// </summary>
 		[System.Runtime.CompilerServices.IndexerName("GroupException")]
-		public override System.Exception this[int index]
+		public virtual System.Exception this[int index]
 		{
 			set
 			{
@@ -43,7 +43,7 @@ namespace Miroria.WirelessChEmulator.Errors
 			}
 		}
 
-		public override int NumUnits
+		public virtual int NumUnits
 		{
 			get
 			{
@@ -102,13 +102,13 @@ namespace Miroria.WirelessChEmulator.Errors
 		{
 		}
 
-		public override System.Collections.ArrayList RangeArray
+		public virtual System.Collections.ArrayList RangeArray
 		{
 			// This is null unless the constructor that takes a RangeListContainer was used.
 			get { return _rangeArray; }
 		}
 
-		public override int ElemIndex
+		public virtual int ElemIndex
 		{
 			get { return _elemIdx; }
 		}
@@ -139,7 +139,7 @@ namespace Miroria.WirelessChEmulator.Errors
 		{
 		}
 
-		public override int ElemIndex
+		public virtual int ElemIndex
 		{
 			// This is 0 when the exception was built without an element index.
 			get { return _elemIdx; }

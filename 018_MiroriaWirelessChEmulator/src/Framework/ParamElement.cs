@@ -4,6 +4,11 @@ using Miroria.WirelessChEmulator.Errors;
 
 namespace Miroria.WirelessChEmulator.Framework
 {
+	[EditorBrowsable(EditorBrowsableState.Never)]
+	public interface _ParamElement
+	{
+	}
+
 	/// <summary>
 	/// Holds the values and state of one driver parameter.
 	/// </summary>
@@ -45,6 +50,36 @@ namespace Miroria.WirelessChEmulator.Framework
 			{
 				_isDirty = value;
 			}
+		}
+
+		/// <summary>
+		/// A parameter starts at its default. multiplier and coercedTypeName give the form it is
+		/// sent in (e.g. Hz x 10 as System.Int32); without a type the value is sent as it is.
+		/// </summary>
+		internal ParamElement(RangeCheckType type, object defaultValue, string cmd, object upPtr,
+			double multiplier = 1.0, string coercedTypeName = null)
+		{
+			this.type = type;
+			DefaultValue = defaultValue;
+			CurrValue = defaultValue;
+			Cmd = cmd;
+			UpPtr = upPtr;
+			Multiplier = multiplier;
+			CoercedTypeName = coercedTypeName;
+			CoerceVal();
+		}
+
+		/// <summary>
+		/// Works out CoercedValue from CurrValue: scaled by Multiplier and rounded when a numeric
+		/// type is named, else CurrValue itself.
+		/// </summary>
+		internal void CoerceVal()
+		{
+			if (CoercedTypeName == null || CurrValue == null || CurrValue is bool || CurrValue is string)
+				CoercedValue = CurrValue;
+			else
+				CoercedValue = System.Convert.ChangeType(System.Math.Round(System.Convert.ToDouble(CurrValue) * Multiplier),
+					System.Type.GetType(CoercedTypeName));
 		}
 	}
 }

@@ -34,14 +34,33 @@ namespace Miroria.WirelessChEmulator.RealTime
 		// Parameterized constructor
 		internal PDPPathObj(ushort pow, int del, ushort relPLoss)
 		{
-			
+			_power = pow;
+			_delay = del;
+			_relPLoss = relPLoss;
 		}
 		// Another Parameterized constructor
 		internal PDPPathObj(ushort pow, int del)
 		{
+			_power = pow;
+			_delay = del;
 		}
         internal void NotImplemented(string s)
         { throw new FeatureAbsentException(s); }
+
+		public virtual double Power
+		{
+			get { return _power; }
+		}
+
+		public virtual double Delay
+		{
+			get { return _delay; }
+		}
+
+		public virtual double RelPathLoss
+		{
+			get { return _relPLoss; }
+		}
  	}
 
 	[System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]
@@ -55,9 +74,16 @@ namespace Miroria.WirelessChEmulator.RealTime
         internal PDPChannelObj(){}
 		internal PDPChannelObj(ArrayList paths)
 		{
+			_paths = paths;
 		}
         internal void NotImplemented(string s)
         { throw new FeatureAbsentException(s); }
+
+		[System.Runtime.CompilerServices.IndexerName("Path")]
+		public virtual PDPPathObj this[int i]
+		{
+			get { return _paths[i] as PDPPathObj; }
+		}
 	}
 
 	[System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]
@@ -76,9 +102,28 @@ namespace Miroria.WirelessChEmulator.RealTime
         internal PDPSampleObj(){}
 		internal PDPSampleObj(ArrayList channels, Int32 stateNum, double time)
 		{
+			_channels = channels;
+			_stateNumber = stateNum;
+			_timeDelta = time;
 		}
         internal void NotImplemented(string s)
         { throw new FeatureAbsentException(s); }
+
+		[System.Runtime.CompilerServices.IndexerName("Channel")]
+		public virtual PDPChannelObj this[int i]
+		{
+			get { return _channels[i] as PDPChannelObj; }
+		}
+
+		public virtual int StateNum
+		{
+			get { return _stateNumber; }
+		}
+
+		public virtual double TimeDelta
+		{
+			get { return _timeDelta; }
+		}
 	} 
 
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
@@ -114,12 +159,73 @@ namespace Miroria.WirelessChEmulator.RealTime
                                 ArrayList setOutputPower, ArrayList setInputPower,
                                 ArrayList setIntMode, ArrayList setIntBW, 
                                 ArrayList setCToIRatio)
+			: this(samples, overload, inputPower, outputPower, numSamp)
 		{
+			_packetHeader = pktHeader;
+			_deeStateNum = deeStateNum;
+			_deeLoopNum = deeLoopNum;
+			_setOutputPower = setOutputPower;
+			_setInputPower = setInputPower;
+			_setIntMode = setIntMode;
+			_setIntBW = setIntBW;
+			_setCToIRatio = setCToIRatio;
 		}
 
 		internal PeriodicReportingArgs(ArrayList samples, ArrayList overload, 
 			ArrayList inputPower, ArrayList outputPower, int numSamp)
 		{
+			_samples = samples;
+			_isOverLoaded = overload;
+			_chanInputPower = inputPower;
+			_chanOutputPower = outputPower;
+			_numSamples = numSamp;
+		}
+
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual PDPSampleObj get_Sample(int i) { return _samples[i] as PDPSampleObj; }
+		[System.Runtime.CompilerServices.SpecialName]
+		[return: System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)]
+		public virtual bool get_IsOverLoaded(int i) { return (bool)_isOverLoaded[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual double get_ChanInputPower(int i) { return (double)_chanInputPower[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual double get_ChanOutputPower(int i) { return (double)_chanOutputPower[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual double get_SetOutputPower(int i) { return (double)_setOutputPower[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual double get_SetInputPower(int i) { return (double)_setInputPower[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual InterfererModeType get_SetIntMode(int i) { return (InterfererModeType)_setIntMode[i]; }
+		[System.Runtime.CompilerServices.SpecialName]
+		public virtual double get_SetIntBW(int i) { return (double)_setIntBW[i]; }
+
+		// The forms Visual Basic callers use for the indexed values above.
+		public PDPSampleObj Sample(int i) { return get_Sample(i); }
+		public bool IsOverLoaded(int i) { return get_IsOverLoaded(i); }
+		public double ChanInputPower(int i) { return get_ChanInputPower(i); }
+		public double ChanOutputPower(int i) { return get_ChanOutputPower(i); }
+		public double SetOutputPower(int i) { return get_SetOutputPower(i); }
+		public double SetInputPower(int i) { return get_SetInputPower(i); }
+
+		public virtual int NumSamples
+		{
+			get { return _samples.Count; }
+		}
+
+		public virtual int DeeStateNum
+		{
+			get { return _deeStateNum; }
+		}
+
+		public virtual int DeeLoopNum
+		{
+			get { return _deeLoopNum; }
+		}
+
+		[System.Runtime.CompilerServices.IndexerName("SetCToIRatio")]
+		public virtual double this[int i]
+		{
+			get { return (double)_setCToIRatio[i]; }
 		}
 
         internal void NotImplemented(string s)
@@ -186,6 +292,35 @@ namespace Miroria.WirelessChEmulator.RealTime
 			set {_gUISignal = value;}
 			get {return _gUISignal;}
 		}
+
+        public virtual double BaseSamplingPeriod
+        {
+            get { NotImplemented("BaseSamplingPeriod"); return default(double); }
+            set { NotImplemented("BaseSamplingPeriod"); }
+        }
+
+        public virtual bool IsCPReportingEnabled
+        {
+            get { NotImplemented("IsCPReportingEnabled"); return default(bool); }
+            set { NotImplemented("IsCPReportingEnabled"); }
+        }
+
+        public virtual bool IsPDPReportingEnabled
+        {
+            get { NotImplemented("IsPDPReportingEnabled"); return default(bool); }
+            set { NotImplemented("IsPDPReportingEnabled"); }
+        }
+
+        public virtual int NumSamplesPerPacket
+        {
+            get { NotImplemented("NumSamplesPerPacket"); return default(int); }
+            set { NotImplemented("NumSamplesPerPacket"); }
+        }
+
+        public virtual System.Collections.Queue ReportingQueue
+        {
+            get { return _reportingQueue; }
+        }
 	}
 }
 
@@ -212,6 +347,26 @@ namespace Miroria.WirelessChEmulator
 		{
 			
 		}
+
+        public virtual EmulationStateType EmulationState
+        {
+            get { NotImplemented("EmulationState"); return default(EmulationStateType); }
+        }
+
+        public virtual void Pause()
+        {
+            NotImplemented("Pause");
+        }
+
+        public virtual void Play()
+        {
+            NotImplemented("Play");
+        }
+
+        public virtual void Stop()
+        {
+            NotImplemented("Stop");
+        }
 	}
 
 	[System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)]
@@ -245,5 +400,65 @@ namespace Miroria.WirelessChEmulator
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized), System.Runtime.CompilerServices.SpecialName]
 		protected virtual void raise_OnDEECompileProgressChange(object i1, DEECompileProgressEventArgs i2) { if (OnDEECompileProgressChange!= null) OnDEECompileProgressChange(i1, i2); }
 
+        public virtual void AbortCompile()
+        {
+            NotImplemented("AbortCompile");
+        }
+
+        public virtual System.Diagnostics.TraceSwitch CompilerMsgLevSwitch
+        {
+            get { return _compilerMsgLevSwitch; }
+            set { _compilerMsgLevSwitch = value; }
+        }
+
+        public virtual Miroria.WirelessChEmulator.DriverFunction.DEECompileProgressEventArgs CurrentCompileStatus
+        {
+            get { NotImplemented("CurrentCompileStatus"); return default(Miroria.WirelessChEmulator.DriverFunction.DEECompileProgressEventArgs); }
+        }
+
+        public virtual DEEPlayModeType DEEPlayMode
+        {
+            get { NotImplemented("DEEPlayMode"); return default(DEEPlayModeType); }
+            set { NotImplemented("DEEPlayMode"); }
+        }
+
+        public virtual string FileKey
+        {
+            get { NotImplemented("FileKey"); return default(string); }
+            set { NotImplemented("FileKey"); }
+        }
+
+        public virtual bool GetNeedsCompilation()
+        {
+            NotImplemented("GetNeedsCompilation");
+            return default(bool);
+        }
+
+        public virtual bool IsEnabled
+        {
+            get { NotImplemented("IsEnabled"); return default(bool); }
+            set { NotImplemented("IsEnabled"); }
+        }
+
+        public virtual bool NeedsCompilation
+        {
+            get { NotImplemented("NeedsCompilation"); return default(bool); }
+        }
+
+        public virtual int NumStates
+        {
+            get { NotImplemented("NumStates"); return default(int); }
+        }
+
+        public virtual string SSXFile
+        {
+            get { NotImplemented("SSXFile"); return default(string); }
+            set { NotImplemented("SSXFile"); }
+        }
+
+        public virtual void StartCompile( bool forceCompile)
+        {
+            NotImplemented("StartCompile");
+        }
 	}
 }

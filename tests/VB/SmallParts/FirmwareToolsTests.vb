@@ -8,6 +8,9 @@ Public Class FirmwareToolsTests
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe) & """ """ & arg & """")
         psi.WorkingDirectory = workDir
         psi.UseShellExecute = False
+        ' Started as the README starts them: without MONO_IOMAP, which maps the drive letter of
+        ' FwBackup's fixed folder away.
+        psi.EnvironmentVariables.Remove("MONO_IOMAP")
         Using p = Process.Start(psi)
             Assert.True(p.WaitForExit(60000))
             Return p.ExitCode
@@ -34,20 +37,25 @@ Public Class FirmwareToolsTests
     End Sub
 
     <Fact>
-    Public Sub FwBackupCopiesOnlyThePM5500FilesIntoItsFirmwareFolder()
+    Public Sub FwBackupReplacesThePM5500FilesOfItsFirmwareFolder()
         Dim work = NewTempDir()
         Dim backup = Path.Combine(work, "bak")
         Directory.CreateDirectory(backup)
-        File.WriteAllText(Path.Combine(backup, "PM5500_app.bin"), "new")
-        File.WriteAllText(Path.Combine(backup, "readme.txt"), "x")
-        ' The program's fixed firmware folder; on this system it is a folder of that name in
-        ' the working directory. An old image there is replaced.
-        Dim ftpRoot = Path.Combine(work, "C:\Inetpub\ftproot\Miroria\SR5500\")
-        Directory.CreateDirectory(ftpRoot)
-        File.WriteAllText(Path.Combine(ftpRoot, "PM5500_old.bin"), "old")
+        File.WriteAllText(Path.Combine(backup, "PM5500_v1.bin"), "v1")
         Assert.Equal(0, Run("FwBackup.exe", work, backup))
-        Assert.Equal(New String() {"PM5500_app.bin"}, Directory.GetFiles(ftpRoot).Select(Function(f) Path.GetFileName(f)).ToArray())
-        Assert.Equal("new", File.ReadAllText(Path.Combine(ftpRoot, "PM5500_app.bin")))
+        File.Delete(Path.Combine(backup, "PM5500_v1.bin"))
+        File.WriteAllText(Path.Combine(backup, "PM5500_v2.bin"), "v2")
+        File.WriteAllText(Path.Combine(backup, "readme.txt"), "x")
+        Assert.Equal(0, Run("FwBackup.exe", work, backup))
+        ' The program's fixed firmware folder is a folder of that name in the working directory on
+        ' this system; the shell lists it, whatever MONO_IOMAP makes of its backslashes here.
+        Dim psi As New ProcessStartInfo("sh", "-c ""ls -A C*; cat C*/PM5500_v2.bin; rm -rf C*""")
+        psi.WorkingDirectory = work
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Using p = Process.Start(psi)
+            Assert.Equal("PM5500_v2.bin" & vbLf & "v2", p.StandardOutput.ReadToEnd())
+        End Using
         Directory.Delete(work, True)
     End Sub
 

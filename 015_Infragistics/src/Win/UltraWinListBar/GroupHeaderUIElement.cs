@@ -106,7 +106,7 @@ namespace Infragistics.Win.UltraWinListBar
 						// example, image right 20 plus 3 padding with text left 10 gives an offset
 						// of 13. The offset is capped at the text size so the size never goes
 						// negative.
-						if (this.Group.Control.Orientation == UltraListBarOrientation.Vertical)
+						if (this.Group.Control.Orientation == Orientation.Vertical)
 						{
 							offset = this.imageUIElement.Rect.Right + GroupHeaderUIElement.ImageTextPaddingWidth - textRect.Left;
 							if (offset > 0)
@@ -128,7 +128,7 @@ namespace Infragistics.Win.UltraWinListBar
 						}
 						break;
 					case HAlign.Right:
-						if (this.Group.Control.Orientation == UltraListBarOrientation.Vertical)
+						if (this.Group.Control.Orientation == Orientation.Vertical)
 						{
 							// Right alignment trims the text's far edge where it overlaps the
 							// image plus padding; the text origin stays where it is.
@@ -188,7 +188,7 @@ namespace Infragistics.Win.UltraWinListBar
 					else
 						this.imageUIElement.Image = imageBitmap;
 
-					if (this.Group.Control.Orientation == UltraListBarOrientation.Vertical)
+					if (this.Group.Control.Orientation == Orientation.Vertical)
 					{
 						// Scale the icon to fit within the rect (stretch mode)
 						//

@@ -221,7 +221,7 @@ namespace Infragistics.Win.UltraWinListBar
 			foreach ( Group group in this )
 			{
 				group.AttachOwner( owningControl );
-				group.SubObjectPropChanged += new PropChangeEventHandler( this.SubObjectPropChangeHandler );
+				group.SubObjectPropChanged += new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );
 			}
 		}
 
@@ -372,7 +372,7 @@ namespace Infragistics.Win.UltraWinListBar
 		/// </summary>
 		internal int AddGroup( Group group )
 		{
-			group.SubObjectPropChanged += new PropChangeEventHandler( this.SubObjectPropChangeHandler );
+			group.SubObjectPropChanged += new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );
 			
 			int index = base.InternalAdd( group );
 
@@ -448,7 +448,7 @@ namespace Infragistics.Win.UltraWinListBar
 
 		private void InternalInsert( int index, Group group )
 		{
-			group.SubObjectPropChanged += new PropChangeEventHandler( this.SubObjectPropChangeHandler );			
+			group.SubObjectPropChanged += new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );			
 			
 			base.InternalInsert( index, group );
 
@@ -475,7 +475,7 @@ namespace Infragistics.Win.UltraWinListBar
 			// Handlers are removed while the groups can still be reached by index; after
 			// InternalClear they no longer can.
 			for ( int i = 0; i < this.Count; i++ )			
-				this[i].SubObjectPropChanged -= new PropChangeEventHandler( this.SubObjectPropChangeHandler );
+				this[i].SubObjectPropChanged -= new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );
 						
 			base.InternalClear();
 
@@ -489,7 +489,7 @@ namespace Infragistics.Win.UltraWinListBar
 		/// </summary>
         public void Remove(Group value)
 		{			
-			value.SubObjectPropChanged -= new PropChangeEventHandler( this.SubObjectPropChangeHandler );
+			value.SubObjectPropChanged -= new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );
 
 			// If this item is selected, deselect it.
 			//
@@ -840,13 +840,45 @@ namespace Infragistics.Win.UltraWinListBar
 			else
 				isHorzLayout = false;
 
-			if ( this.Group.Style == GroupStyle.LargeImages )
+			if ( this.Group.Style == Style.LargeIcons )
 				isLargeStyle = true;
 			else
 				isLargeStyle = false;
 		}
 
 		#endregion GetLayoutFlags
+
+		#region PositionAndStretchGroupItems
+
+		/// <summary>
+		/// Returns the layout flags the item area hands to each item: the first is set when the
+		/// bar is vertical (items span the width and are stacked downwards), the second when the
+		/// group shows large images.
+		/// </summary>
+		internal void PositionAndStretchGroupItems( ref bool bHorizontalPositioning, ref bool bVerticalPositioning )
+		{
+			bool isHorzLayout = false;
+			bool isLargeStyle = false;
+
+			this.GetLayoutFlags( ref isHorzLayout, ref isLargeStyle );
+
+			bHorizontalPositioning = !isHorzLayout;
+			bVerticalPositioning = isLargeStyle;
+		}
+
+		#endregion PositionAndStretchGroupItems
+
+		#region GroupWidthHeight
+
+		/// <summary>
+		/// The extent of the group along the bar when it is not selected: its header.
+		/// </summary>
+		internal int GroupWidthHeight
+		{
+			get { return this.MeasureHeaderHeight(); }
+		}
+
+		#endregion GroupWidthHeight
 
 		private Rectangle PositionHeader( bool isHorzLayout )
 		{
@@ -948,7 +980,7 @@ namespace Infragistics.Win.UltraWinListBar
 				// Large-image groups scroll sideways, with a left button at the bottom-left corner
 				// and a right button at the bottom-right. Small-image groups use up and down
 				// buttons on the right edge.
-				if ( this.Group.Style == GroupStyle.LargeImages )
+				if ( this.Group.Style == Style.LargeIcons )
 				{
 					elem = new ItemScrollButtonUIElement( this, ScrollButton.Left );
 
@@ -972,7 +1004,7 @@ namespace Infragistics.Win.UltraWinListBar
 			{
 				ItemScrollButtonUIElement elem;
 
-				if ( this.Group.Style == GroupStyle.LargeImages )
+				if ( this.Group.Style == Style.LargeIcons )
 					elem = new ItemScrollButtonUIElement( this, ScrollButton.Right );
 				else
 					elem = new ItemScrollButtonUIElement( this, ScrollButton.Down );
@@ -1318,7 +1350,7 @@ namespace Infragistics.Win.UltraWinListBar
 			{
 				// The item unhooks before Reset, so resetting the holder does not notify this item
 				// while it is being disposed.
-				this.appHolder.SubObjectPropChanged -= new PropChangeEventHandler( this.SubObjectPropChangeHandler );
+				this.appHolder.SubObjectPropChanged -= new SubObjectPropChangeEventHandler( this.SubObjectPropChangeHandler );
 				this.appHolder.Reset();
 				this.appHolder = null;
 			}
@@ -1662,7 +1694,7 @@ namespace Infragistics.Win.UltraWinListBar
 
 			ImageList list;
 
-			if ( this.Group.Style == GroupStyle.LargeImages )
+			if ( this.Group.Style == Style.LargeIcons )
 			{
 				list = this.Group.Control.LargeImageList;
 
@@ -1700,7 +1732,7 @@ namespace Infragistics.Win.UltraWinListBar
 
 			if ( this.Group != null && this.Group.Control != null )
 			{
-				if ( this.Group.Style == GroupStyle.LargeImages )
+				if ( this.Group.Style == Style.LargeIcons )
 					defaultImageList = this.Group.Control.LargeImageList;
 				else
 					defaultImageList = this.Group.Control.SmallImageList;
@@ -1729,7 +1761,7 @@ namespace Infragistics.Win.UltraWinListBar
 					// is refreshed on every read, so the holder follows the current control's
 					// Appearances.
 					this.appHolder = new AppearanceHolder();
-					this.appHolder.SubObjectPropChanged += new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+					this.appHolder.SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 				}
 
 				if ( this.Group != null && this.Group.Control != null )
@@ -1750,7 +1782,7 @@ namespace Infragistics.Win.UltraWinListBar
 					if ( null == this.appHolder )
 					{
 						this.appHolder = new AppearanceHolder();
-						this.appHolder.SubObjectPropChanged += new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+						this.appHolder.SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 					}
                 
 					this.appHolder.Appearance = value;

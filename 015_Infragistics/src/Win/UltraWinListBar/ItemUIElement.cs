@@ -51,7 +51,7 @@ namespace Infragistics.Win.UltraWinListBar
 		{
 			this.PrimaryContext = item;
 			
-			this.itemImgUIElement  = new ItemImageUIElement( this, item.GetValidImage() ); 
+			this.itemImgUIElement  = new ItemImageUIElement( this, item.GetDisplayImage() ); 
 			
 			this.ChildElements.Add( this.itemImgUIElement );
 
@@ -146,7 +146,7 @@ namespace Infragistics.Win.UltraWinListBar
 			this.ChildElements.Add( this.itemTextUIElement );
 
 
-			if ( this.Item.Group.Style == GroupStyle.LargeIconWithText )
+			if ( this.Item.Group.Style == Style.LargeIcons )
 			{
 				this.itemTextUIElement.MultiLine = true;
 			}
@@ -285,7 +285,7 @@ namespace Infragistics.Win.UltraWinListBar
 
 			// Get the element from the cache 
 			itemImgUIElement = (ItemImageUIElement)UIElement.ExtractExistingElement( this.childElementsCollection, typeof(ItemImageUIElement), false );
-			itemImgUIElement.Image = this.Item.GetValidImage();
+			itemImgUIElement.Image = this.Item.GetDisplayImage();
 			
 			Graphics graphics = DrawUtility.CreateReferenceGraphics( this.Item.Group.Control );
 
@@ -399,7 +399,7 @@ namespace Infragistics.Win.UltraWinListBar
 			{
 				// Get the element from the cache 
 				itemImgUIElement = (ItemImageUIElement) UIElement.ExtractExistingElement ( this.childElementsCollection, typeof( ItemImageUIElement ), false );
-				itemImgUIElement.Image = this.Item.GetValidImage();
+				itemImgUIElement.Image = this.Item.GetDisplayImage();
 				itemImgUIElement.Rect  = new Rectangle(parentRect.Left + (LARGE_ITEM_WIDTH / 2) - IMG_SIZE - IMG_OFFSET_X, parentRect.Top + (parentRect.Height / 2) - IMG_SIZE, 36, 36);
 
 				// Get the element from the cache 
@@ -423,7 +423,7 @@ namespace Infragistics.Win.UltraWinListBar
 			{
 				// Get the element from the cache 
 				itemImgUIElement = (ItemImageUIElement)UIElement.ExtractExistingElement( this.childElementsCollection, typeof(ItemImageUIElement), false );
-				itemImgUIElement.Image = this.Item.GetValidImage();
+				itemImgUIElement.Image = this.Item.GetDisplayImage();
 				itemImgUIElement.Rect  = new Rectangle(parentRect.Left + 6, parentRect.Top + 4, IMG_SIZE, IMG_SIZE);
 				
 				// Get the element from the cache 

@@ -124,7 +124,7 @@ namespace Infragistics.Win.UltraWinListBar
                 this[i].SetGroup(newGroup);
 
                 //Wire event handler to new collection
-                this[i].SubObjectPropChanged += new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+                this[i].SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
             }
         }
 
@@ -376,7 +376,7 @@ namespace Infragistics.Win.UltraWinListBar
 		{
 			// The handler is attached before the item is added, so that item's changes are
 			// forwarded as collection changes. Remove and Clear unhook it again.
-			item.SubObjectPropChanged += new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+			item.SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 
 			int index = this.InternalAdd( item );
 
@@ -452,7 +452,7 @@ namespace Infragistics.Win.UltraWinListBar
 
         private void Insert( int index, Item item )
 		{
-			item.SubObjectPropChanged += new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+			item.SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 
 			this.InternalInsert( index, item );
 
@@ -476,7 +476,7 @@ namespace Infragistics.Win.UltraWinListBar
 			// once it is cleared the items can no longer be reached by index.
 			for ( int index = 0; index < this.Count; index ++ )
 			{
-				this[ index ].SubObjectPropChanged -= new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+				this[ index ].SubObjectPropChanged -= new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 			}
 
             this.InternalClear();
@@ -513,7 +513,7 @@ namespace Infragistics.Win.UltraWinListBar
 		public void Remove( Item value )
 		{
 			// Value must not be null, because it is dereferenced before the base removal.
-			value.SubObjectPropChanged -= new PropChangeEventHandler(this.SubObjectPropChangeHandler);
+			value.SubObjectPropChanged -= new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
 
 			this.InternalRemove( value );
 

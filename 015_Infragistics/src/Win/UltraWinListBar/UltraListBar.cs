@@ -921,9 +921,9 @@ namespace Infragistics.Win.UltraWinListBar
 					if ( null != this.groups )
 					{
 						this.groups.SubObjectPropChanged += this.SubObjectPropChangeHandler;
-						// SetListBar rebinds the assigned collection to this control, including
+						// SetOwner rebinds the assigned collection to this control, including
 						// the case where it was cloned or had no owner.
-						this.groups.SetListBar( this );
+						this.groups.SetOwner( this );
 					}
 
 					NotifyPropChange( PropertyIds.Groups );

@@ -145,9 +145,9 @@ namespace Infragistics.Win.UltraWinStatusBar
 		/// Increments the counter for the specified event id (if it is already being processed).
 		/// </summary>
 		/// <param name="id">The StatusBarEventId corresponding to the event we are processing  now.</param>
-		internal void BeginEventProgress( StatusBarEventIds id )
+		internal void BeginEvent( StatusBarEventIds id )
 		{
-			// Each call needs a matching EndEventProgress, or InProgress keeps reporting the id as
+			// Each call needs a matching EndEvent, or InProgress keeps reporting the id as
 			// busy.
 			base.IncrementInProgress( ( System.Int32 )id );
 		}
@@ -156,7 +156,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 		/// Decrements the counter for the specified event id (if it is being processed).
 		/// </summary>
 		/// <param name="id">The StatusBarEventId corresponding to the event we have just processed.</param>
-		internal void EndEventProgress( StatusBarEventIds id )
+		internal void EndEvent( StatusBarEventIds id )
 		{
 			base.DecrementInProgress( ( System.Int32 )id );
 		}

@@ -625,6 +625,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 		/// Dim out the pane when the key is off.
 		/// </summary>
 		Dim = 0,
+		Off = 0,
 		/// <summary>
 		/// Changes the text of the pane to OffText when the key is off and to OnText when the key is on.
 		/// </summary>
@@ -756,6 +757,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 		/// the <see cref="UltraStatusPanel.ProgressBarInfo">ProgressBarInfo</see> property.
 		/// </summary>
 		Progress = 9,
+		ProgressBar = 9,
 		/// <summary>
 		/// Displays a button that may be toggled.
 		/// </summary>

@@ -1,0 +1,7 @@
+' Stand-in for the control suite's grid event data AfterSelectChangeEventArgs, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call.
+
+Public Class AfterSelectChangeEventArgs
+    Inherits EventArgs
+
+End Class

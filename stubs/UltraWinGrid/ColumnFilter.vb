@@ -1,0 +1,7 @@
+' Stand-in for the control suite's grid type ColumnFilter, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call, override or implement.
+
+Public Class ColumnFilter
+    Inherits Infragistics.Shared.SubObjectBase
+
+End Class

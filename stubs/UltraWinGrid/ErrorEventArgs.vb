@@ -1,0 +1,10 @@
+' Stand-in for the control suite's grid event data ErrorEventArgs, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call.
+
+Public Class ErrorEventArgs
+    Inherits EventArgs
+
+    Public Sub New(ByVal a0 As Object, ByVal a1 As Object)
+    End Sub
+
+End Class

@@ -1,0 +1,6 @@
+' Stand-in for the control suite's grid type Nullable, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call, override or implement.
+
+Public Enum Nullable
+    [Automatic] = 0
+End Enum

@@ -1,0 +1,8 @@
+' Stand-in for the control suite's grid type TipStyle, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call, override or implement.
+
+Public Enum TipStyle
+    [Default] = 0
+    [Hide] = 1
+    [Show] = 2
+End Enum

@@ -1,0 +1,40 @@
+' Stand-in for the control suite's grid type UltraGrid, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call, override or implement.
+
+Public Class UltraGrid
+    Inherits UltraGridBase
+
+    Protected Friend Overrides Function GetKeyActionMappings() As KeyActionMappingsBase
+        Return Nothing
+    End Function
+
+    Protected Friend Overrides Function GetCurrentState() As Long
+        Return 0
+    End Function
+
+    Protected Friend Overrides Function PerformKeyAction(ByVal actionCode As [Enum], ByVal shiftKeyDown As Boolean, ByVal ctlKeyDown As Boolean) As Boolean
+        Return False
+    End Function
+
+    Protected Friend Overrides Function OnActiveRowChange(ByVal newActiveRow As UltraGridRow, ByVal scrollIntoView As Boolean) As Boolean
+        Return True
+    End Function
+
+    Protected Friend Overrides Function OnActiveRowCleared(ByVal update As Boolean) As Boolean
+        Return True
+    End Function
+
+    Protected Friend Overrides Sub FireInitializeRow(ByVal e As InitializeRowEventArgs)
+    End Sub
+
+    Protected Friend Overrides ReadOnly Property InInitializeLayout() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+    Protected Friend Overrides Function IsEventInProgress(ByVal eventId As [Enum]) As Boolean
+        Return False
+    End Function
+
+End Class

@@ -1,0 +1,51 @@
+' Stand-in for the control suite's grid type UltraGridAction, which the repo's part 014 uses but does not hold.
+' Only the members that 014's files call, override or implement.
+
+Public Enum UltraGridAction
+    [ExpandRow] = 0
+    [CollapseRow] = 1
+    [DeleteRows] = 2
+    [UndoCell] = 3
+    [UndoRow] = 4
+    [ToggleEditMode] = 5
+    [EnterEditMode] = 6
+    [ExitEditMode] = 7
+    [EnterEditModeAndDropdown] = 8
+    [ToggleDropdown] = 9
+    [CloseDropdown] = 10
+    [NextRegion] = 11
+    [PrevRegion] = 12
+    [DeactivateCell] = 13
+    [ActivateCell] = 14
+    [ToggleCheckbox] = 15
+    [PageUpRow] = 16
+    [PageDownRow] = 17
+    [PageUpCell] = 18
+    [PageDownCell] = 19
+    [ToggleCellSel] = 20
+    [ToggleRowSel] = 21
+    [NextCellByTab] = 22
+    [PrevCellByTab] = 23
+    [NextCellInBand] = 24
+    [PrevCellInBand] = 25
+    [NextCell] = 26
+    [PrevCell] = 27
+    [AboveCell] = 28
+    [BelowCell] = 29
+    [FirstCellInRow] = 30
+    [LastCellInRow] = 31
+    [FirstCellInBand] = 32
+    [LastCellInBand] = 33
+    [FirstCellInGrid] = 34
+    [LastCellInGrid] = 35
+    [FirstRowInBand] = 36
+    [LastRowInBand] = 37
+    [FirstRowInGrid] = 38
+    [LastRowInGrid] = 39
+    [NextRow] = 40
+    [PrevRow] = 41
+    [NextRowByTab] = 42
+    [PrevRowByTab] = 43
+    [AboveRow] = 44
+    [BelowRow] = 45
+End Enum
