@@ -1156,13 +1156,13 @@ Public Class DisplayGrid
     ''' <summary>
     ''' A press takes focus, then starts a column resize on a header edge, or moves the cursor
     ''' (Shift: the selection's far corner) in range modes. In SelectFixedCell mode the pressed
-    ''' cell, fixed or not, becomes the selection.
+    ''' cell, fixed or not, becomes the selection. A press that cannot take focus, because the
+    ''' control holding it refused to give it up, changes nothing.
     ''' </summary>
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
-        Focus()
         Dim r, c As Integer
         m_MouseDownRow = -1
-        If e.Button = MouseButtons.Left Then
+        If e.Button = MouseButtons.Left And (Focus() Or Not CanFocus) Then
             m_ResizeCol = resizeColumnAt(e.X, e.Y)
             If m_ResizeCol >= 0 Then
                 m_ResizeStartX = e.X - m_ColWidth(m_ResizeCol)

@@ -110,11 +110,32 @@ End Class
         Public Enum InputTypes
             NumericInput
             StringInput
+            ' The names the main program's forms use; all of them are numeric input.
+            Numeric = NumericInput
+            Digital = NumericInput
+            Float = NumericInput
+            FloatInput = NumericInput
+            FloatingpointNumber = NumericInput
+            UnSignedInteger = NumericInput
+            Unsigned = NumericInput
+            [Integer] = NumericInput
+            tkNumericNegativeOrPositive = NumericInput
+            Validate = NumericInput
+            lwStandard = NumericInput
         End Enum
 
         Public Enum NumericDataTypes
             IntegerType
             RealType
+            ' The names the main program's forms use.
+            Int = IntegerType
+            [Integer] = IntegerType
+            tkDouble = RealType
+            [Decimal] = RealType
+            [Double] = RealType
+            Double_ = RealType
+            Floating = RealType
+            Real = RealType
         End Enum
 
         Public Event ValidityChanged(ByVal sender As Object, ByVal e As ValidityChangedEventArgs)

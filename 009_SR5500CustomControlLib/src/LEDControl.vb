@@ -13,6 +13,7 @@ Imports System.ComponentModel
     Public Enum LEDSizes
         ledSmall
         ledLarge
+        Small = ledSmall
     End Enum 'LEDSizes
 
     Public Enum LEDStates
@@ -20,6 +21,14 @@ Imports System.ComponentModel
         ledRed
         ledGreen
         ledYellow
+        ' The names the main program uses: a cable loss of 0 shows Off/LED_INVALID, any other
+        ' loss OnGreenLaser; a channel LED shows Overload or NoOverload.
+        Off = ledOff
+        LED_INVALID = ledOff
+        OnGreen = ledGreen
+        OnGreenLaser = ledGreen
+        NoOverload = ledGreen
+        Overload = ledRed
     End Enum 'LEDStates
 
     ''' <summary>

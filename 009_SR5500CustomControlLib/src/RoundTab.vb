@@ -14,6 +14,10 @@ Public Class RoundTab
     Public Enum TabStyles
         tabUpright
         tabSlanted
+        ' The names the main program's views use; their tabs stand upright.
+        Buttons = tabUpright
+        Rounded = tabUpright
+        WmpApplication = tabUpright
     End Enum
 
     Public Enum enumSelOrDesel

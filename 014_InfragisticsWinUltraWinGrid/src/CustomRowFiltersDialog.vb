@@ -96,5 +96,7 @@ Friend Class RowFilterItem
 	Friend Enum OperandKind As Integer
 		Literal = 0
 		ColumnReference = 1
+		Text = Literal
+		Expression = ColumnReference
 	End Enum
 End Class

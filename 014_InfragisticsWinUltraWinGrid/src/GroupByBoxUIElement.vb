@@ -658,9 +658,9 @@ Public Class GroupByButtonUIElement
             innerRect.Height -= 1
 
             If sortIndElem Is Nothing Then
-                sortIndElem = New SortIndicatorUIElement(Me, Me.Header.SortIndicator = Infragistics.Win.SortIndicator.Ascending)
+                sortIndElem = New SortIndicatorUIElement(Me, Me.Header.SortIndicator = SortIndicator.Ascending)
             Else
-                sortIndElem.SetAscending(Me.Header.SortIndicator = Infragistics.Win.SortIndicator.Ascending)
+                sortIndElem.SetAscending(Me.Header.SortIndicator = SortIndicator.Ascending)
             End If
 
             sortIndElem.Rect = innerRect

@@ -15,6 +15,8 @@ Public Class Resources
 	End Property
 End Class
 
+Namespace Global
+
 Friend Class GridResourceHolder
 
 	Friend Shared ReadOnly Customizer As Global.Infragistics.Shared.ResourceCustomizer = New Global.Infragistics.Shared.ResourceCustomizer
@@ -23,3 +25,5 @@ Friend Class GridResourceHolder
 	End Sub
 
 End Class
+
+End Namespace

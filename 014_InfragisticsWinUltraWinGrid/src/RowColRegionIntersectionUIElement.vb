@@ -859,7 +859,7 @@ Public Class RowColRegionIntersectionUIElement
 
 		Dim count As Integer = 0
 		Dim bands As UltraGridBand() = New UltraGridBand(Me.RowScrollRegion.Layout.MaxBandDepthEnforced - 1) {}
-		Dim headerHeight As Integer = rowLayout.__n26283ccac6ac19748e7c7dce()
+		Dim headerHeight As Integer = rowLayout.HeaderAreaHeight()
 		Dim includeRowSelsInHeader As Boolean = Not rowLayout.IsMultiBandDisplay
 		rowLayout.GetFixedHeaderBands(Me.RowScrollRegion.VisibleRows, bands, count)
 

@@ -164,6 +164,10 @@ Partial Public Class UltraGridLayout
         Return Me.Clone(PropertyCategories.All)
     End Function
 
+    Private Function ICloneable_Clone() As Object Implements ICloneable.Clone
+        Return Me.Clone()
+    End Function
+
     ' Clone that takes in PropertyCategories indicating which settings
     ' to clone.
     '

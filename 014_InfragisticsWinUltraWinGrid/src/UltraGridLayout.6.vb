@@ -892,6 +892,8 @@ Partial Public Class UltraGridLayout
     Friend Enum AppearanceSlot As Integer
         [Default] = 0
         Alternate = 1
+        Appearance = [Default]
+        Caption = Alternate
     End Enum
 
 End Class
@@ -992,7 +994,7 @@ Public Class LayoutsCollection
 
 #Region "IsReadOnly Override"
 
-    Public Overrides ReadOnly Property IsReadOnly() As Boolean
+    Public Overrides ReadOnly Property IsReadOnly() As Boolean Implements IList.IsReadOnly
         Get
             Return False
         End Get
@@ -1236,6 +1238,10 @@ Public Class LayoutsCollection
     ''' Removes the item at the specified index.
     ''' </summary>
     ''' <param name="index">An integer to specify the position of the item.</param>
+    Private Function IList_IndexOf(ByVal value As Object) As Integer Implements IList.IndexOf
+        Return Me.IndexOf(value)
+    End Function
+
     Public Sub RemoveAt(ByVal index As Integer) Implements IList.RemoveAt
         ' make sure that the index is within the bounds.
         If index >= Me.Count OrElse index < 0 Then

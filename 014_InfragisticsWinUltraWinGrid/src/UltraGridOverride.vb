@@ -3263,6 +3263,7 @@ Public Class UltraGridOverride
         SummaryFooter = 20
         SummaryFooterCaption = 21
         SummaryValue = 22
+        SummaryValueAppearance = SummaryValue
     End Enum
 
 #End Region ' Enums

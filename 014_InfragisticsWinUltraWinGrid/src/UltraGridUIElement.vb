@@ -527,7 +527,7 @@ End Class
 Friend NotInheritable Class ProductLicenseAttribute
 	Inherits Infragistics.Shared.UltraLicenseBaseAttribute
 
-	Friend Sub New(ByVal componentName As String)
+	Public Sub New(ByVal componentName As String)
 		MyBase.New(componentName)
 
 	End Sub

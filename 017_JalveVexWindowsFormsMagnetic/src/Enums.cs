@@ -22,7 +22,13 @@ namespace JalveVex.Windows.Forms.Magnetic
 	{
 		Normal = 0,
 		CheckBox = 1,
-		RadioButton = 2
+		RadioButton = 2,
+		// The names the main program uses: view buttons latch like radio buttons, the others stay
+		// down until clicked again.
+		OnLatch = RadioButton,
+		StickyButton = CheckBox,
+		OnOff = CheckBox,
+		Toggle = CheckBox
 	}
 
 	public enum ButtonFaceStyle
@@ -81,6 +87,12 @@ namespace JalveVex.Windows.Forms.Magnetic
 		LeftTriangle = 14,
 		RightTriangle = 15,
 		Octagon = 16,
-		Parallelogram = 17
+		Parallelogram = 17,
+		// The names the main program uses.
+		SquareButton = Rectangle,
+		RoundRectangle = RoundedRectangle,
+		EllipseShape = Ellipse,
+		LeftArrow90 = LeftArrow,
+		RightArrow90 = RightArrow
 	}
 }

@@ -103,6 +103,30 @@ namespace Miroria.WirelessChEmulator
             get { NotImplemented("Mode"); return default(InterfererModeType); }
             set { NotImplemented("Mode"); }
         }
+
+		internal virtual string CreateRcvCmd(ParamElement P)
+		{
+			NotImplemented("CreateRcvCmd");
+			return null;
+		}
+
+		internal virtual object ConvertCmdRcvd(ParamElement P, string str)
+		{
+			NotImplemented("ConvertCmdRcvd");
+			return null;
+		}
+
+		internal virtual void Update_CtoI_Range(double bwi, double rbw, double chPout,
+			object upptr, int chnum, [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.U1)] bool enable_coupledParamMsg)
+		{
+			NotImplemented("Update_CtoI_Range");
+		}
+
+		internal virtual void Update_CtoI_Range2(double bwi, double rbw, double chPout,
+			object upptr, int chnum, bool enable_coupledParamMsg)
+		{
+			NotImplemented("Update_CtoI_Range2");
+		}
 	}
 
 	// Describes the interface IDriverCorrelation
@@ -467,6 +491,18 @@ namespace Miroria.WirelessChEmulator
             NotImplemented("get_Path");
             return default(PathObj);
         }
+
+		internal virtual object UpPtr
+		{
+			get { return _upPtr; }
+			set { _upPtr = value; }
+		}
+
+		// The correlation coefficient of this channel at index.
+		internal double this[int index]
+		{
+			get { return (double)_ccoef[index].CurrValue; }
+		}
 	}
 
 	/// <summary>

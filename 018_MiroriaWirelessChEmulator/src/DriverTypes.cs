@@ -21,6 +21,13 @@ namespace Miroria.WirelessChEmulator
         Split = 3,
         Combine = 4,
         Unknown = 5,
+        // The names the callers use for the members above.
+        NotDefined = None,
+        OnechannelMode = Single,
+        Undefined = Unknown,
+        GenericChannelMode = Dual,
+        RestrictedChannelMode = Split,
+        ReverseChannelMode = Combine,
     }
 
     /// <summary>
@@ -39,6 +46,18 @@ namespace Miroria.WirelessChEmulator
         DC1S4 = 35,
         DC1S5 = 36,
         DC1S6 = 37,
+        // The names the callers use for the members above.
+        RF = RF1,
+        RFInput1 = RF1,
+        RFInput2 = RF2,
+        IFInput1 = IF1,
+        IFInput2 = IF2,
+        ChanInputSourceRF1 = RF1,
+        ChanInputSourceRF2 = RF2,
+        ChanInputSourceIF1 = IF1,
+        ChanInputSourceIF2 = IF2,
+        Analog = RF1,
+        None = RF2,
     }
 
     /// <summary>
@@ -51,6 +70,18 @@ namespace Miroria.WirelessChEmulator
         RF2 = 1,
         IF1 = 16,
         IF2 = 17,
+        // The names the callers use for the members above.
+        RF = RF1,
+        RFOutput1 = RF1,
+        RFOutput2 = RF2,
+        IFOutput1 = IF1,
+        IFOutput2 = IF2,
+        ChanOutputSinkRF1 = RF1,
+        ChanOutputSinkRF2 = RF2,
+        ChanOutputSinkIF1 = IF1,
+        ChanOutputSinkIF2 = IF2,
+        None = RF1,
+        Analog = RF2,
     }
 
     /// <summary>
@@ -61,12 +92,18 @@ namespace Miroria.WirelessChEmulator
     {
         Envelope = 1,
         Component = 2,
+        // The names the callers use for the members above.
+        MuTx = Envelope,
+        SigmaTx = Component,
+        Use_Cor_Value_Chan_1_and_2 = Envelope,
     }
 
     public enum DEEPlayModeType
     {
         PlayOnce = 0,
         WrapAround = 1,
+        // The names the callers use for the members above.
+        Loop = WrapAround,
     }
 
     public enum DelayModeType
@@ -74,6 +111,17 @@ namespace Miroria.WirelessChEmulator
         Fixed = 0,
         Sliding = 1,
         BirthDeath = 2,
+        // The names the callers use for the members above.
+        FIXED_DELAY = Fixed,
+        Static = Fixed,
+        SLIDING_DELAY = Sliding,
+        SlidingDelay = Sliding,
+        Oscillating = Sliding,
+        OSCILLATION_DELAY = Sliding,
+        BIRTH_DEATH_DELAY = BirthDeath,
+        eBirthDeath = BirthDeath,
+        Modulating = BirthDeath,
+        TURBO_FADE_DELAY = BirthDeath,
     }
 
     public enum EmulationStateType
@@ -82,6 +130,9 @@ namespace Miroria.WirelessChEmulator
         Paused = 1,
         Stopped = 2,
         Indeterminate = 3,
+        // The names the callers use for the members above.
+        NotReady = Indeterminate,
+        EmulationNotInstalled = Indeterminate,
     }
 
     public enum FadingSpectrumShapeType
@@ -91,6 +142,11 @@ namespace Miroria.WirelessChEmulator
         Classic3dB = 2,
         Round = 3,
         Round2 = 4,
+        // The names the callers use for the members above.
+        ClassicSixDb = Classic6dB,
+        ClassicThreeDb = Classic3dB,
+        RoundThreeDb = Round,
+        RoundTwefDb = Round2,
     }
 
     public enum FreqTrackingMode
@@ -105,12 +161,27 @@ namespace Miroria.WirelessChEmulator
     {
         OFF = 0,
         AWGN = 1,
+        // The names the callers use for the members above.
+        Off = OFF,
+        AWGN_OFF = OFF,
+        InterfOff = OFF,
+        AWGN_ON = AWGN,
+        Noise = AWGN,
+        Basic = AWGN,
+        Continuous = AWGN,
+        CNRatio = AWGN,
+        Interference_CtoN = AWGN,
+        OnePowerRatio = AWGN,
+        Interf_CA_1 = AWGN,
+        imInBand = AWGN,
     }
 
     public enum MeasurementModeType
     {
         Continuous = 0,
         Triggered = 1,
+        // The names the callers use for the members above.
+        ManualDwell = Triggered,
     }
 
     /// <summary>
@@ -123,6 +194,18 @@ namespace Miroria.WirelessChEmulator
         Rayleigh = 2,
         Rician = 3,
         Nakagami = 4,
+        // The names the callers use for the members above.
+        Static = None,
+        CW = None,
+        gmtCW = None,
+        StaticRay = None,
+        ModType_Memory = None,
+        Fading = Rayleigh,
+        RayleighClt = Rayleigh,
+        Default_Spacing = Rayleigh,
+        Close_Spacing = Rayleigh,
+        RicianCLT = Rician,
+        RicianFading = Rician,
     }
 
     public enum NakagamiMType
@@ -148,6 +231,22 @@ namespace Miroria.WirelessChEmulator
         BothLowerBand = 0,
         BothUpperBand = 3,
         BothMidBand = 15,
+        // The names the callers use for the members above.
+        LowerBand = BothLowerBand,
+        RF_Low = BothLowerBand,
+        RadioFrequencyMode_Low = BothLowerBand,
+        LOSR2700Direct = BothLowerBand,
+        CW = BothLowerBand,
+        UpperBand = BothUpperBand,
+        RF_High = BothUpperBand,
+        RadioFrequencyMode_Upper = BothUpperBand,
+        IFSRIFMode = BothUpperBand,
+        Noise = BothUpperBand,
+        MiddleBand = BothMidBand,
+        RF_Medium = BothMidBand,
+        RadioFrequencyMode_Mid = BothMidBand,
+        IFSRRFMode = BothMidBand,
+        Normal = BothMidBand,
     }
 
     public enum RefStatusType
@@ -163,18 +262,33 @@ namespace Miroria.WirelessChEmulator
         AllDisconnected = 1,
         Mixed = 2,
         Indeterminate = 3,
+        // The names the callers use for the members above.
+        SUITE_CONNECTED = AllConnected,
+        NoActiveUnits = Indeterminate,
     }
 
     public enum SuiteCorrelMode
     {
         Envelope = 0,
         Component = 1,
+        // The names the callers use for the members above.
+        Transmit = Envelope,
+        Power = Component,
     }
 
     public enum SuiteCorrelType
     {
         SuiteBased = 0,
         InstrumentBased = 1,
+        // The names the callers use for the members above.
+        Auto = SuiteBased,
+        Relative = SuiteBased,
+        SystemLevel = SuiteBased,
+        BaseBand = SuiteBased,
+        AllSame = SuiteBased,
+        Custom = InstrumentBased,
+        UnitSpecific = InstrumentBased,
+        OTAPfo = InstrumentBased,
     }
 
     public enum SuiteDEEEnabledStateType
@@ -183,6 +297,8 @@ namespace Miroria.WirelessChEmulator
         AllDisabled = 1,
         Mixed = 2,
         Indeterminate = 3,
+        // The names the callers use for the members above.
+        Enabled = AllEnabled,
     }
 
     public enum SuiteDEEPlayModeType
@@ -191,6 +307,10 @@ namespace Miroria.WirelessChEmulator
         AllWrapAround = 1,
         Mixed = 2,
         Indeterminate = 3,
+        // The names the callers use for the members above.
+        PlayOnce = AllPlayOnce,
+        SuiteDeePlayModeSingle = AllPlayOnce,
+        Loop = AllWrapAround,
     }
 
     /// <summary>
@@ -204,6 +324,11 @@ namespace Miroria.WirelessChEmulator
         AllStopped = 2,
         Mixed = 3,
         Indeterminate = 4,
+        // The names the callers use for the members above.
+        Playing = AllPlaying,
+        Paused = AllPaused,
+        Stopped = AllStopped,
+        SuiteEmulationState_Stopped = AllStopped,
     }
 
     /// <summary>

@@ -3,11 +3,7 @@ namespace Miroria.WirelessChEmulator {
         /// <summary>
         ///Represents a strongly typed in-memory cache of data.
         ///</summary>
-        [global::System.Serializable()]
-        [global::System.ComponentModel.DesignerCategoryAttribute("code")]
-        [global::System.ComponentModel.ToolboxItem(true)]
-        [global::System.ComponentModel.EditorBrowsable(global::System.ComponentModel.EditorBrowsableState.Always)]
-        [global::System.Diagnostics.DebuggerStepThrough()]
+        // The class attributes stand once, on the part in MiroriaSystemSchema.Designer.cs.
         public partial class MiroriaSystemSchema : global::System.Data.DataSet {
         private void InitClass() {
             global::System.Data.ForeignKeyConstraint fkc;

@@ -206,6 +206,12 @@ namespace Miroria.WirelessChEmulator
         {
             NotImplemented("ResetToDefault");
         }
+
+		internal virtual object UpPtr
+		{
+			get { return _upPtr; }
+			set { _upPtr = value; }
+		}
 	}	
 
 	[System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Never)]

@@ -694,6 +694,126 @@ namespace Miroria.WirelessChEmulator
                 }
             }
 		}
-    } // end class SR5500
+
+        public virtual void EnqueueDirtyParams()
+        {
+            NotImplemented("EnqueueDirtyParams");
+        }
+
+        public virtual void ExposeAndSendDirtyParams()
+        {
+            NotImplemented("ExposeAndSendDirtyParams");
+        }
+
+        public virtual void FillChanIntDetails()
+        {
+            NotImplemented("FillChanIntDetails");
+        }
+
+        public virtual void FillChanRelPowCombineDetails()
+        {
+            NotImplemented("FillChanRelPowCombineDetails");
+        }
+
+        public virtual void HaveChanIntDetailsChanged()
+        {
+            NotImplemented("HaveChanIntDetailsChanged");
+        }
+
+        public virtual void HaveChanRelPowCombineDetailsChanged()
+        {
+            NotImplemented("HaveChanRelPowCombineDetailsChanged");
+        }
+
+        public virtual void Init5500()
+        {
+            NotImplemented("Init5500");
+        }
+
+        public virtual void Init5500WithoutFailure()
+        {
+            NotImplemented("Init5500WithoutFailure");
+        }
+
+        public virtual Miroria.WirelessChEmulator.SR5500InstrOptions InstrOptions
+        {
+            get { return _instrOptions; }
+        }
+
+        public virtual void PerformErrorCheck(System.Array[] retvals)
+        {
+            NotImplemented("PerformErrorCheck");
+        }
+
+        public virtual void QueryInstrOptions()
+        {
+            NotImplemented("QueryInstrOptions");
+        }
+
+        public virtual void RecoverRTThread( System.Object obj, System.EventArgs args)
+        {
+            NotImplemented("RecoverRTThread");
+        }
+
+        public virtual void StartRTServer()
+        {
+            NotImplemented("StartRTServer");
+        }
+
+        public virtual void UnInit5500()
+        {
+            NotImplemented("UnInit5500");
+        }
+
+        public virtual void UpdateFreqModeRangeChanges()
+        {
+            NotImplemented("UpdateFreqModeRangeChanges");
+        }
+
+        public static SR5500 LoadConfigFile(string fileName, string instrHandle)
+        {
+            using (FileStream strm = new FileStream(fileName, FileMode.Open, FileAccess.Read))
+            {
+                return LoadConfigFile(strm, instrHandle);
+            }
+        }
+
+        public static void LoadConfigFile(Instrument instr, string fileName, string instrHandle)
+        {
+            using (FileStream strm = new FileStream(fileName, FileMode.Open, FileAccess.Read))
+            {
+                LoadConfigFile(instr, strm, instrHandle);
+            }
+        }
+
+        public static void LoadConfigFile(Instrument instr, Stream strm, string instrHandle)
+        {
+            throw new FeatureAbsentException("LoadConfigFile");
+        }
+
+        internal static SR5500 TestLoadConfigFile(SR5500 instr, Stream strm, string instrHandle)
+        {
+            LoadConfigFile(instr, strm, instrHandle);
+            return instr;
+        }
+
+        [ComVisible(false)]
+        public void SaveConfigFile(Stream strm, string instrHandle, bool keepRTServer)
+        {
+            SaveConfigFile(strm, instrHandle, new MiroriaSystemSchema(), keepRTServer);
+        }
+
+        [ComVisible(false)]
+        public void SaveConfigFile(Stream strm, string instrHandle, MiroriaSystemSchema sch, string fileName)
+        {
+            SaveConfigFile(strm, instrHandle, sch, true);
+        }
+
+        [ComVisible(false)]
+        public void SaveConfigFile(Stream strm, string instrHandle, MiroriaSystemSchema sch, bool keepRTServer)
+        {
+            NotImplemented("SaveConfigFile");
+        }
+	} // end class SR5500
 	#endregion
 } // end namespace

@@ -150,6 +150,21 @@ namespace Miroria.WirelessChEmulator {
 			return N;
 			}
 		}
+
+        public virtual void CreateDbinCmd()
+        {
+            NotImplemented("CreateDbinCmd");
+        }
+
+        public virtual void EnqueueDirtyParams()
+        {
+            NotImplemented("EnqueueDirtyParams");
+        }
+
+        public virtual void UpdateBDPathParams()
+        {
+            NotImplemented("UpdateBDPathParams");
+        }
 	}
 
 	/// <summary>

@@ -16,6 +16,12 @@ namespace Miroria.WirelessChEmulator {
 	[ClassInterface(ClassInterfaceType.None)]
 public class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 	{	
+	internal SR5500DriverDEE(object upPtr) : base(upPtr)
+	{
+		_compilerMsgLevSwitch = new System.Diagnostics.TraceSwitch("DEECompiler", "DEE compiler messages");
+		_compilerMsgLevSwitch.Level = System.Diagnostics.TraceLevel.Verbose;
+	}
+
 	internal bool _isEnabled;
 	internal string _ssxFile, _smcFile;
 	internal bool _isCompileInProgress;

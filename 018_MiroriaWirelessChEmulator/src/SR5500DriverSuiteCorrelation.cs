@@ -1,6 +1,5 @@
 using System;
 using Miroria.WirelessChEmulator.Framework;
-using Miroria.WirelessChEmulator.Framework.Interop;
 using Miroria.WirelessChEmulator.Errors;
 
 namespace Miroria.WirelessChEmulator
@@ -859,5 +858,18 @@ namespace Miroria.WirelessChEmulator
             taps[33] = k[6] * taps[26];
             taps[34] = k[7];
         }
-    }
+
+        /// <summary>
+        /// A copy of the matrix, for handing to event handlers.
+        /// </summary>
+        internal double[] copyCorrMatrix()
+        {
+            return _corrMatrix == null ? null : (double[])_corrMatrix.Clone();
+        }
+
+        internal void calcIsSuiteCorrValid()
+        {
+            NotImplemented("calcIsSuiteCorrValid");
+        }
+	}
 }

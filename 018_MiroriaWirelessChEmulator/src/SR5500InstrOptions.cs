@@ -90,5 +90,10 @@ namespace Miroria.WirelessChEmulator
                 return ret;
             }
         }
-    }
+
+        internal void AlignStateToOptions()
+        {
+            ((SR5500)instrument).NotImplemented("AlignStateToOptions");
+        }
+	}
 }

@@ -3,6 +3,8 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Miroria.WirelessChEmulator.Errors;
 using Miroria.WirelessChEmulator.Framework;
+using Miroria.WirelessChEmulator.DriverFunction;
+using SuiteVsInstrType = Miroria.WirelessChEmulator.SuiteCorrelType;
 
 namespace Miroria.WirelessChEmulator
 {
@@ -407,5 +409,9 @@ namespace Miroria.WirelessChEmulator
         internal bool _suiteFileModeSwitch;
         internal bool _suiteFileLoading;
 
-    }
+        internal void resizeCorrMatrixKludge()
+        {
+            NotImplemented("resizeCorrMatrixKludge");
+        }
+	}
 }

@@ -6,7 +6,6 @@ namespace Miroria.WirelessChEmulator
     using System.Runtime.CompilerServices;
     using System.Runtime.InteropServices;
     using System.Collections;
-    using Miroria.WirelessChEmulator.UtilityClass;
 
     [ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("Miroria.WirelessChEmulator.IInstrumentEvents")]
     public class TAS4500 : Instrument, _TAS4500

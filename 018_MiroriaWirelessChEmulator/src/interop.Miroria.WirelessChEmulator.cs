@@ -904,6 +904,12 @@ namespace Miroria.WirelessChEmulator.DriverFunction {
         /// AutosetStatusType field before any status is assigned.
         /// </summary>
         InProgress = 0,
+        // The names the callers use for the members above.
+        aucComplete = Complete,
+        aucTrigger = WaitingForTrigger,
+        aucRanging = Ranging,
+        aucAveraging = Averaging,
+        aucNone = InProgress,
     }
     
     /// <summary>
@@ -925,6 +931,13 @@ namespace Miroria.WirelessChEmulator.DriverFunction {
         InProgress = 2,
         
         Aborted = 4,
+        // The names the callers use for the members above.
+        csExecuted = Complete,
+        csNotExecuted = InProgress,
+        csAborted = Aborted,
+        csAppError = Errored,
+        CommandError = Errored,
+        csTimedOut = TimedOut,
     }
     
     /// <summary>
@@ -942,6 +955,12 @@ namespace Miroria.WirelessChEmulator.DriverFunction {
         FieldMissingWarning = 256,
         
         GeneralWarning = 16,
+        // The names the callers use for the members above.
+        COMPILE_STATUS_OK = Information,
+        COMPILE_STATUS_WARNING = GeneralWarning,
+        COMPILE_STATUS_WARNING_SIMILAR = FieldMissingWarning,
+        COMPILE_STATUS_ERROR_SEMANTIC = RecoverableError,
+        COMPILE_STATUS_ERROR_FATAL = NonRecoverableError,
     }
     
     /// <summary>

@@ -1045,7 +1045,7 @@ Public Module MainMod
             RegKeyConfigTable = RegKeyTopLevel.CreateSubKey("TableConfig")
             For Each tGrouping As clsTableConfiguration.TableGroupings In System.Enum.GetValues(GetType(clsTableConfiguration.TableGroupings))
                 'We are storing a negative value, so negate the second parameter
-                m_TableConfig.Item(tGrouping) = Not CBool(RegKeyConfigTable.GetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), True))
+                m_TableConfig(tGrouping) = Not CBool(RegKeyConfigTable.GetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), True))
             Next
 
             ' Each summary grouping is looked up by the name of the clsTableConfiguration grouping
@@ -1053,7 +1053,7 @@ Public Module MainMod
             ' RegistrySettingsSave writes only the clsTableConfiguration groupings.
             For Each tGrouping As clsTableConfigurationSummary.TableGroupings In System.Enum.GetValues(GetType(clsTableConfigurationSummary.TableGroupings))
                 'We are storing a negative value, so negate the second parameter
-                m_TableConfigsummary.Item(tGrouping) = Not CBool(RegKeyConfigTable.GetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), True))
+                m_TableConfigsummary(tGrouping) = Not CBool(RegKeyConfigTable.GetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), True))
             Next
 
             RegKeySyncDebug = RegKeyTopLevel.CreateSubKey(REG_KEY_SOFTWARE_CONFIG)
@@ -1233,7 +1233,7 @@ Public Module MainMod
         RegKeyConfigTable = RegKeyUnitTopLevel.CreateSubKey("TableConfig")
         For Each tGrouping As clsTableConfiguration.TableGroupings In System.Enum.GetValues(GetType(clsTableConfiguration.TableGroupings))
             'We are storing a negative value, so negate the value
-            RegKeyConfigTable.SetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), (Not m_TableConfig.Item(tGrouping)).ToString)
+            RegKeyConfigTable.SetValue(System.Enum.GetName(GetType(clsTableConfiguration.TableGroupings), tGrouping), (Not m_TableConfig(tGrouping)).ToString)
         Next
 
         RegKeySyncDebug = RegKeyUnitTopLevel.CreateSubKey(REG_KEY_SOFTWARE_CONFIG)

@@ -9,6 +9,36 @@ Public MustInherit Class clsTestAsstBase
 		MidBand = 1
 		UpperBand = 2
 	End Enum
+
+	''' <summary>
+	''' UserEquip values: -1 while the technology is None, then the place in UserEquipList
+	''' (0 Mobile, 1 BTS). clsFile saves them as "Mobile" or "BaseStation".
+	''' </summary>
+	Public Enum EquipmentTypes
+		UnKnown = -1
+		ChannelSimulator = 0
+		BaseStationEmul = 1
+	End Enum
+
+	''' <summary>
+	''' Technology codes of the settings file (schema 1.1.0 and later); 0 is no technology.
+	''' </summary>
+	Public Enum TechNologies
+		None = 0
+		LTEEUTRA = 1
+		WCDMAEUTRA = 2
+		HSDPA = 3
+		HSUPA = 4
+		EVDO = 5
+	End Enum
+
+	''' <summary>
+	''' Technology modes that fix how a carrier is entered: CDMA2000 1x (clsTestManager's lower-band
+	''' code 1) takes a frequency only.
+	''' </summary>
+	Public Enum TechMode
+		C1xMode = 1
+	End Enum
 	''' <summary>
 	''' Every derived class starts at LowerBand until its own code changes the band.
 	''' </summary>

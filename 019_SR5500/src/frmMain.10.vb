@@ -323,7 +323,7 @@ Partial Public Class frmMain
         Dim unitNum As Integer = m_APIInterface.UnitNum
 
         lblCh1Freq.Text = m_APIInterface.ChannelParameter("ChanCarrierFreq", 0, unitNum)
-        If TestAssistant(unitNum).Band(0) = -1 Then
+        If TestAssistant(unitNum).BandClass(0) = -1 Then
             lblCh1Band.Text = "Unknown"
         Else
             lblCh1Band.Text = TestAssistant(unitNum).AbbreviatedBandClass(0)
@@ -351,7 +351,7 @@ Partial Public Class frmMain
 
 
         ' A band or channel number of -1 means unknown and is shown as text instead of a value.
-        If TestAssistant(unitNum).Band(1) = -1 Then
+        If TestAssistant(unitNum).BandClass(1) = -1 Then
             lblCh2Band.Text = "Unknown"
         Else
             lblCh2Band.Text = TestAssistant(unitNum).AbbreviatedBandClass(1)

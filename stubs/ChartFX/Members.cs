@@ -25,42 +25,22 @@ namespace SysaVo.ChartFX
 	{
 		internal ICommandBar Commands;
 		internal bool IsSimpleGallery;
-		internal void OnGetAxisLabel(object p0) { }
-		internal void OnSetProp(object p0) { }
-		internal object Borders;
-		internal void OnGetPointLabel(object p0) { }
-		internal void LoadString(object p0) { }
-		internal void OnUserScroll(object p0) { }
-		internal object Palette;
+		internal ColorPalette Palette;
 		internal object GetUIObject(string p0, object p1) { return default(object); }
-		internal object DialogOwner;
+		internal IWin32Window DialogOwner;
 		internal AllowChart rk;
-		internal AxisBase sq;
-		internal AxisBase sp;
-		internal System.Drawing.Color InsideColor;
 		internal LegendBox tg;
 		internal bool akt;
-		internal ChartData rf;
-		internal string ta;
-		internal System.Drawing.Font td;
+		internal ChartSurface ta;
 		internal string rw;
-		internal Axis sr;
-		internal object rl;
-		internal ChartSeriesSet ss;
-		internal bool E4(object p0, object p1) { return default(bool); }
+		internal AllowEdit rl;
 		internal Line rv;
-		internal ChartDisplayInfo sm;
-		internal void E8(object p0) { }
 		internal ElementFlags rz;
-		internal Axis E7(object p0, object p1) { return default(Axis); }
-		internal object re;
-		internal object sz;
-		internal object E6(object p0, object p1) { return default(object); }
-		internal TextProvider DataSource;
-		internal ControlProp rj;
-		internal bool E2(object p0) { return default(bool); }
+		internal ExtensionManager sz;
+		internal object DataSource;
+		internal ChartTypeEx rj;
 		internal Stacked Stacked;
-		internal object ru;
+		internal int ru;
 		internal bool rm;
 		internal ToolBar tm;
 		internal LegendBox th;
@@ -68,119 +48,66 @@ namespace SysaVo.ChartFX
 		internal UserLegendBox ti;
 		internal LabelList te;
 		internal DataEditor tj;
-		internal bool View3D;
-		internal void EF(string p0) { }
-		internal void Import(object p0, object p1) { }
-		internal void Export(object p0, object p1) { }
-		internal void OnInternalCommand(object p0) { }
-		internal void OnUserCommand(object p0) { }
-		internal object rt;
-		internal void OnChangedByUser(ChangedByUserEventArgs p0) { }
+		internal ChartColors rt;
 		internal PersonalizedFlags sb;
 		internal string PersonalizedName;
 		internal ChartCommandController tb;
 		internal CommandBar tl;
-		internal object galleryInfo;
-		internal bool IsStacked3D(object p0, object p1) { return default(bool); }
-		internal string CurrentCulture;
+		internal GalleryInfo galleryInfo;
 		internal object IntelliSense;
-		internal object frame3D;
-		internal bool Chart3D;
+		internal MarginElement frame3D;
 		internal int zLen;
-		internal object legend;
-		internal object styleChart;
+		internal MarginElement legend;
+		internal ChartStyleInfo styleChart;
 		internal RECT uiMargins;
-		internal Axis axisX;
-		internal Axis GetAxis(object p0, object p1) { return default(Axis); }
-		internal SeriesAttributes GetLocAttr(object p0, object p1, object p2) { return default(SeriesAttributes); }
-		internal ChartData dataGrid;
-		internal string ExternLocalizeString(object p0) { return default(string); }
-		internal string _aSeriesText;
-		internal object styleTags;
-		internal object styleSeries;
-		internal IUIObject styleGeneric;
-		internal System.Drawing.Font currentFont;
-		internal bool IsType(object p0) { return default(bool); }
-		internal object axisScrollBar;
+		internal string[] _aSeriesText;
+		internal AttributeStore styleTags;
+		internal AttributeStore styleSeries;
+		internal ChartStyleInfo styleGeneric;
+		internal ScrollBarInfo axisScrollBar;
 		internal IBarClient axisControl;
 		internal bool CrossHairs;
 		internal IFrame tk;
 		internal void DR(object p0, object p1, ref object p2) { }
-		internal SeriesAttributes E5(object p0, object p1, object p2) { return default(SeriesAttributes); }
-		internal object sw;
-		internal object sx;
-		internal object sy;
+		internal ChartLayer sw;
+		internal ChartLayer sx;
+		internal ChartLayer sy;
 		internal HitType EG() { return default(HitType); }
-		internal object rp;
+		internal ChartLayer rp;
 		internal void EE() { }
-		internal ResourceSet ED(string p0, object p1) { return default(ResourceSet); }
-		internal bool ContextMenus;
-		internal void OnProcessUrl(object p0, object p1) { }
-		internal void OnGetTip(object p0) { }
-		internal bool ShowTips;
-		internal System.Globalization.CultureInfo Culture;
-		internal System.Globalization.CultureInfo sh;
 		internal void DZ(object p0, object p1, ref object p2) { }
 		internal void E0(object p0, object p1) { }
-		internal object Axis;
-		internal object tf;
-		internal bool E1(object p0) { return default(bool); }
-		internal void OnDataChangedByUser(object p0) { }
-		internal object SerKey;
-		internal object SerLeg;
-		internal void RecalcScale() { }
-		internal AllowEdit AllowEdit;
-		internal bool Point;
-		internal GalleryProp Series;
+		internal LabelList tf;
 		internal string sc;
 		internal void E9(object p0, object p1) { }
-		internal ChartStyle AllowDrag;
-		internal object AxisX;
+		internal bool AllowDrag;
 		internal bool DataEditor;
-		internal object su;
-		internal object sv;
-		internal static System.Resources.ResourceSet sk;
-		internal static object to;
-		internal object[] m_rgTitles;
-		internal string GetResourceString(string p0) { return default(string); }
+		internal AttributeStore su;
+		internal AttributeStore sv;
+		internal TitleCollection m_rgTitles;
 		internal ChartTypeEx m_nChartType;
 		internal ChartStyle m_nStyle;
-		internal object m_rgAxisX;
-		internal ScaleInfoBase m_rDisplay;
-		internal object m_rgCanvas;
-		internal object m_rgAxisY;
-		internal GalleryProp data;
+		internal ChartCanvas m_rgCanvas;
 		internal AttributesBase list;
-		internal Axis axisY;
 		internal string pointLabelFormat;
-		internal object seriesOverrides;
-		internal object pointOverrides;
-		internal System.Drawing.Font ScaleFont(object p0) { return default(System.Drawing.Font); }
+		internal AttributeStore seriesOverrides;
+		internal AttributeStore pointOverrides;
 		internal int pointLabelOffsetY;
 		internal int pointLabelOffsetX;
-		internal IAxisBase markerFont;
-		internal void GetMultiAxis(object p0, object p1) { }
-		internal System.Drawing.Color backgroundColor;
+		internal Font markerFont;
 		internal int depthPixels;
-		internal bool GetSerieAttributes(object p0, object p1, object p2) { return default(bool); }
-		internal ScaleFlag scaleInfo;
 		internal ColorPalette palette;
 		internal I3DX view3D;
-		internal string cultureInfo;
 		internal int depthPercent;
-		internal int typeEx;
-		internal void OnPrePaintMarker(object p0) { }
-		internal object OnPaintMarker(PaintMarkerEventArgs p0, object p1, object p2) { return default(object); }
-		internal System.Windows.Forms.Control PlotArea;
+		internal ChartTypeEx typeEx;
+		internal Control PlotArea;
 		internal ElementFlags ControlState;
-		internal object StockColors;
-		internal int m_nFlags;
-		internal object ReferentialCulture;
-		internal object GetString(string p0) { return default(object); }
-		internal object Axes;
-		internal object m_SeriesColors;
-		internal object BorderColor;
-		internal object PointLabelColor;
+		internal ColorPalette StockColors;
+		internal ElementFlags m_nFlags;
+		internal ColorPalette m_SeriesColors;
+		internal Color BorderColor;
+		internal Color PointLabelColor;
+		internal ElementFlags m_dirty;
 	}
 
 	partial interface ICommandBar
@@ -271,7 +198,7 @@ namespace SysaVo.ChartFX
 		internal int Count;
 		internal static LabelList HY() { return default(LabelList); }
 		internal object GetTextExtent(object p0, object p1, bool p2, out object p3) { p3 = default(object); return default(object); }
-		internal object akz;
+		internal sbyte akz;
 	}
 
 	partial struct Point3D
@@ -293,7 +220,7 @@ namespace SysaVo.ChartFX
 	{
 		internal void CR(object p0, object p1, object p2, object p3, out object p4) { p4 = default(object); }
 		internal LabelList CJ(object p0, object p1, out object p2, out object p3) { p2 = default(object); p3 = default(object); return default(LabelList); }
-		internal object AutoScale;
+		internal bool AutoScale;
 		internal object Label;
 		internal object KeyLabel;
 	}
@@ -357,7 +284,7 @@ namespace SysaVo.ChartFX
 		internal bool m_bPostback;
 		internal Color m_clrFore;
 		internal Color m_clrBack;
-		internal object HN() { return default(object); }
+		internal bool HN() { return default(bool); }
 	}
 
 	partial class Command
@@ -564,11 +491,11 @@ namespace SysaVo.ChartFX
 		int AngleY { get; set; }
 		void SelectMarker(object p0, object p1, object p2);
 		object PieSlice(object p0, ref object p1, object p2, object p3, object p4, object p5, object p6, object p7);
-		object Clone();
+		I3DX Clone();
 		bool Show3D { get; set; }
 		int Perspective { get; set; }
 		void SelectView(ref object p0, ref object p1, int p2, object p3);
-		object Shadow { get; set; }
+		Shadow Shadow { get; set; }
 		void Resize(ref object p0, object p1, object p2, int p3);
 		void EraseBkgnd(object p0, object p1);
 		void Plane(object p0, object p1, int p2, object p3, object p4);
@@ -672,8 +599,8 @@ namespace SysaVo.ChartFX.Base
 		internal double m_dFactor;
 		internal int m_nValues;
 		internal int m_nSerie;
-		internal object m_regionClip;
-		internal object m_regionFull;
+		internal System.Drawing.Region m_regionClip;
+		internal System.Drawing.Region m_regionFull;
 		internal int m_nHidden;
 		internal int m_nLastVal;
 		internal int m_nFirstVal;
@@ -690,7 +617,7 @@ namespace SysaVo.ChartFX.Base
 		internal Stacked m_nStackedVal;
 		internal ACCUMFLAG m_nAccumulate;
 		internal ACCUMFLAG m_dTotalValue;
-		internal double m_dAcumMin;
+		internal ACCUMFLAG m_dAcumMin;
 		internal int m_nDepthVal;
 		internal MultiFlag m_dwMultiMask;
 		internal int m_nOriginalMarkerShape;
@@ -737,7 +664,7 @@ namespace SysaVo.ChartFX.Base
 		void DrawString(object p0, object p1, object p2, object p3, object p4, object p5);
 		System.Drawing.Region Clip { get; set; }
 		object CurrentObject { get; set; }
-		object Caps { get; set; }
+		GraphicsExCaps Caps { get; set; }
 	}
 
 	partial class LineInfo
@@ -789,13 +716,13 @@ namespace SysaVo.ChartFX.Base
 		internal bool m_bPostback;
 		internal AttributesBase GetClone() { return default(AttributesBase); }
 		internal GalleryProp m_dwTypeProp;
-		internal object multiMask;
+		internal MultiFlag multiMask;
 	}
 
 	partial struct PaintInfo
 	{
 		internal GraphicsEx gx;
-		internal object rAll;
+		internal System.Drawing.Rectangle rAll;
 		internal System.Drawing.Rectangle r;
 		internal System.Drawing.Rectangle rClient;
 		internal AdornmentInfo adornmentInfo;

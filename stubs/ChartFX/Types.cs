@@ -58,6 +58,38 @@ namespace SysaVo.ChartFX.Base
 
 namespace SysaVo.ChartFX
 {
+	public partial class ChartColors
+	{
+	}
+
+	public partial class GalleryInfo
+	{
+	}
+
+	public partial class MarginElement
+	{
+	}
+
+	public partial class ChartStyleInfo
+	{
+	}
+
+	public partial class AttributeStore
+	{
+	}
+
+	public partial class ScrollBarInfo
+	{
+	}
+
+	public partial class ChartLayer
+	{
+	}
+
+	public partial class ChartCanvas
+	{
+	}
+
 	public partial class BarBestSize
 	{
 	}
@@ -74,7 +106,7 @@ namespace SysaVo.ChartFX
 	{
 	}
 
-	public partial class ChartSeriesSet
+	public partial class ChartSeriesSet : AttributesBase
 	{
 	}
 

@@ -4,4 +4,7 @@
 Public Class BandHeadersUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Function po(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -3,4 +3,14 @@
 
 Public Class BandsSerializer
 
+    Public Function Add(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property Count As Integer
+    Public Function InitLayout(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function py() As Object
+        Return Nothing
+    End Function
 End Class

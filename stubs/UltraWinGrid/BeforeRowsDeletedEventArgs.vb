@@ -7,4 +7,5 @@ Public Class BeforeRowsDeletedEventArgs
     Public Sub New(ByVal a0 As Object, ByVal a1 As Object)
     End Sub
 
+    Public Property DisplayPromptMsg As Object
 End Class

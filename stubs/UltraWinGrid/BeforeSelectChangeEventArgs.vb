@@ -4,4 +4,5 @@
 Public Class BeforeSelectChangeEventArgs
     Inherits System.ComponentModel.CancelEventArgs
 
+    Public Property NewSelections As Object
 End Class

@@ -4,4 +4,5 @@
 Public Class CellButtonUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Property IsPressed As Boolean
 End Class

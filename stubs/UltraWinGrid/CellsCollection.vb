@@ -10,4 +10,7 @@ Public Class CellsCollection
         End Get
     End Property
 
+    Public Function HasCell(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -4,4 +4,13 @@
 Public Class ColumnFilter
     Inherits Infragistics.Shared.SubObjectBase
 
+    Public Function ClearConditions() As Object
+        Return Nothing
+    End Function
+    Public Property Column As UltraGridColumn
+    Public Function FilterConditions(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property HasFilterConditions As Boolean
+    Public Property LogicalOperator As Object
 End Class

@@ -10,4 +10,11 @@ Public Class ColumnFiltersCollection
         End Get
     End Property
 
+    Public Function Exists(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property IsAnyColumnFilterActive As Boolean
+    Public Function MeetsCriteria(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -3,4 +3,7 @@
 
 Public Class DragDropContext
 
+    Public Function InitializeDragItem(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -3,4 +3,8 @@
 
 Public Class DragSelectionContext
 
+    Public Function InitializeFrom(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property IsDraggingGroupByButton As Boolean
 End Class

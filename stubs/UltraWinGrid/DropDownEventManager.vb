@@ -3,4 +3,16 @@
 
 Public Class DropDownEventManager
 
+    Public Function DecrementInProgress(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function InProgress(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function IncrementInProgress(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function IsEnabled(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

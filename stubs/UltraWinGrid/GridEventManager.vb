@@ -3,4 +3,12 @@
 
 Public Class GridEventManager
 
+    Public Function InProgress(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+
+
+
+
+    Public Property [Grid] As UltraGrid
 End Class

@@ -4,4 +4,7 @@
 Public Class GroupByBandLabelUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Function InitBoxDef(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -4,4 +4,7 @@
 Public Class GroupByRowConnectorUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Function bem(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

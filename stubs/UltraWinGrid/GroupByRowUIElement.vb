@@ -4,4 +4,9 @@
 Public Class GroupByRowUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Property GroupByRow As Object
+    Public Property OrigParentSize As Object
+    Public Function bet(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -27,4 +27,5 @@ Public MustInherit Class HeaderUIElementBase
         End Get
     End Property
 
+    Public Property HasCapture As Boolean
 End Class

@@ -3,4 +3,5 @@
 
 Public Interface IGroupByEvaluator
 
+    Function GetGroupByValue(ByVal groupByRow As UltraGridGroupByRow, ByVal row As UltraGridRow) As Object
 End Interface

@@ -4,4 +4,6 @@
 Public Class RowCellAreaUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Property InFirstCardAreaRow As Object
+    Public Property InLastCardAreaCol As Object
 End Class

@@ -47,4 +47,27 @@ Public Class UltraCombo
     Protected Overrides Sub FireAfterDropDown()
     End Sub
 
+    Public Property AlphaBlendMode As Object
+    Public Property AutoEdit As Object
+    Public Property BorderStyle As Object
+    Public Property CurrentState As Object
+    Public Property DropDownStyle As Object
+    Public Function GetMatch(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property KeyActionMappings As Object
+    Public Function ResolveAppearance(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property TextHeight As Integer
+    Public Function ToggleDropdown() As Object
+        Return Nothing
+    End Function
+    Public Function UpdateComboText(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function cno() As Object
+        Return Nothing
+    End Function
+    Public Property suppressExitEditModeInCombo As Object
 End Class

@@ -37,4 +37,109 @@ Public Class UltraGrid
         Return False
     End Function
 
+    Public Property ActiveCell As UltraGridCell
+    Public Property ActiveRowAddedIcon As Object
+    Public Property ActiveRowIcon As Object
+    Public Property ActiveRowModifiedIcon As Object
+    Public Event AfterRowInsert As EventHandler
+    Public Event AfterRowUpdate As EventHandler
+    Public Event AfterRowsDeleted As EventHandler
+    Public Event BeforeCellListDropDown As EventHandler
+    Public Event BeforeRowsDeleted As EventHandler
+    Public Event BeforeSelectChange As EventHandler
+    Public Function BeginUpdate() As Object
+        Return Nothing
+    End Function
+    Public Event CellChange As EventHandler
+    Public Event CellListSelect As EventHandler
+    Public Function ClearActiveRowEditCellAndNullifyLastActions() As Object
+        Return Nothing
+    End Function
+    Public Function ClearSelectedCellsInternal() As Object
+        Return Nothing
+    End Function
+    Public Function ClearSelectedColumnsInternal() As Object
+        Return Nothing
+    End Function
+    Public Function ClearSelectedRowsInternal() As Object
+        Return Nothing
+    End Function
+    Public Property CurrentState As Object
+    Public Property DragEffect As Object
+    Public Function EndUpdate() As Object
+        Return Nothing
+    End Function
+    Public Property EventManager As Object
+    Public Property FilterDropDown As Object
+    Public Function FireEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property HasCaption As Boolean
+    Public Property HasFilterDropDown As Boolean
+    Public Property HasFocus As Boolean
+    Public Property HasSelectedBeenAllocated As Boolean
+    Public Property HasSwapDropDown As Boolean
+    Public Property HasTooltipTool As Boolean
+    Public Function InternalFireError(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function InternalFireEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function InternalSelectItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function InternalSelectSingleRowItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function InternalSubclassEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property IsUpdating As Boolean
+    Public Function IsUpdatingSelection() As Object
+        Return Nothing
+    End Function
+    Public Property KeyActionMappings As Object
+    Public Function OnClickHelper(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function OnDoubleClickHelper(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function PerformAutoSizeOperation(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function PerformNextControlAction() As Object
+        Return Nothing
+    End Function
+    Public Function PerformPreviousControlAction() As Object
+        Return Nothing
+    End Function
+    Public Property PrintManager As Object
+    Public Property Printing_DontInitializeRows As Object
+    Public Function RaiseDataError(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property RowAddedIcon As Object
+    Public Property RowModifiedIcon As Object
+    Public Property RowSummariesDialog As Object
+    Public Property RowUpdateCancelAction As Object
+    Public Function SelectHeader(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property Selected As Object
+    Public Function SetPivotItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function SetSelectedObjects(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property SwapDropDown As Object
+    Public Function UpdateAfterRowsDeleted() As Object
+        Return Nothing
+    End Function
+    Public Property UpdateMode As Object
+    Public Function csj(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

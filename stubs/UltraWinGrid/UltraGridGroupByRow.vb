@@ -4,4 +4,19 @@
 Public Class UltraGridGroupByRow
     Inherits UltraGridRow
 
+    Public Property Column As UltraGridColumn
+    Public Function IsInThisGroupByRow(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Function IsRowInGroup(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property Rows As RowsCollection
+    Public Function SetGroupByValue(Optional ByVal a0 As Object = Nothing) As Object
+        Return Nothing
+    End Function
+    Public Property Value As Object
+    Public Function VerifyGroupByRowLocation(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
+        Return Nothing
+    End Function
 End Class

@@ -204,6 +204,16 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 			// New compile events default to Information until a status is assigned.
 			CompileStatus = DEECompileStatusType.Information;
 		}
+
+		internal DEECompileProgressEventArgs(int ctr, string msg, double percent, DEECompileStatusType status, int stateNumber)
+		{
+			currCtr = ctr;
+			Message = msg;
+			PercentComplete = percent;
+			CompileStatus = status;
+			StateNumber = stateNumber;
+			TimeStamp = DateTime.Now;
+		}
 	}
 
 	/// <summary>

@@ -50,5 +50,20 @@ namespace Miroria.WirelessChEmulator.Framework
 			get { return _value; }
 			set { _value = value; }
 		}
+
+		internal CoupledParamEventArgs(string message, string parameter, object value, Int32 faderNum, Int32 channelNum, Int32 pathNum)
+		{
+			_message = message;
+			_parameter = parameter;
+			_value = value;
+			_faderNum = faderNum;
+			_channelNum = channelNum;
+			_pathNum = pathNum;
+		}
+
+		public override string ToString()
+		{
+			return Message;
+		}
 	}
 }

@@ -430,6 +430,41 @@ namespace Miroria.WirelessChEmulator.Framework
 					_isOn = value;
 			}
 		}
+
+		/// <summary>
+		/// Checks obj against the ranges of type, when checking is on.
+		/// </summary>
+		public virtual void RangeCheck(RangeCheckType type, object obj)
+		{
+			RangeCheckFunction(type, obj);
+		}
+
+		/// <summary>
+		/// The (low, high) pairs of type, as RangeContainer objects; null when none is recorded.
+		/// </summary>
+		[System.Runtime.CompilerServices.IndexerName("Range")]
+		public virtual System.Collections.ArrayList this[RangeCheckType type]
+		{
+			get
+			{
+				RangeListContainer r = _ranges[type] as RangeListContainer;
+				return r == null ? null : r.List;
+			}
+		}
+
+		/// <summary>
+		/// A number passes when it lies in one of the ranges of its type (bounds included); a type
+		/// with no ranges lets every value pass.
+		/// </summary>
+		internal void DoRangeCheck(RangeCheckType type, object obj)
+		{
+			RangeListContainer r = _ranges[type] as RangeListContainer;
+			if (r == null || r.List.Count == 0 || obj == null || obj is bool || obj is string) return;
+			double v = Convert.ToDouble(obj);
+			foreach (RangeContainer rc in r.List)
+				if (v >= Convert.ToDouble(rc.MinVal) && v <= Convert.ToDouble(rc.MaxVal)) return;
+			throw new PropOutOfRangeException(type.ToString() + " out of range", type.ToString(), Convert.ToString(obj), r);
+		}
 }
 
 }

@@ -61,5 +61,46 @@ namespace Miroria.WirelessChEmulator.Framework
 		{
 			_init(level);
 		}
+
+		/// <summary>
+		/// The level is kept in DbgLogSwitch; lines are numbered from 1.
+		/// </summary>
+		private void _init(TraceLevel level)
+		{
+			DbgLogSwitch = new TraceSwitch(Name, Name);
+			DbgLogSwitch.Level = level;
+			_dbgLogIndex = 0;
+			_reportTime = false;
+			_reportToConsole = false;
+		}
+
+		public bool ReportTime
+		{
+			[return: MarshalAs(UnmanagedType.VariantBool)]
+			get { return _reportTime; }
+			[param: MarshalAs(UnmanagedType.VariantBool)]
+			set { _reportTime = value; }
+		}
+
+		public bool ReportToConsole
+		{
+			[return: MarshalAs(UnmanagedType.VariantBool)]
+			get { return _reportToConsole; }
+			[param: MarshalAs(UnmanagedType.VariantBool)]
+			set { _reportToConsole = value; }
+		}
+
+		/// <summary>
+		/// Each line gets its number and, with ReportTime, the time; with ReportToConsole it is
+		/// written to the console too.
+		/// </summary>
+		public override void WriteLine(string message)
+		{
+			_dbgLogIndex++;
+			string line = _dbgLogIndex + ": " + (_reportTime ? DateTime.Now.ToString("HH:mm:ss.fff") + " " : "") + message;
+			base.WriteLine(line);
+			Flush();
+			if (_reportToConsole) Console.WriteLine(line);
+		}
 	}
 }

@@ -1,7 +1,5 @@
 using System.Resources;
 using System.Runtime.InteropServices;
-using Miroria.Debug;
-using Ini;
 using System.ComponentModel;
 
 namespace Miroria.WirelessChEmulator.Framework

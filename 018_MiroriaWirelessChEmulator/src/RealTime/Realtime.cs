@@ -321,6 +321,12 @@ namespace Miroria.WirelessChEmulator.RealTime
         {
             get { return _reportingQueue; }
         }
+
+		internal virtual object ConvertCmdRcvd(ParamElement P, string str)
+		{
+			NotImplemented("ConvertCmdRcvd");
+			return null;
+		}
 	}
 }
 
@@ -460,5 +466,16 @@ namespace Miroria.WirelessChEmulator
         {
             NotImplemented("StartCompile");
         }
+
+		internal virtual void Fire_OnDEECompileProgressChange(object sender, DEECompileProgressEventArgs args)
+		{
+			raise_OnDEECompileProgressChange(sender, args);
+		}
+
+		internal virtual bool IsCompileInProgress
+		{
+			get { NotImplemented("IsCompileInProgress"); return false; }
+			set { NotImplemented("IsCompileInProgress"); }
+		}
 	}
 }

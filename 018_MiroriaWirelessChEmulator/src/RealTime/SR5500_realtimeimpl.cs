@@ -3,7 +3,6 @@ using System.Collections;
 using System.ComponentModel;
 using System.Windows.Forms;
 using Miroria.WirelessChEmulator.Framework;
-using Miroria.TASCommunications.Terminal;
 using System.Runtime.InteropServices;
 
 namespace Miroria.WirelessChEmulator.RealTime  {

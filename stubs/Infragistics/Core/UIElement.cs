@@ -198,7 +198,7 @@ namespace Infragistics.Win
 			return null;
 		}
 
-		public object GetContext(Type type) { return this.GetContext(type, false); }
+		public object GetContext(Type type) { return this.GetContext(type, true); }
 
 		public object GetContext() { return this.primaryContext; }
 
@@ -348,7 +348,22 @@ namespace Infragistics.Win
 			AppearancePropFlags requested = AppearancePropFlags.AllRenderingRelated;
 			this.InitAppearance(ref drawParams.AppearanceData, ref requested);
 			Control control = this.Control;
-			drawParams.Font = drawParams.AppearanceData.FontData.CreateFont(control == null ? Control.DefaultFont : control.Font);
+			Font baseFont = control == null ? Control.DefaultFont : control.Font;
+			drawParams.Font = drawParams.AppearanceData.FontData.CreateFont(baseFont);
+			try
+			{
+				this.DrawSelfAndChildren(ref drawParams, invalidRectangle, doubleBuffer, alphaBlendMode);
+			}
+			finally
+			{
+				if (drawParams.Font != baseFont)
+					drawParams.Font.Dispose();
+			}
+		}
+
+		private void DrawSelfAndChildren(ref UIElementDrawParams drawParams, Rectangle invalidRectangle, bool doubleBuffer, AlphaBlendMode alphaBlendMode)
+		{
+			Graphics graphics = drawParams.Graphics;
 
 			if (!this.DrawTheme(ref drawParams))
 			{

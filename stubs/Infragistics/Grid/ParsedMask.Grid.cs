@@ -105,4 +105,11 @@ namespace Infragistics.Win.UltraWinMaskedEdit
     }
 
     public delegate void InvalidCharEventHandler(object sender, InvalidCharEventArgs e);
+
+    public class InvalidOperationEventArgs : EventArgs
+    {
+        public bool Beep { get; set; }
+    }
+
+    public delegate void InvalidOperationEventHandler(object sender, InvalidOperationEventArgs e);
 }

@@ -207,6 +207,196 @@ namespace Miroria.Communication
 		public virtual string IPAddress
 		{
 			get {return _ipAddr;}
+			set {_ipAddr = value;}
+		}
+
+		public virtual bool IsCommTraceEnabled
+		{
+			[return: MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)]
+			get {return _isCommTraceEnabled;}
+			[param: MarshalAs(System.Runtime.InteropServices.UnmanagedType.VariantBool)]
+			set {_isCommTraceEnabled = value;}
+		}
+
+		/// <summary>
+		/// Sets up the transport objects; the unit answers commands on port 6000 and ends each
+		/// reply with its prompt.
+		/// </summary>
+		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
+		public virtual void CommInitFunction(string prompt)
+		{
+			InstrumentPrompt = prompt;
+			inCommMutex = new Mutex(false);
+			_ipAddr = "";
+			_ipPort = ((int)Miroria.TASCommunications.tasWnskPortNumers.tasWnskRemotePortNumber1).ToString();
+			_gpibAddress = GPIBAddressType.GPIBAddr1;
+			_baudRate = BaudRateType.B115200;
+			_dataBits = 8;
+			_stopBits = 1;
+			_intfc = new Miroria.TASCommunications.TASInterfaceClass();
+			_trans = new Miroria.TASCommunications.TASTransactionClass();
+		}
+
+		/// <summary>
+		/// Opens the link in the current mode, then lets the instrument initialise itself; if
+		/// that fails the link is closed again.
+		/// </summary>
+		public virtual void Connect()
+		{
+			if (OnInstrumentPreConnect != null) OnInstrumentPreConnect();
+			switch (_mode)
+			{
+				case CommType.Serial:
+					SendFunction = SendSerial; SendByteFunction = SendByteSerial;
+					ReceiveFunction = ReceiveSerial; ReceiveByteFunction = ReceiveByteSerial;
+					ConnectFunction = ConnectSerial; DisConnectFunction = DisConnectSerial;
+					break;
+				case CommType.GPIB:
+					SendFunction = SendGPIB; SendByteFunction = SendByteGPIB;
+					ReceiveFunction = ReceiveGPIB; ReceiveByteFunction = ReceiveByteGPIB;
+					ConnectFunction = ConnectGPIB; DisConnectFunction = DisConnectGPIB;
+					break;
+				default:
+					SendFunction = SendEthernet; SendByteFunction = SendByteEthernet;
+					ReceiveFunction = ReceiveEthernet; ReceiveByteFunction = ReceiveByteEthernet;
+					ConnectFunction = ConnectEthernet; DisConnectFunction = DisConnectEthernet;
+					break;
+			}
+			Trace("Connect " + _mode + " " + _ipAddr);
+			try
+			{
+				ConnectFunction();
+			}
+			catch (Exception e)
+			{
+				throw new Miroria.WirelessChEmulator.Errors.CommFailedException(Module.GetCommFailureName(12) + " " + _ipAddr + ": " + e.Message, e);
+			}
+			_isConnected = true;
+			try
+			{
+				if (OnInstrumentInit != null) OnInstrumentInit();
+			}
+			catch
+			{
+				DisConnect();
+				throw;
+			}
+		}
+
+		public virtual void DisConnect()
+		{
+			if (!_isConnected || _isDisconnecting) return;
+			_isDisconnecting = true;
+			try
+			{
+				if (OnInstrumentUnInit != null) OnInstrumentUnInit();
+			}
+			finally
+			{
+				Trace("Disconnect " + _ipAddr);
+				DisConnectFunction();
+				_isConnected = false;
+				_isDisconnecting = false;
+				if (_mode == CommType.Ethernet) CommEthernetReInitFunction();
+				if (OnInstrumentPostDisconnect != null) OnInstrumentPostDisconnect();
+				raise_OnDisconnection();
+			}
+		}
+
+		public virtual void Send(string s)
+		{
+			Trace("-> " + s);
+			SendFunction(s);
+		}
+
+		public virtual string Receive(string s)
+		{
+			Trace("-> " + s);
+			string r = ExtractResponse(s, ReceiveFunction(s));
+			Trace("<- " + r);
+			return r;
+		}
+
+		public virtual void Send(Byte[] s)
+		{
+			Trace("-> " + s.Length + " bytes");
+			SendByteFunction(s);
+		}
+
+		public virtual Byte[] Receive(Byte[] s)
+		{
+			Trace("-> " + s.Length + " bytes");
+			Byte[] r = ReceiveByteFunction(s);
+			Trace("<- " + (r == null ? 0 : r.Length) + " bytes");
+			return r;
+		}
+
+		/// <summary>
+		/// The reply without the echo of the command and without the prompt and line ends around
+		/// it.
+		/// </summary>
+		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
+		public virtual string ExtractResponse(string sendVal, string recvVal)
+		{
+			if (recvVal == null) return null;
+			string r = recvVal;
+			if (InstrumentPrompt != null && r.EndsWith(InstrumentPrompt)) r = r.Substring(0, r.Length - InstrumentPrompt.Length);
+			r = r.Trim(' ', '\r', '\n');
+			if (sendVal != null && r.StartsWith(sendVal.Trim())) r = r.Substring(sendVal.Trim().Length);
+			return r.Trim(' ', '\r', '\n');
+		}
+
+		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
+		public virtual void ConnectGPIB()
+		{
+			lock(this)
+			{
+				_intfc.commMode = Miroria.TASCommunications.CommModes.tasCommModeGPIBInOut;
+				_intfc.GPIBAddress = (Miroria.TASCommunications.GPIBAddresses)(int)_gpibAddress;
+				_intfc.RespTerm = InstrumentPrompt;
+				_intfc.RemoveExtraChar = true;
+				if (_intfc.IsPortOpen==false)
+					_intfc.openPort();
+				_trans.RespTimeout = Miroria.TASCommunications.TimeoutValues.ccCmdResp;
+			}
+		}
+
+		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
+		public virtual void SendByteEthernet(Byte[] s)
+		{
+			TransactBytes(s, false);
+		}
+
+		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
+		public virtual Byte[] ReceiveByteEthernet(Byte[] s)
+		{
+			return TransactBytes(s, true);
+		}
+
+		// A binary command goes through the transaction's byte mode.
+		private Byte[] TransactBytes(Byte[] s, bool respExpected)
+		{
+			Byte[] resp = null;
+			IsRespExpected = respExpected;
+			_trans.IsCmdTypeString = false;
+			try
+			{
+				_trans.SetByteArr(ref s);
+				_intfc.Transact(ref __trans);
+				if (respExpected) _trans.GetByteArrResp(ref resp);
+			}
+			finally
+			{
+				_trans.IsCmdTypeString = true;
+			}
+			return resp;
+		}
+
+		private void Trace(string s)
+		{
+			if (!_isCommTraceEnabled) return;
+			if (_listener != null) _listener.WriteLine(s);
+			raise_OnCommTraceWrite(this, new CommTraceEventArgs(s));
 		}
 		
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]

@@ -1,7 +1,0 @@
-' Stand-in for the control suite's grid event data InvalidOperationEventArgs, which the repo's part 014 uses but does not hold.
-' Only the members that 014's files call.
-
-Public Class InvalidOperationEventArgs
-    Inherits EventArgs
-
-End Class

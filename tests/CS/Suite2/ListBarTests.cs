@@ -1,0 +1,42 @@
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using Infragistics.Shared;
+using Infragistics.Win;
+using Infragistics.Win.UltraWinListBar;
+using Xunit;
+
+namespace SR5500.Tests.CS.Suite2
+{
+    [Collection("UltraLicense")]
+    public class ListBarTests
+    {
+        [Fact]
+        public void GroupAndItemAddedOnAFormAreReadBackAndLaidOut()
+        {
+            UltraLicenseProvider.GrantedForTests = true;
+            try
+            {
+                using (var form = new Form { Size = new Size(300, 400) })
+                using (var bar = new UltraListBar { Dock = DockStyle.Fill })
+                {
+                    form.Controls.Add(bar);
+                    form.Show();
+                    Group group = bar.Groups.Add("files", "Files");
+                    Item item = group.Items.Add("readme", "Readme");
+                    group.Selected = true;
+
+                    Assert.Same(item, bar.Groups["files"].Items["readme"]);
+                    Assert.Equal("Readme", bar.Groups["files"].Items[0].Text);
+
+                    bar.UIElement.VerifyChildElements(true);
+                    Assert.Same(item, bar.UIElement.GetDescendant(typeof(ItemUIElement)).GetContext(typeof(Item)));
+                }
+            }
+            finally
+            {
+                UltraLicenseProvider.GrantedForTests = false;
+            }
+        }
+    }
+}
