@@ -23,6 +23,21 @@ namespace SysaVo.ChartFX {
 		}
 
 		/// <summary>
+		/// With HitTrack, hit-tests the axis' painted band at the painter's detect point and reports
+		/// HitNumber. Otherwise adds the axis' pending layout flags and reports which of the
+		/// requested alignments the visible axis takes.
+		/// </summary>
+		internal AlignFlags GetInnerRect(SeriesPainter painter, IGraphicsEx g, Rectangle[] rcBounds, ref SetPropFlag wFlags, AlignFlags eqrect)
+		{
+			if (!Visible)
+				return 0;
+			if ((eqrect & AlignFlags.HitTrack) != 0)
+				return PaintLocation.Contains(painter.m_xDetect, painter.m_yDetect) ? AlignFlags.HitNumber : 0;
+			wFlags |= PendingUpdateFlags;
+			return eqrect & (AlignFlags.Left | AlignFlags.Center | AlignFlags.Right);
+		}
+
+		/// <summary>
 		/// Labels pass through unchanged unless the Notify style is set. Otherwise the host may
 		/// replace the text through the axis-label event.
 		/// </summary>
@@ -55,7 +70,7 @@ namespace SysaVo.ChartFX {
 			{
 				// The title text comes from the axis title when there is one. Otherwise a
 				// localized "YAxis" or "XAxis" name is used.
-				case UIString.Title: if (AxisTitle != null) return AxisTitle.Title;
+				case UIString.Title: if (AxisTitle != null) return AxisTitle.Text;
 					return Chart.OwnerChart.LoadString(IsYAxis?"YAxis":"XAxis");
 				case UIString.ShortTitle: if (AxisTitle != null) return AxisTitle.ShortTitle;
 					return null;
@@ -769,6 +784,42 @@ namespace SysaVo.ChartFX {
 		/// Returns null for indices beyond the array. Callers that need growth go through the
 		/// indexer, which grows Count first.
 		/// </summary>
+		internal Axis DG(int index)
+		{
+			return GetOrCreateAxis(index);
+		}
+
+		/// <summary>The axis in a slot, or null when the slot is empty or past the end.</summary>
+		internal Axis Find(short index)
+		{
+			return index >= 0 && index < Axes.Length ? Axes[index] : null;
+		}
+
+		internal Axis FromIndex(short index)
+		{
+			return this[index];
+		}
+
+		internal void DF(bool bForce)
+		{
+			ResetAutoScales(bForce);
+		}
+
+		internal void DI(bool bUpdateScale, bool bForce)
+		{
+			CommitAxisFlags(bUpdateScale, bForce);
+		}
+
+		internal void DM()
+		{
+			UpdateScaleFlags();
+		}
+
+		internal IUIObject DO(SeriesPainter painter, IGraphicsEx g, Rectangle[] rcItem, int nX, int nY, ref object objValue)
+		{
+			return HitTestAxes(painter, g, rcItem, nX, nY, ref objValue);
+		}
+
 		internal Axis GetOrCreateAxis(int index)
 		{
 			if (index>=Axes.Length) return null;

@@ -1174,7 +1174,7 @@ namespace SysaVo.ChartFX
                 int totalSize = 0;
                 if ( (Chart.OwnerChart.rk & AllowChart.Label) != 0 || IsPixelScaled)
                 {
-                    if ( PixelsPerUnit != 0 && (Chart.m_dwTypeProp & ChartType.Polar) != 0 )
+                    if ( PixelsPerUnit != 0 && (Chart.m_dwTypeProp & (GalleryProp)ChartType.Polar) != 0 )
                     {
                         double m = Math.Abs(ToScaleValue(BaseMax) - ToScaleValue(BaseMin));
                         if (dSize != 0)

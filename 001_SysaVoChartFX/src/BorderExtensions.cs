@@ -187,6 +187,11 @@ namespace SysaVo.ChartFX
 			}
 		}
 
+		internal int xb
+		{
+			get { return seriesCount; }
+		}
+
 		public int Points
 		{
 			get

@@ -84,7 +84,7 @@ internal sealed partial class ChartDisplayInfo : ScaleInfoBase, IDisplayInfo
 
 		if(!bXData)
 		{
-			if((x.StyleFlags & ScaleFlag.NoZero) != 0)
+			if(((ScaleFlag)x.StyleFlags & ScaleFlag.NoZero) != 0)
 				x.BaseMin = 1;
 			else
 				x.BaseMin = x.ScaleMin;
@@ -94,7 +94,7 @@ internal sealed partial class ChartDisplayInfo : ScaleInfoBase, IDisplayInfo
 			x.BaseMax = x.BaseMin + OwnerChart.dataGrid.pointCount;
 			// An inverted axis swaps the ends instead of negating them, so the span stays
 			// pointCount wide.
-			if((x.StyleFlags & ScaleFlag.Invert) != 0)
+			if(((ScaleFlag)x.StyleFlags & ScaleFlag.Invert) != 0)
 			{
 				double d = x.BaseMin;
 				x.BaseMin = x.BaseMax;
@@ -395,7 +395,7 @@ internal sealed partial class ChartDisplayInfo : ScaleInfoBase, IDisplayInfo
 			m_nLastSer	= nEndCol;
 		}
 
-		if((OwnerChart.axisX.StyleFlags & ScaleFlag.Invert)!=0)
+		if(((ScaleFlag)OwnerChart.axisX.StyleFlags & ScaleFlag.Invert)!=0)
 		{
 			m_xyIncre = -m_xyIncre;
 		}
@@ -436,7 +436,7 @@ internal sealed partial class ChartDisplayInfo : ScaleInfoBase, IDisplayInfo
 
 		string sFormat = "N" + vf.decimals.ToString(OwnerChart.CurrentCulture);
 
-		bool bUsingX = pms != null ? (pms.m_flags & (ushort)CEFlags.UsingX) != 0 : m_bUseXData;
+		bool bUsingX = pms != null ? ((ushort)pms.m_flags & (ushort)CEFlags.UsingX) != 0 : m_bUseXData;
 		if(mask == null)
 		{
 			if((gp & GalleryProp.Stacked) != 0)

@@ -225,7 +225,7 @@ namespace SysaVo.ChartFX
 			
 			// if the client doesn't want to handle it, then we will
 			if(MouseClient != null && MouseClient.OnMouseDown(
-				e.Button, e.X, e.Y, e.Clicks, e.Delta))
+				(MouseButton)e.Button, e.X, e.Y, e.Clicks, e.Delta))
 				return;
 
 			// and finally if its binned we will
@@ -282,7 +282,7 @@ namespace SysaVo.ChartFX
 			}
 
 			if(MouseClient != null)
-				MouseClient.OnMouseMove(e.Button, e.X, e.Y, e.Clicks, e.Delta);
+				MouseClient.OnMouseMove((MouseButton)e.Button, e.X, e.Y, e.Clicks, e.Delta);
 		}
 
 		protected override void OnMouseUp(MouseEventArgs e)
@@ -301,7 +301,7 @@ namespace SysaVo.ChartFX
 			if(MouseClient != null)
 			{
 				handled = MouseClient.OnMouseUp(
-					e.Button, e.X, e.Y, e.Clicks, e.Delta);
+					(MouseButton)e.Button, e.X, e.Y, e.Clicks, e.Delta);
 				MousePostProcessing();
 			}
 
@@ -909,6 +909,11 @@ namespace SysaVo.ChartFX
 				m_timer.Dispose();
 				m_timer = null;
 			}
+		}
+
+		internal void eu(string toolTipInfo)
+		{
+			SetTipText(toolTipInfo);
 		}
 
 		public void SetTipText(string toolTipInfo)

@@ -211,7 +211,7 @@ namespace SysaVo.ChartFX
 
 		bool IUIObject.MouseTrack(int x, int y)
 		{
-			if (this.chart.AllowDrag && (this.displayInfo.m_dwTypeProp & ChartStyle.Draggable) != 0)
+			if (this.chart.AllowDrag && (this.displayInfo.m_dwTypeProp & (GalleryProp)ChartStyle.Draggable) != 0)
 			{
 				return this.bounds.Contains(x, y);
 			}

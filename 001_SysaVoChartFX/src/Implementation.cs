@@ -47,6 +47,57 @@ namespace SysaVo.ChartFX
 		internal void Reset()
 		{
 		}
+
+		internal void BeginTrack(int x, int y)
+		{
+			startPoint = new Point(x, y);
+			legendPos = nArrowDown;
+		}
+
+		internal void km(int x, int y)
+		{
+			BeginTrack(x, y);
+		}
+
+		internal bool Track(int x, int y)
+		{
+			return UpdatePosition(x, y);
+		}
+
+		internal int TrackPosition { get { return nArrowDown; } }
+
+		internal void EndTrack()
+		{
+			legendPos = nArrowDown;
+		}
+
+		/// <summary>
+		/// Paints the track in rc and its thumb, which is the visible fraction of the track long and
+		/// stands at pos of max.
+		/// </summary>
+		internal void kp(IGraphicsEx gx, SliderFlags f, Color back, Color line, ref Rectangle rc, double visible, int pos, int max)
+		{
+			flags = f;
+			rectAll = rc;
+			maxPos = Math.Max(max, 0);
+			nArrowDown = Math.Min(Math.Max(pos, 0), maxPos);
+			bool isHorz = (flags & SliderFlags.Horizontal) != 0;
+			int measure = isHorz ? rc.Width : rc.Height;
+			nArrowUp = Math.Max(HandleSize, (int)((measure - 3) * Math.Min(Math.Max(visible, 0.0), 1.0)));
+			int offset = maxPos == 0 ? 0 : Math.Max(measure - 3 - nArrowUp, 0) * nArrowDown / maxPos;
+			if (isHorz)
+				rectArrow = new Rectangle(rc.X + 1 + offset, rc.Y + 1, nArrowUp, rc.Height - 2);
+			else if ((flags & SliderFlags.Inverted) != 0)
+				rectArrow = new Rectangle(rc.X + 1, rc.Y + 1 + offset, rc.Width - 2, nArrowUp);
+			else
+				rectArrow = new Rectangle(rc.X + 1, rc.Bottom - 2 - offset - nArrowUp, rc.Width - 2, nArrowUp);
+			using (Brush brush = new SolidBrush(back))
+				gx.FillRectangle(brush, rc);
+			using (Pen pen = new Pen(line))
+				gx.DrawRectangle(pen, rc.X, rc.Y, rc.Width - 1, rc.Height - 1);
+			using (Brush brush = new SolidBrush(line))
+				gx.FillRectangle(brush, rectArrow);
+		}
 		
 		internal int Position { get { return nArrowDown; } }
 		internal Rectangle TrackBounds { get { return rectAll; } }
@@ -57,7 +108,7 @@ namespace SysaVo.ChartFX
 			Horizontal = 1,
 			Secondary = 2,
 			Inverted = 4,
-			X1L = 8,
+			X1L = 9,
 		}
 	}
 

@@ -203,7 +203,7 @@ namespace SysaVo.ChartFX
 			pa.Serialize("Color", ref m_color, Color.Empty);
 			// Older files hold only a border colour, while newer ones hold a full Line plus its 3D
 			// effect.
-			if (pa.FileVersion < FileFormat.CFX5)
+			if (pa.FileVersion < (int)FileFormat.CFX5)
 				pa.Serialize("BorderColor", ref m_line.LineSettings.Color, Color.Empty);
 			else
 			{
@@ -215,7 +215,7 @@ namespace SysaVo.ChartFX
 			
 			// The alternate colour and the pattern exist only from CFX504 on, so older files keep
 			// the constructor defaults.
-			if (pa.FileVersion >= FileFormat.CFX504)
+			if (pa.FileVersion >= (int)FileFormat.CFX504)
 			{
 				pa.Serialize("AlternateColor", ref m_alternateColor, Color.Empty);
 				m_pattern = (System.Drawing.Drawing2D.HatchStyle)pa.Serialize("Pattern", m_pattern, (System.Drawing.Drawing2D.HatchStyle)(-1));

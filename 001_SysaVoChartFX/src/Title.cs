@@ -23,6 +23,11 @@ namespace SysaVo.ChartFX
 		internal TitleFlag StateFlags;
 		internal Size Margins;
 		internal string Link;
+
+		internal string ShortTitle
+		{
+			get { return Caption; }
+		}
 		Rectangle m_rcObjPoly;
 		int m_nPosition;
 		bool m_bPostback;

@@ -174,6 +174,21 @@ namespace SysaVo.ChartFX
 			return ret;
 		}
 
+		internal String HF( double v )
+		{
+			return FormatValue( v );
+		}
+
+		internal double HG( String str )
+		{
+			return ParseValue( str );
+		}
+
+		internal bool aky
+		{
+			get { return IsNumericFormat; }
+		}
+
 		internal double ParseValue( String str )
 		{
 			switch ( format )

@@ -92,10 +92,10 @@ namespace SysaVo.ChartFX.Borders {
 					this.SizeRect = ReadRect (g);
 					this.Pieces = ReadPieces (g);
 					this.ClipInset = ReadRect (g);
-					int n = g.GetInteger ();
-					if (n != 0) {
-						this.Elements = new AdornmentSlot[n];
-						for (int j = 0; j < n; j ++)
+					int nElements = g.GetInteger ();
+					if (nElements != 0) {
+						this.Elements = new AdornmentSlot[nElements];
+						for (int j = 0; j < nElements; j ++)
 							this.Elements[j] = new AdornmentSlot(g);
 					}
 					if ((this.Options & BorderFlags.Inner) != 0) {

@@ -546,6 +546,8 @@ Public Class frmRemoteInterface
     '            is not a recognized command code.
     '**************************************************************************
     Private Function ParseInputData(ByVal inData As String) As Int32
+        'The parameter keeps its case: a file name may need it
+        Dim origData As String = inData
         inData = inData.ToUpper
         Dim cmdNumber As Int32 = -1
         param = "NONE"
@@ -605,7 +607,7 @@ Public Class frmRemoteInterface
             hasParam = False
         End If
         If hasParam Then
-            param = inData.Substring(k)
+            param = origData.Substring(k)
             param = param.Trim(" "c)
             param = param.Trim(Chr(10))
         End If
@@ -813,6 +815,12 @@ Public Class frmRemoteInterface
     ' Parameters:  s - A string containing the message to put on the monitor
     '**************************************************************************
     Private Sub WriteToMonitor(ByVal s As String)
+
+        'The server thread writes here too: the text box is changed on its own thread
+        If txtMonitor.InvokeRequired Then
+            txtMonitor.BeginInvoke(New Action(Of String)(AddressOf WriteToMonitor), s)
+            Return
+        End If
 
         Try
             Monitor.Enter(Me)

@@ -7,7 +7,6 @@ using System.Windows.Forms;
 using System.Security.Permissions;
 
 using Infragistics.Win; 
-using Infragistics.Win.Design;
 using Infragistics.Shared;
 
 namespace Infragistics.Win.UltraWinEditors

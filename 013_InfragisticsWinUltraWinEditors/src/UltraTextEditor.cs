@@ -6,7 +6,6 @@ using System.Windows.Forms;
 using System.Windows.Forms.Design;
 using Infragistics.Shared;
 using Infragistics.Win;
-using Infragistics.Win.Design;
 using System.Globalization;
 
 namespace Infragistics.Win.UltraWinEditors
@@ -244,7 +243,7 @@ namespace Infragistics.Win.UltraWinEditors
 				IProvidesEmbeddableEditor _this = 
 					(IProvidesEmbeddableEditor)this;
 
-				return _this != null ? _this.ProvidedEditor :
+				return _this != null ? this.ProvidedEditor :
 					null;
 			}
 		}

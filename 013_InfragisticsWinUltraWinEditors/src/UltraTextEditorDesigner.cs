@@ -13,7 +13,6 @@ namespace Infragistics.Win.UltraWinEditors
     #region From Infragistics
 
     using Infragistics.Shared;
-    using Infragistics.Win.Design;
 
     #endregion // From Infragistics
 

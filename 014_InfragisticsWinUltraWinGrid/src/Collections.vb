@@ -100,7 +100,7 @@ Public Class ColumnsCollection
 
             column = e.Current
 
-            RemoveHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+            RemoveHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
             column.Dispose()
         Loop
@@ -217,7 +217,7 @@ Public Class ColumnsCollection
         ' Connect the sub object to receive property change
         ' notifications.
         '
-        AddHandler newColumn.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler newColumn.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         ' Notify the collection that changes have occured to it.
         '
@@ -267,7 +267,7 @@ Public Class ColumnsCollection
         ' Connect the sub object to receive property change
         ' notifications.
         '
-        AddHandler newColumn.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler newColumn.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         ' Notify the collection that changes have occured to it.
         '
@@ -294,7 +294,7 @@ Public Class ColumnsCollection
         ' Connect the sub object to receive property change
         ' notifications.
         '
-        AddHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         Me.InsertColumn(index, column)
 
@@ -314,7 +314,7 @@ Public Class ColumnsCollection
         ' Connect the sub object to receive property change
         ' notifications.
         '
-        AddHandler newColumn.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler newColumn.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         ' Notify the collection that changes have occured to it.
         '
@@ -332,7 +332,7 @@ Public Class ColumnsCollection
         ' Connect the sub object to receive property change
         ' notifications.
         '
-        AddHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         Return MyBase.InternalAdd(column)
     End Function
@@ -341,7 +341,7 @@ Public Class ColumnsCollection
 
         MyBase.InternalInsert(index, column)
 
-        AddHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
     End Sub
 
     Public ReadOnly Property BoundColumnsCount() As Int32
@@ -402,7 +402,7 @@ Public Class ColumnsCollection
         MyBase.InternalRemoveAt(index)
 
         If (Not column Is Nothing) Then
-            RemoveHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+            RemoveHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
             Me.NotifyPropChange(PropertyIds.Remove)
         End If
@@ -419,7 +419,7 @@ Public Class ColumnsCollection
         Do While e.MoveNext()
             column = e.Current
 
-            RemoveHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+            RemoveHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
         Loop
 
         MyBase.InternalClear()
@@ -441,7 +441,7 @@ Public Class ColumnsCollection
         ' Start from the end of the collection and remove unbound columns
         '
         Do While Me.Count > 0 AndAlso Not Me(Me.Count - 1).IsBound
-            RemoveHandler Me.Item(Me.Count - 1).SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+            RemoveHandler Me.Item(Me.Count - 1).SubObjectPropChanged, Me.SubObjectPropChangeHandler
             ' The band is notified once per column, before that column is removed.
             Me.Band.NotifyColumnsChange()
 
@@ -521,7 +521,7 @@ Public Class ColumnsCollection
         Do While e.MoveNext()
             column = e.Current
 
-            RemoveHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+            RemoveHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             column.Dispose()
         Loop
 
@@ -610,7 +610,7 @@ Public Class ColumnsCollection
 
         destCol.CopyFrom(column, propCategory)
 
-        AddHandler destCol.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        AddHandler destCol.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         Me.AddColumn(destCol)
     End Sub
@@ -641,7 +641,7 @@ Public Class ColumnsCollection
 
         ' disconnect the sub object from property change notifictions
         '
-        RemoveHandler column.SubObjectPropChanged, New PropChangeEventHandler(AddressOf Me.SubObjectPropChangeHandler)
+        RemoveHandler column.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         MyBase.InternalRemove(column)
 

@@ -24,7 +24,7 @@ Public NotInheritable Class ColumnHeader
 
         If Me._column IsNot Nothing Then
             ' Column property changes reach OnSubObjectPropChanged through this subscription.
-            AddHandler Me._column.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+            AddHandler Me._column.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
         End If
     End Sub
 
@@ -692,7 +692,7 @@ Public NotInheritable Class ColumnHeader
 #Region "HitTestHeader"
 
     Friend Overrides Function HitTestHeader(ByVal dragStrategy As DropTargetItem, ByVal point As System.Drawing.Point) As Boolean
-        Dim csrs As ColScrollRegionsCollection = Me.Column.Layout.GetColScrollRegions(False)
+        Dim csrs As ColScrollRegionsCollection = Me.Column.Layout.GetColScrollRegionsSynced(False)
         Dim csrNeeded As ColScrollRegion
         Dim csrCurr As ColScrollRegion
 

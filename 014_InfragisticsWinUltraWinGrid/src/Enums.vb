@@ -221,6 +221,7 @@ Public Enum ClippingOverride
     [Auto] = 0
     Yes = 1
     No = 2
+    [Default] = [Auto]
 End Enum
 
 ''' <summary>

@@ -267,7 +267,7 @@ Friend MustInherit Class GridScrollEngine
 
 				' A header partly scrolled off the left edge is still included.
 				If xPos + header.Extent >= pos Then
-					newHeader = region.VisibleHeaders.CreateVisibleHeader()
+					newHeader = region.VisibleHeaders.AcquireVisibleHeader()
 					newHeader.AssignHeader(header, xPos)
 					region.VisibleHeaders.AddVisibleHeader(newHeader)
 

@@ -284,7 +284,7 @@ Public MustInherit Class HeaderBase
 		Get
 			If Me.appHolder Is Nothing Then
 				Me.appHolder = New AppearanceHolder
-				AddHandler Me.appHolder.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+				AddHandler Me.appHolder.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
 			End If
 
 			' The collection is re-pointed on every read so the holder follows the band's
@@ -301,7 +301,7 @@ Public MustInherit Class HeaderBase
 			If Me.appHolder Is Nothing OrElse (Not Me.appHolder.HasAppearance) OrElse Me.appHolder.Appearance IsNot Value Then
 				If Me.appHolder Is Nothing Then
 					Me.appHolder = New AppearanceHolder
-					AddHandler Me.appHolder.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+					AddHandler Me.appHolder.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
 				End If
 
 				If Not Me.Band Is Nothing AndAlso Not Me.Band.Layout Is Nothing Then
@@ -541,7 +541,7 @@ Public MustInherit Class HeaderBase
 		If Not Me.appHolder Is Nothing Then
 
 			' Unwire from appearance subobject prop change notifications
-			RemoveHandler Me.appHolder.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+			RemoveHandler Me.appHolder.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
 
 			Me.appHolder.Reset()
 			Me.appHolder = Nothing

@@ -187,7 +187,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 	Private Function AddHelper(regionScroll As RowScrollRegion) As Int32
 		' Every stored region forwards its property changes to this collection. Code that
 		' removes a region must also remove this handler.
-		AddHandler regionScroll.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+		AddHandler regionScroll.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
 		Dim index As Int32 = MyBase.InternalAdd(regionScroll)
 		Return index
@@ -211,7 +211,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 
 			' Unhook before disposing so a disposing region raises nothing into this
 			' collection.
-			RemoveHandler scrollRegion.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			RemoveHandler scrollRegion.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
 			scrollRegion.Dispose()
 		Loop
@@ -284,7 +284,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 			' Regions restored from a stream get their layout and change handler only here.
 			Me(i).InitLayout(Me)
 
-			AddHandler Me(i).SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			AddHandler Me(i).SubObjectPropChanged, Me.SubObjectPropChangeHandler
 		Next
 	End Sub
 
@@ -596,7 +596,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 			' Added straight to the list, so the handler is attached here by hand.
 			Me.List.Add(ti)
 
-			AddHandler ti.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			AddHandler ti.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
 		End If
 
@@ -764,7 +764,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 		' indices still to visit stay valid.
 		For i As Integer = Me.List.Count - 1 To 1 Step -1
 			Dim rowScrollRegion As RowScrollRegion = DirectCast(Me.List(i), RowScrollRegion)
-			RemoveHandler rowScrollRegion.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			RemoveHandler rowScrollRegion.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
 			rowScrollRegion.Dispose()
 			MyBase.InternalRemove(rowScrollRegion)

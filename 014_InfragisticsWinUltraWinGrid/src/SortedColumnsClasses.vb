@@ -77,7 +77,7 @@ Public Class SortedColumnsCollection
        ' Adds the column without firing events and hooks its property changed notifications
        Friend Function AttachAndAdd( ByVal column As UltraGridColumn) As Integer
 
-           AddHandler column.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+           AddHandler column.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
 
            Return MyBase.InternalAdd(column)
        End Function
@@ -415,7 +415,7 @@ Public Class SortedColumnsCollection
            End If
 
            ' hook property changed notifications
-           AddHandler column.SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+           AddHandler column.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
 
            ' if index is <= last group by position then
            ' it is a groupBy column
@@ -600,7 +600,7 @@ Public Class SortedColumnsCollection
            For i As Integer = 0 To Me.Count - 1
                Me(i).AssignBand(Me._band, False)
                ' Hook the property changed notifications of the column
-               AddHandler Me(i).SubObjectPropChanged, AddressOf MyBase.SubObjectPropChangeHandler
+               AddHandler Me(i).SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
            Next
 
        End Sub

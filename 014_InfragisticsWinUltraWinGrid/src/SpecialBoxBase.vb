@@ -235,7 +235,7 @@ Public MustInherit Class SpecialBoxBase
 		' The handler is removed before Reset, so anything Reset raises is not routed back
 		' into a box that is being disposed.
 		If Not Me.appearanceHolderValue Is Nothing Then
-			RemoveHandler Me.appearanceHolderValue.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			RemoveHandler Me.appearanceHolderValue.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			Me.appearanceHolderValue.Reset()
 			Me.appearanceHolderValue = Nothing
 		End If
@@ -664,7 +664,7 @@ Public MustInherit Class SpecialBoxBase
 			' layout's Appearances on every read.
 			If Me.appearanceHolderValue Is Nothing Then
 				Me.appearanceHolderValue = New AppearanceHolder
-				AddHandler Me.appearanceHolderValue.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+				AddHandler Me.appearanceHolderValue.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			End If
 
 			If Not Me.Layout Is Nothing Then
@@ -679,7 +679,7 @@ Public MustInherit Class SpecialBoxBase
 			If Nothing Is Me.appearanceHolderValue OrElse Not Me.appearanceHolderValue.HasAppearance OrElse Me.appearanceHolderValue.Appearance IsNot Value Then
 				If Nothing Is Me.appearanceHolderValue Then
 					Me.appearanceHolderValue = New AppearanceHolder
-					AddHandler Me.appearanceHolderValue.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+					AddHandler Me.appearanceHolderValue.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 				End If
 
 				If Not Me.Layout Is Nothing Then
@@ -894,7 +894,7 @@ Public NotInheritable Class AddNewBox
 
 		' Uses the same unhook-then-reset order as the base class, here for the button holder.
 		If Not Me.buttonAppearanceHolder Is Nothing Then
-			RemoveHandler Me.buttonAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+			RemoveHandler Me.buttonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			Me.buttonAppearanceHolder.Reset()
 			Me.buttonAppearanceHolder = Nothing
 		End If
@@ -994,7 +994,7 @@ Public NotInheritable Class AddNewBox
 			' HasButtonAppearance to test without creating a holder.
 			If Me.buttonAppearanceHolder Is Nothing Then
 				Me.buttonAppearanceHolder = New AppearanceHolder
-				AddHandler Me.buttonAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+				AddHandler Me.buttonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			End If
 
 			If Not Me.Layout Is Nothing Then
@@ -1009,7 +1009,7 @@ Public NotInheritable Class AddNewBox
 			If Nothing Is Me.buttonAppearanceHolder OrElse Not Me.buttonAppearanceHolder.HasAppearance OrElse Me.buttonAppearanceHolder.Appearance IsNot Value Then
 				If Nothing Is Me.buttonAppearanceHolder Then
 					Me.buttonAppearanceHolder = New AppearanceHolder
-					AddHandler Me.buttonAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+					AddHandler Me.buttonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 				End If
 
 				If Not Me.Layout Is Nothing Then

@@ -635,7 +635,7 @@ Public Class SummarySettings
 			' appearance edits reach OnSubObjectPropChanged.
 			If (Me.appearanceHolder Is Nothing) Then
 				Me.appearanceHolder = New AppearanceHolder()
-				AddHandler Me.appearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+				AddHandler Me.appearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			End If
 
 			' Set the collection if it has changed since the last time
@@ -657,7 +657,7 @@ Public Class SummarySettings
 				' create a new AppearanceHolder if necessary
 				If (Me.appearanceHolder Is Nothing) Then
 					Me.appearanceHolder = New AppearanceHolder()
-					AddHandler Me.appearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+					AddHandler Me.appearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 				End If
 
 				' Set the collection if it has changed since the last time

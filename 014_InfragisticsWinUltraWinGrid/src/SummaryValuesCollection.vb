@@ -174,7 +174,7 @@ Public NotInheritable Class SummaryValuesCollection
             Dim subObject As SubObjectBase = CType(list(i), SubObjectBase)
 
             If subObject IsNot Nothing Then
-                RemoveHandler subObject.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                RemoveHandler subObject.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
         Next i
 
@@ -196,7 +196,7 @@ Public NotInheritable Class SummaryValuesCollection
 
         If item IsNot Nothing Then
             ' Unhook first so the removed value no longer notifies this collection.
-            RemoveHandler item.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+            RemoveHandler item.SubObjectPropChanged, Me.SubObjectPropChangeHandler
         End If
 
         Me.InternalRemove(CType(item, SubObjectBase))
@@ -213,7 +213,7 @@ Public NotInheritable Class SummaryValuesCollection
 
         Dim item As New SummaryValue(Me, summarySetting)
         ' Subscribed so property changes on the value reach this collection.
-        AddHandler item.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+        AddHandler item.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 
         Me.InternalInsert(index, CType(item, SubObjectBase))
     End Sub

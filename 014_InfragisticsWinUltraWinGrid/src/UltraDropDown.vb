@@ -187,7 +187,7 @@ Public Class UltraDropDown
         If Me.FirstDraw Then
             Me.ResetFirstDrawFlag()
 
-            Me.DisplayLayout.GetColScrollRegions(True).DirtyMetrics()
+            Me.DisplayLayout.GetColScrollRegionsSynced(True).DirtyMetrics()
         End If
 
         MyBase.OnPaint(pe)

@@ -386,7 +386,7 @@ Partial Public Class UltraGridColumn
         ' remove subobject listeners
         '
         If Me._header IsNot Nothing Then
-            RemoveHandler Me._header.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+            RemoveHandler Me._header.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             ' The header and the combo editor are disposed with the column; the appearance
             ' holders are only reset.
             DirectCast(Me._header, DisposableObject).Dispose()
@@ -394,13 +394,13 @@ Partial Public Class UltraGridColumn
         End If
 
         If Me._cellAppearanceHolder IsNot Nothing Then
-            RemoveHandler Me._cellAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+            RemoveHandler Me._cellAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             Me._cellAppearanceHolder.Reset()
             Me._cellAppearanceHolder = Nothing
         End If
 
         If Me._maskLiteralsAppearanceHolder IsNot Nothing Then
-            RemoveHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+            RemoveHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             Me._maskLiteralsAppearanceHolder.Reset()
             Me._maskLiteralsAppearanceHolder = Nothing
         End If
@@ -621,7 +621,7 @@ Partial Public Class UltraGridColumn
 
                 ' hook up subobject property changes
                 '
-                AddHandler Me._header.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                AddHandler Me._header.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
 
             Return Me._header
@@ -1192,7 +1192,7 @@ Partial Public Class UltraGridColumn
 
                 ' hook up subobject property changes
                 '
-                AddHandler Me._cellAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                AddHandler Me._cellAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
 
             ' Set the collection that the appearance holder should create the appearance from.
@@ -1212,7 +1212,7 @@ Partial Public Class UltraGridColumn
 
                 If Me._cellAppearanceHolder Is Nothing Then
                     Me._cellAppearanceHolder = New AppearanceHolder()
-                    AddHandler Me._cellAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                    AddHandler Me._cellAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
                 End If
 
                 If Me.Layout IsNot Nothing Then
@@ -1235,7 +1235,7 @@ Partial Public Class UltraGridColumn
 
                 ' hook up subobject property changes
                 '
-                AddHandler Me._cellButtonAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                AddHandler Me._cellButtonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
 
             If Me.Layout IsNot Nothing Then
@@ -1251,7 +1251,7 @@ Partial Public Class UltraGridColumn
 
                 If Me._cellButtonAppearanceHolder Is Nothing Then
                     Me._cellButtonAppearanceHolder = New AppearanceHolder()
-                    AddHandler Me._cellButtonAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                    AddHandler Me._cellButtonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
                 End If
 
                 If Me.Layout IsNot Nothing Then
@@ -1385,13 +1385,13 @@ Partial Public Class UltraGridColumn
                 ' current list's changes are forwarded.
                 If Me._valueList IsNot Nothing AndAlso TypeOf Me._valueList Is ValueList Then
                     Dim oldValueList As ValueList = DirectCast(Me._valueList, ValueList)
-                    RemoveHandler oldValueList.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                    RemoveHandler oldValueList.SubObjectPropChanged, Me.SubObjectPropChangeHandler
                 End If
 
                 Me._valueList = Value
 
                 If newValueList IsNot Nothing Then
-                    AddHandler newValueList.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                    AddHandler newValueList.SubObjectPropChanged, Me.SubObjectPropChangeHandler
                 End If
 
                 Me.MarkEditorDirty()
@@ -2175,7 +2175,7 @@ Partial Public Class UltraGridColumn
 
                 ' hook up subobject property changes
                 '
-                AddHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                AddHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
 
             If Me.Layout IsNot Nothing Then
@@ -2191,7 +2191,7 @@ Partial Public Class UltraGridColumn
 
                 If Me._maskLiteralsAppearanceHolder Is Nothing Then
                     Me._maskLiteralsAppearanceHolder = New AppearanceHolder()
-                    AddHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                    AddHandler Me._maskLiteralsAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
                 End If
 
                 If Me.Layout IsNot Nothing Then

@@ -616,7 +616,7 @@ Partial Public Class UltraGridGroup
 #Region "RefreshColumnLists"
     Friend Sub RefreshColumnLists()
         Me.bandInternal.Layout.SynchronizedColListsDirty = False
-        Me.bandInternal.Layout.GetColScrollRegions(False).DirtyVisibleRegion()
+        Me.bandInternal.Layout.GetColScrollRegionsSynced(False).DirtyVisibleRegion()
     End Sub
 
 #End Region 'RefreshColumnLists
@@ -1654,8 +1654,8 @@ Partial Public Class UltraGridGroup
         Me.Band.Layout.SynchronizedColListsDirty = True
         Me.Band.Layout.InvalidateColScrollRegions(False)
 
-        If Not Me.Band.Layout.GetColScrollRegions(False) Is Nothing Then
-            Me.Band.Layout.GetColScrollRegions(False).DirtyVisibleRegion()
+        If Not Me.Band.Layout.GetColScrollRegionsSynced(False) Is Nothing Then
+            Me.Band.Layout.GetColScrollRegionsSynced(False).DirtyVisibleRegion()
         End If
 
         ' Notify the after position changed event listeners.

@@ -69,7 +69,7 @@ Public Class VisibleRow
     Friend Sub DetachRowChangeHandler()
         If Me.m_fixed Then
             If Not (Me.m_row Is Nothing) Then
-                RemoveHandler Me.m_row.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+                RemoveHandler Me.m_row.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
             Me.m_fixed = False
         End If
@@ -134,7 +134,7 @@ Public Class VisibleRow
 
             ' m_fixed records the subscription so it is removed before this object is reassigned
             ' or cached.
-            AddHandler Me.m_row.SubObjectPropChanged, AddressOf Me.SubObjectPropChangeHandler
+            AddHandler Me.m_row.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             Me.m_fixed = True
         Else
 

@@ -193,10 +193,17 @@ namespace Miroria.WirelessChEmulator
             return default(double);
         }
 
+        // The form Visual Basic callers use.
+        public double CorrelationParam(int index)
+        {
+            return get_CorrelationParam(index);
+        }
+
+        [System.Runtime.CompilerServices.IndexerName("AWGNCorrParam")]
         public virtual double this[int index]
         {
-            get { NotImplemented("this"); return default(double); }
-            set { NotImplemented("this"); }
+            get { NotImplemented("AWGNCorrParam"); return default(double); }
+            set { NotImplemented("AWGNCorrParam"); }
         }
 	}
 
@@ -231,7 +238,15 @@ namespace Miroria.WirelessChEmulator
 		internal ChannelObj(ChanInputSourceType inputSource, ChanOutputSinkType outputSink, 
                             int numPaths, object upPtr)
 		{
+			_inputSource = inputSource;
+			_outputSink = outputSink;
+			_upPtr = upPtr;
+			_bins = new ParamElement[64];
+			_ccoef = new ParamElement[8];
 		}
+
+		internal ChanInputSourceType _inputSource;
+		internal ChanOutputSinkType _outputSink;
 		internal ChannelObj(int numPaths, object upPtr) 
 		{
 		}
@@ -251,6 +266,12 @@ namespace Miroria.WirelessChEmulator
         public virtual double[] BDDelayBins
         {
             set { NotImplemented("BDDelayBins"); }
+        }
+
+        public virtual double BDDelayBin(int i)
+        {
+            NotImplemented("BDDelayBin");
+            return default(double);
         }
 
         public virtual double BDStateDuration
@@ -289,7 +310,7 @@ namespace Miroria.WirelessChEmulator
 
         public virtual int ChanIndex
         {
-            get { NotImplemented("ChanIndex"); return default(int); }
+            get { return ((Instrument)_upPtr)._channels.List.IndexOf(this); }
         }
 
         public virtual double ChanInputLevel
@@ -381,7 +402,7 @@ namespace Miroria.WirelessChEmulator
 
         public virtual ChanInputSourceType InputSource
         {
-            get { NotImplemented("InputSource"); return default(ChanInputSourceType); }
+            get { return _inputSource; }
         }
 
         public virtual DriverInterferer Interferer
@@ -443,7 +464,7 @@ namespace Miroria.WirelessChEmulator
 
         public virtual int NumPaths
         {
-            get { NotImplemented("NumPaths"); return default(int); }
+            get { return _paths.Count; }
         }
 
         public virtual double OutputLevelOffset
@@ -466,12 +487,12 @@ namespace Miroria.WirelessChEmulator
 
         public virtual ChanOutputSinkType OutputSink
         {
-            get { NotImplemented("OutputSink"); return default(ChanOutputSinkType); }
+            get { return _outputSink; }
         }
 
         public virtual DriverRangeChecker RangeChecker
         {
-            get { NotImplemented("RangeChecker"); return default(DriverRangeChecker); }
+            get { return _channelrangechecker; }
             set { NotImplemented("RangeChecker"); }
         }
 
@@ -488,8 +509,13 @@ namespace Miroria.WirelessChEmulator
 
         public virtual PathObj get_Path(int i)
         {
-            NotImplemented("get_Path");
-            return default(PathObj);
+            return _paths[i];
+        }
+
+        // The form Visual Basic callers use.
+        public PathObj Path(int i)
+        {
+            return get_Path(i);
         }
 
 		internal virtual object UpPtr

@@ -53,10 +53,10 @@ namespace Miroria.WirelessChEmulator {
             set { NotImplemented("SuiteCorrType"); }
         }
 
+        [System.Runtime.CompilerServices.IndexerName("CorrMatrixElem")]
         public virtual double this[int index]
         {
-            get { NotImplemented("this"); return default(double); }
-            set { NotImplemented("this"); }
+            get { NotImplemented("CorrMatrixElem"); return default(double); }
         }
 	}
 }

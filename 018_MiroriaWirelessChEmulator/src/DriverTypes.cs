@@ -48,6 +48,7 @@ namespace Miroria.WirelessChEmulator
         DC1S6 = 37,
         // The names the callers use for the members above.
         RF = RF1,
+        IF = IF1,
         RFInput1 = RF1,
         RFInput2 = RF2,
         IFInput1 = IF1,
@@ -72,6 +73,7 @@ namespace Miroria.WirelessChEmulator
         IF2 = 17,
         // The names the callers use for the members above.
         RF = RF1,
+        IF = IF1,
         RFOutput1 = RF1,
         RFOutput2 = RF2,
         IFOutput1 = IF1,

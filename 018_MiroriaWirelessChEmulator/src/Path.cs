@@ -187,12 +187,12 @@ namespace Miroria.WirelessChEmulator
 
         public virtual int PathIndex
         {
-            get { NotImplemented("PathIndex"); return default(int); }
+            get { return ((ChannelObj)_upPtr)._paths.List.IndexOf(this); }
         }
 
         public virtual Miroria.WirelessChEmulator.Framework.DriverRangeChecker RangeChecker
         {
-            get { NotImplemented("RangeChecker"); return default(Miroria.WirelessChEmulator.Framework.DriverRangeChecker); }
+            get { return _pathrangechecker; }
             set { NotImplemented("RangeChecker"); }
         }
 

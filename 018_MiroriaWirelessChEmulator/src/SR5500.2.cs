@@ -339,7 +339,7 @@ namespace Miroria.WirelessChEmulator
 
 		[EditorBrowsable(EditorBrowsableState.Advanced)]public override object ConvertCmdRcvd(Framework.ParamElement P, string str)
 		{
-			return null;
+			return SR5500Params.Parse(P, str);
 		}
 
 		//------------------------------------------------------------------
@@ -695,15 +695,7 @@ namespace Miroria.WirelessChEmulator
             }
 		}
 
-        public virtual void EnqueueDirtyParams()
-        {
-            NotImplemented("EnqueueDirtyParams");
-        }
 
-        public virtual void ExposeAndSendDirtyParams()
-        {
-            NotImplemented("ExposeAndSendDirtyParams");
-        }
 
         public virtual void FillChanIntDetails()
         {
@@ -725,10 +717,6 @@ namespace Miroria.WirelessChEmulator
             NotImplemented("HaveChanRelPowCombineDetailsChanged");
         }
 
-        public virtual void Init5500()
-        {
-            NotImplemented("Init5500");
-        }
 
         public virtual void Init5500WithoutFailure()
         {
@@ -740,35 +728,9 @@ namespace Miroria.WirelessChEmulator
             get { return _instrOptions; }
         }
 
-        public virtual void PerformErrorCheck(System.Array[] retvals)
-        {
-            NotImplemented("PerformErrorCheck");
-        }
 
-        public virtual void QueryInstrOptions()
-        {
-            NotImplemented("QueryInstrOptions");
-        }
 
-        public virtual void RecoverRTThread( System.Object obj, System.EventArgs args)
-        {
-            NotImplemented("RecoverRTThread");
-        }
 
-        public virtual void StartRTServer()
-        {
-            NotImplemented("StartRTServer");
-        }
-
-        public virtual void UnInit5500()
-        {
-            NotImplemented("UnInit5500");
-        }
-
-        public virtual void UpdateFreqModeRangeChanges()
-        {
-            NotImplemented("UpdateFreqModeRangeChanges");
-        }
 
         public static SR5500 LoadConfigFile(string fileName, string instrHandle)
         {
@@ -788,7 +750,8 @@ namespace Miroria.WirelessChEmulator
 
         public static void LoadConfigFile(Instrument instr, Stream strm, string instrHandle)
         {
-            throw new FeatureAbsentException("LoadConfigFile");
+            MiroriaSystemSchema sch = ReadConfig(strm);
+            ((SR5500)instr).ApplyConfig(FindInstrument(sch, instrHandle));
         }
 
         internal static SR5500 TestLoadConfigFile(SR5500 instr, Stream strm, string instrHandle)
@@ -812,7 +775,109 @@ namespace Miroria.WirelessChEmulator
         [ComVisible(false)]
         public void SaveConfigFile(Stream strm, string instrHandle, MiroriaSystemSchema sch, bool keepRTServer)
         {
-            NotImplemented("SaveConfigFile");
+            WriteConfig(strm, instrHandle, sch);
+        }
+
+        /// <summary>
+        /// A unit on its own, not yet connected: its link (prompt "SR5500>"), its channel list and
+        /// the parts that hold its functions. The parameter database starts empty.
+        /// </summary>
+        public SR5500()
+        {
+            paramDB = SR5500Params.Create(SR5500Params.Unit, this);
+            _channels = new SR5500ChannelList();
+            _channels.UpPtr = this;
+            base._channels = _channels;
+            _comm = new Miroria.Communication.DriverComm("SR5500>");
+            _comm.UpPtr = this;
+            _comm.OnInstrumentPreConnect = new Miroria.Communication.InstrumentPreConnectDelegate(PreConnect5500);
+            _comm.OnInstrumentInit = new Miroria.Communication.InstrumentInitDelegate(Init5500);
+            _comm.OnInstrumentUnInit = new Miroria.Communication.InstrumentUnInitDelegate(UnInit5500);
+            _comm.OnInstrumentPostDisconnect = new Miroria.Communication.InstrumentPostDisconnectDelegate(PostDisconnect5500);
+            _identity = new SR5500DriverIdentity();
+            _identity.UpPtr = this;
+            _operation = new SR5500DriverOperation();
+            _operation.UpPtr = this;
+            _utility = new SR5500DriverUtility();
+            _utility.UpPtr = this;
+            _rangechecker = new DriverRangeChecker(true, this, paramDB);
+            Miroria.WirelessChEmulator.RealTime.SR5500DriverRealTime realTime = new Miroria.WirelessChEmulator.RealTime.SR5500DriverRealTime();
+            realTime._upPtr = this;
+            _realTime = realTime;
+            _realTime._upPtr = this;
+            _emulation = new SR5500DriverEmulation(this);
+            _dee = new SR5500DriverDEE(this);
+            _correlation = new SR5500DriverCorrelation();
+            _correlation._upPtr = this;
+            _correlation.paramDB = paramDB;
+            _correlation.RangeChecker = _rangechecker;
+            _correlation._CorrParam = new double[8];
+            _instrOptions = new SR5500InstrOptions(this);
+            _asyncCmdInfo = new DriverAutosetCmdInfo();
+            en_US_Locale = new CultureInfo("en-US");
+            autosetInstrCmdEx = new ArrayList();
+        }
+
+        public override void AddChannel(ChanInputSourceType inputSource, ChanOutputSinkType outputSink, int numPaths)
+        {
+            _channels.Add(new SR5500ChannelObj(inputSource, outputSink, numPaths, this));
+        }
+
+        public override void ClearChannels()
+        {
+            _channels.Clear();
+        }
+
+        /// <summary>
+        /// Called whenever the channel list changes: rebuilds the channel configuration (three
+        /// bytes a channel) and the channel structure the real-time part reads, and sends the new
+        /// state to a connected unit.
+        /// </summary>
+        public override void ConfigureChannels()
+        {
+            ArrayList structure = new ArrayList();
+            byte[] buf = new byte[_channels.Count * 3];
+            for (int i = 0; i < _channels.Count; i++)
+            {
+                ChannelObj ch = _channels[i];
+                ch.ConfigurePaths();
+                ch.CreateChannelConfCmd(i, buf);
+                structure.Add(new ChannelInfo(ch.InputSource, ch.OutputSink, ch.NumPaths, 0, 0, false, 0, 0, false));
+            }
+            _cConBuf = buf;
+            chanStructure = structure;
+            _chanConfigHasChanged = true;
+            CheckAndSendChannels();
+        }
+
+        /// <summary>
+        /// The options the unit reported (SR5500InstrOptions).
+        /// </summary>
+        public override bool IsExtFreqRangeAvailable
+        {
+            [return: MarshalAs(UnmanagedType.VariantBool)]
+            get { return _instrOptions.IsExtFreqRangeAvailable; }
+            [param: MarshalAs(UnmanagedType.VariantBool)]
+            set { _instrOptions._isExtFreqRangeAvailable = value; }
+        }
+
+        public override bool IsMidFreqRangeAvailable
+        {
+            [return: MarshalAs(UnmanagedType.VariantBool)]
+            get { return _instrOptions.IsMidFreqRangeAvailable; }
+        }
+
+        public static void ValidateConfigFile(string fileName)
+        {
+            using (FileStream strm = new FileStream(fileName, FileMode.Open, FileAccess.Read))
+            {
+                ValidateConfigFile(strm);
+            }
+        }
+
+        public static void ValidateConfigFile(Stream strm)
+        {
+            ReadConfig(strm);
         }
 	} // end class SR5500
 	#endregion

@@ -11,7 +11,7 @@ namespace Miroria.WirelessChEmulator {
 	/// Base class (interface-implementing part) of SR5500ChannelObj.
 	/// </summary>
 	[ClassInterface(ClassInterfaceType.None)]
-	public class SR5500ChannelObj : ChannelObj, _SR5500ChannelObj{
+	public partial class SR5500ChannelObj : ChannelObj, _SR5500ChannelObj{
 		// INTERNAL
 		internal PathList _paths;
 
@@ -30,7 +30,7 @@ namespace Miroria.WirelessChEmulator {
 
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		public override object ConvertCmdRcvd(ParamElement P, string str){
-			return null;
+			return SR5500Params.Parse(P, str);
 		}
 
 		[EditorBrowsable(EditorBrowsableState.Never)]
@@ -140,6 +140,7 @@ namespace Miroria.WirelessChEmulator {
 					rC[ctr] = this[ctr];
 				return rC;
 			}
+			set{ SetCorrCoeff(value); }
 		}
 		
 		public override int NumLNPathsEnabled{	
@@ -161,10 +162,6 @@ namespace Miroria.WirelessChEmulator {
             NotImplemented("EnqueueDirtyParams");
         }
 
-        public virtual void UpdateBDPathParams()
-        {
-            NotImplemented("UpdateBDPathParams");
-        }
 	}
 
 	/// <summary>

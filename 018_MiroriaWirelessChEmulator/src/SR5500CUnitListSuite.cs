@@ -9,7 +9,7 @@ namespace Miroria.WirelessChEmulator
 	/// Emulation functions at suite level for the SR5500.
 	/// </summary>
 	[ClassInterface(ClassInterfaceType.None)]
-    public class SR5500DriverSuiteEmulation : DriverSuiteEmulation, _SR5500DriverSuiteEmulation
+    public partial class SR5500DriverSuiteEmulation : DriverSuiteEmulation, _SR5500DriverSuiteEmulation
 	{
 		/// <summary>
 		/// Only passes the owner to the base class; this adds nothing of its own at suite level.

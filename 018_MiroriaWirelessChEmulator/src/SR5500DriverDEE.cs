@@ -14,7 +14,7 @@ using Miroria.WirelessChEmulator.Framework;
 namespace Miroria.WirelessChEmulator {
 	[ComSourceInterfaces("Miroria.WirelessChEmulator.IDEEEvents")]
 	[ClassInterface(ClassInterfaceType.None)]
-public class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
+public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 	{	
 	internal SR5500DriverDEE(object upPtr) : base(upPtr)
 	{
@@ -164,6 +164,10 @@ public class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 				enabled = _isEnabled; 
 				return enabled;
 			}
+			[param:MarshalAs(UnmanagedType.VariantBool)]
+			set{
+				SetEnabled(value);
+			}
 		}
 
 		[return:MarshalAs(UnmanagedType.VariantBool)]
@@ -180,6 +184,9 @@ public class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 
 				f = _ssxFile;
 				return f;
+			}
+			set {
+				LoadSSXFile(value);
 			}
 		}
 

@@ -4,7 +4,7 @@ using System.Runtime.InteropServices;
 
 namespace Miroria.WirelessChEmulator{
 	[ClassInterface(ClassInterfaceType.None)]
-public class SR5500DriverEmulation: DriverEmulation, _SR5500DriverEmulation
+public partial class SR5500DriverEmulation: DriverEmulation, _SR5500DriverEmulation
 {
         private EmulationStateType _emulationState;
 		private System.Threading.Mutex _emulationStateMutex;

@@ -8,7 +8,7 @@ namespace Miroria.WirelessChEmulator
 	/// <summary>
 	/// Summary description for SR5500DriverSuiteCorrelation.
 	/// </summary>
-    public class SR5500DriverSuiteCorrelation : DriverSuiteCorrelation, _SR5500DriverSuiteCorrelation
+    public partial class SR5500DriverSuiteCorrelation : DriverSuiteCorrelation, _SR5500DriverSuiteCorrelation
     {
         /// <summary>
         /// p is 7×8 and aa and ii are 8×8, which bounds solve_rv to at most seven branches. Arrays
@@ -113,6 +113,11 @@ namespace Miroria.WirelessChEmulator
             {
                 return _compVsEnvMode;
             }
+            set
+            {
+                _compVsEnvMode = value;
+                calcIsSuiteCorrValid();
+            }
         }
 
 
@@ -125,11 +130,24 @@ namespace Miroria.WirelessChEmulator
         }
 
 
+        /// <summary>
+        /// Switching between suite-based and instrument-based correlation converts the coefficients
+        /// (SR5500Suite.suiteBasedToInstrumentBased and instrumentBasedToSuiteBased).
+        /// </summary>
         public override SuiteCorrelType SuiteCorrType
         {
             get
             {
                 return _suiteVsInstrType;
+            }
+            set
+            {
+                SR5500Suite suite = (SR5500Suite)_upPtr;
+                if (value == _suiteVsInstrType) return;
+                _suiteVsInstrType = value;
+                suite.resizeCorrMatrixKludge();
+                if (value == SuiteCorrelType.SuiteBased) suite.instrumentBasedToSuiteBased();
+                else suite.suiteBasedToInstrumentBased();
             }
         }
 
@@ -867,9 +885,13 @@ namespace Miroria.WirelessChEmulator
             return _corrMatrix == null ? null : (double[])_corrMatrix.Clone();
         }
 
+        /// <summary>
+        /// The matrix is valid when the suite is in sync and its coefficients can be realised
+        /// together (see IsRealizable).
+        /// </summary>
         internal void calcIsSuiteCorrValid()
         {
-            NotImplemented("calcIsSuiteCorrValid");
+            _suiteCorrValid = NumCorrElements > 0 && _corrMatrix != null && _corrMatrix.Length == NumCorrElements && IsRealizable(_corrMatrix);
         }
 	}
 }

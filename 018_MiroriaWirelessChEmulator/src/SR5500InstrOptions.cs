@@ -91,9 +91,24 @@ namespace Miroria.WirelessChEmulator
             }
         }
 
+        /// <summary>
+        /// Takes back what the unit's options do not allow: an RF frequency mode of a range it
+        /// lacks returns to the lower band, and without the AWGN option the interferers are off.
+        /// </summary>
         internal void AlignStateToOptions()
         {
-            ((SR5500)instrument).NotImplemented("AlignStateToOptions");
+            SR5500 unit = (SR5500)instrument;
+            ParamElement mode = unit.Param(RangeCheckType.SR5500_RFFreqMode);
+            RFFrequencyModeType freqMode = (RFFrequencyModeType)mode.CurrValue;
+            if (freqMode == RFFrequencyModeType.BothUpperBand && !_isExtFreqRangeAvailable
+                || freqMode == RFFrequencyModeType.BothMidBand && !_isMidFreqRangeAvailable)
+            {
+                SR5500.StoreParam(mode, RFFrequencyModeType.BothLowerBand, null);
+                unit.UpdateFreqModeRangeChanges();
+            }
+            if (_isAWGNOptionAvailable) return;
+            for (int i = 0; i < unit.NumChannels; i++)
+                SR5500.StoreParam(((DriverFunction.SR5500DriverInterferer)unit[i].Interferer).Param(RangeCheckType.SR5500_IntMode), InterfererModeType.OFF, null);
         }
 	}
 }

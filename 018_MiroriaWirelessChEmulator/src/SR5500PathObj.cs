@@ -10,7 +10,7 @@ using System.Runtime.InteropServices;
 namespace Miroria.WirelessChEmulator
 {
     [ClassInterface(ClassInterfaceType.None)]
-    public class SR5500PathObj : PathObj, _SR5500PathObj
+    public partial class SR5500PathObj : PathObj, _SR5500PathObj
 	{
         #region Public Members
         /// <summary>
@@ -301,8 +301,7 @@ namespace Miroria.WirelessChEmulator
         [EditorBrowsable(EditorBrowsableState.Never)]
         public override object ConvertCmdRcvd(ParamElement P, string str)
         {
-            // Returns null for every input.
-            return null;
+            return SR5500Params.Parse(P, str);
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]

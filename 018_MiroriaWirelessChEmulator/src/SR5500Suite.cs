@@ -13,7 +13,7 @@ namespace Miroria.WirelessChEmulator
     /// </summary>
     [ComSourceInterfaces("Miroria.WirelessChEmulator.ISuiteEvents")]
     [ClassInterface(ClassInterfaceType.None)]
-    public class SR5500Suite : Suite, _SR5500Suite
+    public partial class SR5500Suite : Suite, _SR5500Suite
     {
         // Positions of the per-unit (C12, C34, C56, C78) elements in the suite correlation matrix.
         private static readonly int[] DiagonalCorrIndices = new int[] { 0, 5, 14, 27 };
@@ -58,6 +58,7 @@ namespace Miroria.WirelessChEmulator
         {
             this._onCoupledParamChange = null;
             this._units = new SR5500UnitList();
+            base._units = this._units;
             this._suiteInSync = false;
             this._emulationSuite = new SR5500DriverSuiteEmulation(this);
             this._deeSuite = new SR5500DriverSuiteDEE(this);
@@ -409,9 +410,21 @@ namespace Miroria.WirelessChEmulator
         internal bool _suiteFileModeSwitch;
         internal bool _suiteFileLoading;
 
+        /// <summary>
+        /// Gives the suite correlation matrix the size the active units call for, keeping the
+        /// coefficients that still fit, and checks it again.
+        /// </summary>
         internal void resizeCorrMatrixKludge()
         {
-            NotImplemented("resizeCorrMatrixKludge");
+            SR5500DriverSuiteCorrelation corr = this._corrSuite as SR5500DriverSuiteCorrelation;
+            int n = corr.NumCorrElements;
+            if (corr._corrMatrix == null || corr._corrMatrix.Length != n)
+            {
+                double[] m = new double[n];
+                if (corr._corrMatrix != null) Array.Copy(corr._corrMatrix, m, Math.Min(n, corr._corrMatrix.Length));
+                corr._corrMatrix = m;
+            }
+            corr.calcIsSuiteCorrValid();
         }
 	}
 }

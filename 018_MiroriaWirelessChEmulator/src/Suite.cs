@@ -60,7 +60,7 @@ namespace Miroria.WirelessChEmulator {
 
         public virtual int NumUnits
         {
-            get { NotImplemented("NumUnits"); return default(int); }
+            get { return _units.Count; }
         }
 
         public virtual void RenumberSystem(int startNum)
@@ -95,12 +95,12 @@ namespace Miroria.WirelessChEmulator {
 
         public virtual DriverSuiteCorrelation SuiteCorrelation
         {
-            get { NotImplemented("SuiteCorrelation"); return default(DriverSuiteCorrelation); }
+            get { return _corrSuite; }
         }
 
         public virtual DriverSuiteDEE SuiteDEE
         {
-            get { NotImplemented("SuiteDEE"); return default(DriverSuiteDEE); }
+            get { return _deeSuite; }
         }
 
         public virtual void SuiteDisconnect()
@@ -110,7 +110,7 @@ namespace Miroria.WirelessChEmulator {
 
         public virtual DriverSuiteEmulation SuiteEmulation
         {
-            get { NotImplemented("SuiteEmulation"); return default(DriverSuiteEmulation); }
+            get { return _emulationSuite; }
         }
 
         public virtual bool Sync()
@@ -130,10 +130,10 @@ namespace Miroria.WirelessChEmulator {
             NotImplemented("Unsync");
         }
 
+        [System.Runtime.CompilerServices.IndexerName("Unit")]
         public virtual Instrument this[int index]
         {
-            get { NotImplemented("this"); return default(Instrument); }
-            set { NotImplemented("this"); }
+            get { return _units[index]; }
         }
 	}
 }

@@ -96,8 +96,7 @@ Partial Public Class frmMain
         m_Fader = objAPIInterface.Fader
         m_HardwareManager = objAPIInterface.HardwareManager
 
-        ' Bound Length - 1 gives exactly Length slots, so 2 hardware entries give indices 0 and 1.
-        ' A Length of 0 gives an empty array, and the loop below then never runs.
+        ' One slot per supported unit, as the hardware manager holds one RealTimeManager per unit.
         ReDim m_RealTimeManager(NUM_OF_UNIT_SUPPORTED - 1)
         For index As Int32 = 0 To m_RealTimeManager.Length - 1
             ' Each slot takes the hardware manager's item at the same index, so slot order follows

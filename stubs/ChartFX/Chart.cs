@@ -13,7 +13,7 @@ using SysaVo.ChartFX.UI;
 
 namespace SysaVo.ChartFX
 {
-	public partial class Chart : Control, IAdornmentHost
+	public partial class Chart : Control, IAdornmentHost, SysaVo.ChartFX.Extensions.IContainerX
 	{
 		internal static ResourceSet sk;
 		internal static ColorPalette to;
@@ -25,24 +25,28 @@ namespace SysaVo.ChartFX
 		internal Axis axisY;
 		internal AxisCollection sr;
 		private SeriesAttributes[] series = new SeriesAttributes[0];
-		private readonly SeriesLegendList serLeg = new SeriesLegendList();
-		private readonly SeriesLegendList serKey = new SeriesLegendList();
+		private LabelList serLeg;
+		private LabelList serKey;
 		private readonly PointAttributesList points;
 		private readonly SeriesAttributesList seriesList;
-		private Gallery gallery = Gallery.Lines;
 		private IBorderAdornment borderObject;
 		private Color insideColor = Color.White;
+		internal CultureInfo sh;
+		internal CultureInfo cultureInfo;
 
 		public Chart()
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			sm = new ChartDisplayInfo(this);
+			styleGeneric = styleChart = new ChartStyleInfo();
 			ss = new ChartSeriesSet(this);
 			axisX = new Axis(false);
 			axisY = new Axis(true);
 			sr = new AxisCollection(sm, axisX, axisY);
 			data = new ChartData(this);
 			points = new PointAttributesList(this);
+			serLeg = new LabelList(sm);
+			serKey = new LabelList(sm);
 			seriesList = new SeriesAttributesList(this);
 			sh = cultureInfo = CultureInfo.CurrentCulture;
 			NSeries = 1;
@@ -67,6 +71,7 @@ namespace SysaVo.ChartFX
 		internal CultureInfo CurrentCulture { get { return sh; } }
 		internal CultureInfo ReferentialCulture { get { return sh; } }
 		internal Color backgroundColor { get { return BackColor; } }
+		internal ChartStyleInfo m_SeriesColors { get { return styleGeneric; } }
 
 		/// <summary>The values: Value(series, point); 1.0E+108 marks a point that is not drawn.</summary>
 		public ChartDataObj Value { get { return data.valuesObj; } }
@@ -85,9 +90,9 @@ namespace SysaVo.ChartFX
 
 		public Axis AxisY { get { return axisY; } }
 
-		public SeriesLegendList SerLeg { get { return serLeg; } }
+		public LabelList SerLeg { get { return serLeg; } }
 
-		public SeriesLegendList SerKey { get { return serKey; } }
+		public LabelList SerKey { get { return serKey; } }
 
 		public bool SerLegBox { get { return serLegBox; } set { serLegBox = value; OnSetProp(SetPropFlag.Legend); } }
 		private bool serLegBox;
@@ -109,13 +114,6 @@ namespace SysaVo.ChartFX
 		{
 			get { return insideColor; }
 			set { insideColor = value; OnSetProp(SetPropFlag.Plot); }
-		}
-
-		/// <summary>The gallery of every series that sets none of its own.</summary>
-		public Gallery Gallery
-		{
-			get { return gallery; }
-			set { gallery = value; OnSetProp(SetPropFlag.Gallery); }
 		}
 
 		public IBorderAdornment BorderObject
@@ -406,9 +404,44 @@ namespace SysaVo.ChartFX
 			CloseData(COD.Values);
 		}
 
+		internal new void OnMouseDown(MouseEventArgs e)
+		{
+			base.OnMouseDown(e);
+		}
+
+		internal new void OnMouseUp(MouseEventArgs e)
+		{
+			base.OnMouseUp(e);
+		}
+
+		internal new void OnMouseMove(MouseEventArgs e)
+		{
+			base.OnMouseMove(e);
+		}
+
+		internal new void OnMouseEnter(EventArgs e)
+		{
+			base.OnMouseEnter(e);
+		}
+
+		internal new void OnMouseLeave(EventArgs e)
+		{
+			base.OnMouseLeave(e);
+		}
+
+		internal new void OnDoubleClick(EventArgs e)
+		{
+			base.OnDoubleClick(e);
+		}
+
 		IFrameAmbient IAdornmentHost.FrameAmbient
 		{
 			get { return null; }
+		}
+
+		/// <summary>The chart has no parts of its own to draw into a border's element slots.</summary>
+		void IAdornmentHost.DrawElement(IGraphicsEx gx, AdornmentElement element, ref Rectangle r)
+		{
 		}
 
 		void IAdornmentHost.OnAdornmentDirty(bool layout, bool repaint)
@@ -457,33 +490,6 @@ namespace SysaVo.ChartFX
 				}
 				return pa;
 			}
-		}
-	}
-
-	/// <summary>Chart.SerLeg(i): the series legends.</summary>
-	public sealed class SeriesLegendList
-	{
-		private readonly System.Collections.Generic.List<string> items = new System.Collections.Generic.List<string>();
-
-		public string this[int index]
-		{
-			get { return index < items.Count ? items[index] : null; }
-			set
-			{
-				while (items.Count <= index)
-					items.Add(null);
-				items[index] = value;
-			}
-		}
-
-		public int Count
-		{
-			get { return items.Count; }
-		}
-
-		internal void Clear()
-		{
-			items.Clear();
 		}
 	}
 }

@@ -8,6 +8,22 @@ using SysaVo.ChartFX.Extensions;
 
 namespace SysaVo.ChartFX
 {
+	/// <summary>The chart parts that a border's artwork has room for.</summary>
+	public enum AdornmentElement
+	{
+		None = 0
+	}
+
+	[Flags]
+	public enum ResourceNameOptions
+	{
+		AbsoluteName = 1,
+		HasLook = 2,
+		HasNoId = 4,
+		Numbered = 8,
+		ReplaceExtension = 16
+	}
+
 	[Flags]
 	public enum ACCUMFLAG
 	{
@@ -18,17 +34,43 @@ namespace SysaVo.ChartFX
 		PERCENTAGE = 16
 	}
 
-	[Flags]
-	public enum AX
+	/// <summary>AX.Scroll is a AxisStyle value.</summary>
+	public static class AX
 	{
-		Scroll = 1
+		public const AxisStyle Scroll = (AxisStyle)1048576;
 	}
 
 	[Flags]
 	public enum AdornmentItem
 	{
 		ChartArea = 1,
-		Content = 2
+		Content = 2,
+		Adornment = 3,
+		FillInternal = 4,
+		InteriorBorder = 5,
+		LookingGlass = 6
+	}
+
+	/// <summary>What an adornment reports it did or does.</summary>
+	[Flags]
+	public enum AdornmentFlags
+	{
+		None = 0,
+		DrawAdornment = 1,
+		DrawBefore = 2,
+		DrawsLookingGlass = 4,
+		MoveThis = 8,
+		Native = 16,
+		TransparentBack = 32
+	}
+
+	/// <summary>The inner edges of a border an adornment asks another for.</summary>
+	public enum InternalBorder
+	{
+		Left = 0,
+		Top = 1,
+		Right = 2,
+		Bottom = 3
 	}
 
 	[Flags]
@@ -83,7 +125,7 @@ namespace SysaVo.ChartFX
 		PointLabelFont = 33,
 		PointLabels = 34,
 		PostBack = 35,
-		Postback = 36,
+		Postback = 35,
 		RTL = 37,
 		Scheme = 38,
 		SeparateSlice = 39,
@@ -118,21 +160,21 @@ namespace SysaVo.ChartFX
 		None = 8
 	}
 
-	[Flags]
+	/// <summary>Label formats: the numeric ones come before Date (ValueFormat.IsNumericFormat).</summary>
 	public enum AxisFormat
 	{
-		Currency = 1,
-		Date = 2,
-		DateTime = 4,
-		Datetime = 8,
-		General = 16,
-		LongDate = 32,
-		Long_Date = 64,
-		Number = 128,
-		Percent = 256,
-		Percentage = 512,
-		Scientific = 1024,
-		Time = 2048
+		General = 0,
+		Number = 1,
+		Currency = 2,
+		Scientific = 3,
+		Percent = 4,
+		Percentage = 4,
+		Date = 5,
+		DateTime = 6,
+		Datetime = 6,
+		Time = 7,
+		Long_Date = 8,
+		LongDate = 8
 	}
 
 	[Flags]
@@ -150,33 +192,34 @@ namespace SysaVo.ChartFX
 		Near = 8
 	}
 
+	/// <summary>An axis' style bits; names that differ only in spelling share a bit.</summary>
 	[Flags]
 	public enum AxisStyle
 	{
 		AutoScale = 1,
-		Autoscale = 2,
-		AxisLineAtZero = 4,
-		Cross = 8,
-		DecoratedPosition = 16,
-		Default = 32,
-		ForceZero = 64,
-		GridValues = 128,
-		Hide = 256,
-		HideAxis = 512,
-		HideText = 1024,
-		Interlaced = 2048,
-		Invert = 4096,
-		Inverted = 8192,
-		Logarithmic = 16384,
-		Marks = 32768,
-		NoCustomSteps = 65536,
-		NoLabels = 131072,
-		Notify = 262144,
-		Reverse = 524288,
-		ReverseRight = 1048576,
-		Staggered = 2097152,
-		Switch = 4194304,
-		ZeroLineBehind = 8388608
+		Autoscale = 1,
+		AxisLineAtZero = 2,
+		Cross = 4,
+		DecoratedPosition = 8,
+		ForceZero = 16,
+		GridValues = 32,
+		Hide = 64,
+		HideAxis = 64,
+		HideText = 128,
+		Interlaced = 256,
+		Invert = 512,
+		Inverted = 512,
+		Logarithmic = 1024,
+		Marks = 2048,
+		NoCustomSteps = 4096,
+		NoLabels = 8192,
+		Notify = 16384,
+		Reverse = 32768,
+		ReverseRight = 65536,
+		Staggered = 131072,
+		Switch = 262144,
+		ZeroLineBehind = 524288,
+		Default = AutoScale
 	}
 
 	[Flags]
@@ -233,10 +276,10 @@ namespace SysaVo.ChartFX
 		ThreeD = 64
 	}
 
-	[Flags]
-	public enum BoundFlags
+	/// <summary>BoundFlags.InverseY is a PaintMarkFlags value.</summary>
+	public static class BoundFlags
 	{
-		InverseY = 1
+		public const PaintMarkFlags InverseY = (PaintMarkFlags)1048576;
 	}
 
 	[Flags]
@@ -248,21 +291,21 @@ namespace SysaVo.ChartFX
 	[Flags]
 	public enum ChannelFlags
 	{
-		AddData = 1,
-		AdjustScale = 2,
-		AroundScrolling = 4,
-		IniValues = 8,
-		LEFT = 16,
-		NoAxisChange = 32,
-		NoChanges = 64,
-		NoSeriesData = 128,
-		OverLoop = 256,
-		RIGHT = 512,
-		ScrollToEnd = 1024,
-		UnderLoop = 2048,
-		Values = 4096,
-		XValues = 8192,
-		YMask = 16384
+		Values = 1,
+		XValues = 2,
+		IniValues = 3,
+		YMask = 15,
+		AddData = 16,
+		AdjustScale = 32,
+		AroundScrolling = 64,
+		LEFT = 128,
+		NoAxisChange = 256,
+		NoChanges = 512,
+		NoSeriesData = 1024,
+		OverLoop = 2048,
+		RIGHT = 4096,
+		ScrollToEnd = 8192,
+		UnderLoop = 16384
 	}
 
 	[Flags]
@@ -342,21 +385,48 @@ namespace SysaVo.ChartFX
 		ProfessionalStyling = 2048
 	}
 
-	[Flags]
-	public enum ChartTypePropFlags
+	/// <summary>The ChartTypePropFlags are GalleryProp values.</summary>
+	public static class ChartTypePropFlags
 	{
-		Bubble = 1,
-		LineX = 2,
-		Position = 4,
-		TransposeLabels = 8,
-		View3D = 16,
-		View3D3D = 32
+		public const GalleryProp Bubble = (GalleryProp)16777216;
+		public const GalleryProp LineX = (GalleryProp)33554432;
+		public const GalleryProp Position = (GalleryProp)67108864;
+		public const GalleryProp TransposeLabels = (GalleryProp)134217728;
+		public const GalleryProp View3D = (GalleryProp)268435456;
+		public const GalleryProp View3D3D = (GalleryProp)536870912;
 	}
 
 	[Flags]
 	public enum ClearDataFlag
 	{
+		Values = 1,
+		XValues = 2,
+		IniValues = 4,
+		Everything = -1
+	}
 
+	/// <summary>The channels of Chart.OpenData/CloseData; the same values as ChannelFlags.</summary>
+	[Flags]
+	public enum COD
+	{
+		Values = 1,
+		XValues = 2,
+		IniValues = 3,
+		AddData = 16,
+		NoChanges = 512
+	}
+
+	/// <summary>The extra axes that 019 names: slots 3 and 4 of Chart.Axis.</summary>
+	public enum AxisEnum
+	{
+		AxisX = 3,
+		AxisY = 4
+	}
+
+	public enum BorderType
+	{
+		None = 0,
+		Flat = 1
 	}
 
 	[Flags]
@@ -428,10 +498,10 @@ namespace SysaVo.ChartFX
 		Stripe = 1
 	}
 
-	[Flags]
-	public enum ControlProp
+	/// <summary>ControlProp.CacheText is a ChartTypeEx value.</summary>
+	public static class ControlProp
 	{
-		CacheText = 1
+		public const ChartTypeEx CacheText = (ChartTypeEx)1048576;
 	}
 
 	[Flags]
@@ -506,18 +576,29 @@ namespace SysaVo.ChartFX
 		None = 32
 	}
 
-	[Flags]
 	public enum Gallery
 	{
-		Bubbles = 1,
-		Candlestick = 2,
-		Curve = 4,
-		CurveArea = 8,
-		Donut = 16,
-		HiLoClose = 32,
-		OHLC = 64,
-		Pyramid2D = 128,
-		Range = 256
+		Lines = 1,
+		Bar = 2,
+		Area = 3,
+		Scatter = 4,
+		Pie = 5,
+		Curve = 6,
+		Step = 7,
+		HiLoClose = 8,
+		Surface = 9,
+		Radar = 10,
+		Cube = 11,
+		Doughnut = 12,
+		Pyramid = 13,
+		Gantt = 14,
+		CurveArea = 15,
+		Bubbles = 16,
+		Candlestick = 17,
+		Donut = 18,
+		OHLC = 19,
+		Pyramid2D = 20,
+		Range = 21
 	}
 
 	[Flags]
@@ -540,10 +621,10 @@ namespace SysaVo.ChartFX
 		Fill = 2
 	}
 
-	[Flags]
-	public enum Handled
+	/// <summary>Handled.Draw: the adornment drew the item.</summary>
+	public static class Handled
 	{
-		Draw = 1
+		public const AdornmentFlags Draw = AdornmentFlags.DrawAdornment;
 	}
 
 	[Flags]
@@ -624,10 +705,10 @@ namespace SysaVo.ChartFX
 		X = 8192
 	}
 
-	[Flags]
+	/// <summary>The buttons of a mouse event, with the values of MouseButtons.</summary>
 	public enum MouseButton
 	{
-		LeftDown = 1
+		LeftDown = 1048576
 	}
 
 	[Flags]
@@ -644,7 +725,8 @@ namespace SysaVo.ChartFX
 		Save = 256,
 		SaveType = 512,
 		SaveValueRef = 1024,
-		Serialize4Bytes = 2048
+		Serialize4Bytes = 2048,
+		Create = 4096
 	}
 
 	[Flags]
@@ -660,16 +742,16 @@ namespace SysaVo.ChartFX
 		PaintImageOnPrint = 128
 	}
 
-	[Flags]
-	public enum PersistBaseFlags
+	/// <summary>PersistBaseFlags.V511OrLater is a ObjFlags value.</summary>
+	public static class PersistBaseFlags
 	{
-		V511OrLater = 1
+		public const ObjFlags V511OrLater = (ObjFlags)1048576;
 	}
 
-	[Flags]
-	public enum PersistFlags
+	/// <summary>PersistFlags.BrokenAutoSize is a ObjFlags value.</summary>
+	public static class PersistFlags
 	{
-		BrokenAutoSize = 1
+		public const ObjFlags BrokenAutoSize = (ObjFlags)1048576;
 	}
 
 	[Flags]
@@ -808,10 +890,10 @@ namespace SysaVo.ChartFX
 		Vertical = 8
 	}
 
-	[Flags]
-	public enum VisualAndStyleMask
+	/// <summary>VisualAndStyleMask.Border3D is a ChartType value.</summary>
+	public static class VisualAndStyleMask
 	{
-		Border3D = 1
+		public const ChartType Border3D = (ChartType)1048576;
 	}
 
 	[Flags]
@@ -845,25 +927,28 @@ namespace SysaVo.ChartFX.Base
 		Rect = 1
 	}
 
-	[Flags]
+	/// <summary>The chart elements that have a colour of their own, by index.</summary>
 	public enum ElementColor
 	{
-		Axis = 1,
-		AxisText = 2,
-		AxisText1 = 4,
-		BackData = 8,
-		BackData2 = 16,
-		BackHdr = 32,
-		Chart = 64,
-		DocGridLines = 128,
-		DocText = 256,
-		DocText2 = 512,
-		DocTextHdr = 1024,
-		Grid = 2048,
-		PointLabels = 4096,
-		SeriesLegend = 8192,
-		Stripe = 16384,
-		ToolStripBack = 32768
+		Axis = 0,
+		AxisText = 1,
+		AxisText1 = 2,
+		BackData = 3,
+		BackData2 = 4,
+		BackHdr = 5,
+		Chart = 6,
+		DocGridLines = 7,
+		DocText = 8,
+		DocText2 = 9,
+		DocTextHdr = 10,
+		Grid = 11,
+		PointLabels = 12,
+		SeriesLegend = 13,
+		Stripe = 14,
+		ToolStripBack = 15,
+		Border = 16,
+		End = 17,
+		Start = 18
 	}
 
 	[Flags]
@@ -1005,89 +1090,91 @@ namespace SysaVo.ChartFX.Base
 	[Flags]
 	public enum ScaleFlag
 	{
-		AxXNeg = 1,
-		AxXPos = 2,
-		AxYNeg = 4,
-		AxYPos = 8,
-		Border = 16,
-		Invert = 32,
-		NoZero = 64,
-		ShowLabels = 128,
-		Title = 256,
-		axisBottom = 512,
-		axisLeft = 1024,
-		axisRight = 2048,
-		axisTop = 4096
+		AxXNeg = 32,
+		AxXPos = 64,
+		AxYNeg = 128,
+		AxYPos = 256,
+		Border = 512,
+		Invert = 1024,
+		NoZero = 2048,
+		ShowLabels = 4096,
+		Title = 8192,
+		axisBottom = 8,
+		axisLeft = 1,
+		axisRight = 4,
+		axisTop = 2
 	}
 
-	public enum SetPropFlag
+	/// <summary>What changed in a chart; Left, Top, Right and Bottom match ScaleFlag's axis sides.</summary>
+	[Flags]
+	public enum SetPropFlag : uint
 	{
-		Appearance = 1,
-		Area3D = 2,
-		Auto3D = 3,
-		BOTTOM = 4,
-		BarFromLabels = 5,
-		Bottom = 6,
-		COLORS = 7,
-		ContStepGen = 8,
-		ContValGen = 9,
-		DRAWNBACK = 10,
-		Data = 11,
-		DataEditor = 12,
-		Dimensionality = 13,
-		EnableFlags = 14,
-		EqualsStepGen = 15,
-		EqualsValGen = 16,
-		FSIZE = 17,
-		FlushLayout = 18,
-		GRIDS = 19,
-		Gallery = 20,
-		GetInfo = 21,
-		GfxCommand = 22,
-		GridChange = 23,
-		Height = 24,
-		Horizontal = 25,
-		Image = 26,
-		IsLayoutDirty = 27,
-		LABELS = 28,
-		LEFT = 29,
-		LayoutResetCache = 30,
-		Left = 31,
-		Legend = 32,
-		Margin = 33,
-		MetadataEncode = 34,
-		POINTCOORD = 35,
-		PaintChange = 36,
-		PaintingData = 37,
-		Plot = 38,
-		PortleDimensionsPlot = 39,
-		REPOS = 40,
-		RIGHT = 41,
-		RedrawChart = 42,
-		Repaint = 43,
-		Right = 44,
-		SCROLL = 45,
-		STRIPE = 46,
-		Scale = 47,
-		Stacking = 48,
-		TICKS = 49,
-		TOP = 50,
-		Toolbar = 51,
-		Tooltip = 52,
-		Top = 53,
-		UPDATE = 54,
-		UpdateMask = 55,
-		VertLayout = 56,
-		Vertical = 57,
-		View3D = 58,
-		W22 = 59,
-		W28_29 = 60,
-		W4 = 61,
-		W5 = 62,
-		Width = 63,
-		X = 64,
-		XYOuterView = 65,
-		Y = 66
+		Appearance = 64u,
+		Area3D = 128u,
+		Auto3D = 256u,
+		BOTTOM = 8u,
+		BarFromLabels = 512u,
+		Bottom = 8u,
+		COLORS = 1024u,
+		ContStepGen = 2048u,
+		ContValGen = 4096u,
+		DRAWNBACK = 8192u,
+		Data = 16384u,
+		DataEditor = 32768u,
+		Dimensionality = 65536u,
+		EnableFlags = 131072u,
+		EqualsStepGen = 262144u,
+		EqualsValGen = 524288u,
+		FSIZE = 1048576u,
+		FlushLayout = 2097152u,
+		GRIDS = 8388608u,
+		Gallery = 16777216u,
+		GetInfo = 33554432u,
+		GfxCommand = 67108864u,
+		GridChange = 134217728u,
+		Height = 8u,
+		Horizontal = 1073741824u,
+		Image = 2147483648u,
+		IsLayoutDirty = 64u,
+		LABELS = 128u,
+		LEFT = 1u,
+		LayoutResetCache = 256u,
+		Left = 1u,
+		Legend = 512u,
+		Margin = 1024u,
+		MetadataEncode = 2048u,
+		POINTCOORD = 4096u,
+		PaintChange = 8192u,
+		PaintingData = 16384u,
+		Plot = 32768u,
+		PortleDimensionsPlot = 65536u,
+		REPOS = 131072u,
+		RIGHT = 4u,
+		RedrawChart = 262144u,
+		Repaint = 524288u,
+		Right = 4u,
+		SCROLL = 1048576u,
+		STRIPE = 2097152u,
+		Scale = 8388608u,
+		Stacking = 16777216u,
+		TICKS = 33554432u,
+		TOP = 2u,
+		Toolbar = 67108864u,
+		Tooltip = 134217728u,
+		Top = 2u,
+		UPDATE = 1073741824u,
+		UpdateMask = 4294967295u,
+		VertLayout = 2147483648u,
+		Vertical = 64u,
+		View3D = 128u,
+		W22 = 4194304u,
+		W28_29 = 805306368u,
+		W4 = 16u,
+		W5 = 32u,
+		Width = 4u,
+		X = 1u,
+		XYOuterView = 256u,
+		Y = 2u
 	}
 }
 
@@ -1100,3 +1187,19 @@ namespace SysaVo.ChartFX.UI
 	}
 }
 
+namespace SysaVo.ChartFX.Extensions
+{
+	/// <summary>The methods of the mouse extensions that a chart calls.</summary>
+	public enum IMouseXMethod
+	{
+		MouseDown = 1,
+		MouseMove = 2,
+		MouseUp = 3
+	}
+
+	/// <summary>The methods of the data extensions that a chart calls.</summary>
+	public enum IDataXMethod
+	{
+		ConvertData = 0
+	}
+}

@@ -10,9 +10,27 @@ namespace SysaVo.ChartFX
 {
 	public partial interface I3DX
 	{
+		void SelectMarker(IGraphicsEx gx, int nSeries, int nPoint);
+		void SelectMarker(IGraphicsEx gx, object marker);
 	}
 
 	public partial interface IAdornmentHost
+	{
+		IFrameAmbient FrameAmbient { get; }
+		void OnAdornmentDirty(bool layout, bool repaint);
+		void DrawElement(IGraphicsEx gx, AdornmentElement element, ref Rectangle r);
+	}
+
+	public partial interface IFrameAmbient
+	{
+		Color GetElementColor(ElementColor element, Color color);
+	}
+
+	public partial interface IBorderAdornment
+	{
+	}
+
+	public partial interface IBackAdornment
 	{
 	}
 
@@ -51,7 +69,7 @@ namespace SysaVo.ChartFX
 		void OnCancel();
 	}
 
-	public partial interface IBarImpl
+	public partial interface IBarImpl : IBar
 	{
 		Font MyFont { get; }
 		void RecalcFrameLayout(bool invalidateMemberLayout);
@@ -68,15 +86,15 @@ namespace SysaVo.ChartFX
 	{
 	}
 
-	public partial interface IData
+	internal partial interface IData
 	{
 	}
 
-	public partial interface IDataArray
+	internal partial interface IDataArray
 	{
 	}
 
-	public partial interface IDataArrayEx
+	internal partial interface IDataArrayEx
 	{
 	}
 
@@ -113,6 +131,8 @@ namespace SysaVo.ChartFX
 
 	public partial interface ILabelList
 	{
+		string this[int index] { get; }
+		Size GetTextExtent(IGraphicsEx graphics, Font font, bool vertical, out bool truncated);
 	}
 
 	public partial interface ILicense
@@ -171,6 +191,12 @@ namespace SysaVo.ChartFX.Base
 {
 	public partial interface IAdornment
 	{
+		AdornmentFlags Draw(AdornmentItem item, IGraphicsEx gx, ref Rectangle rc, ref AdornmentInfo ai, ref PaintInfo pi);
+		void RecalcLayout(AdornmentItem item, ref Rectangle outerRect, ref Rectangle innerRect, int flags);
+		void GetInternalOffset(IAdornment source, InternalBorder border, out int x, out int y);
+		AdornmentFlags Flags { get; }
+		IAdornmentHost Host { get; set; }
+		Color Color { get; set; }
 	}
 
 	public partial interface IAxisBase
@@ -226,10 +252,6 @@ namespace SysaVo.ChartFX.Extensions
 	{
 	}
 
-	public partial interface IDataXMethod
-	{
-	}
-
 	public partial interface IExtensionX
 	{
 	}
@@ -239,10 +261,6 @@ namespace SysaVo.ChartFX.Extensions
 	}
 
 	public partial interface IMouseX
-	{
-	}
-
-	public partial interface IMouseXMethod
 	{
 	}
 

@@ -68,15 +68,12 @@ namespace SysaVo.ChartFX
 		internal IBarClient axisControl;
 		internal bool CrossHairs;
 		internal IFrame tk;
-		internal void DR(object p0, object p1, ref object p2) { }
 		internal ChartLayer sw;
 		internal ChartLayer sx;
 		internal ChartLayer sy;
 		internal HitType EG() { return default(HitType); }
 		internal ChartLayer rp;
 		internal void EE() { }
-		internal void DZ(object p0, object p1, ref object p2) { }
-		internal void E0(object p0, object p1) { }
 		internal LabelList tf;
 		internal string sc;
 		internal void E9(object p0, object p1) { }
@@ -104,7 +101,6 @@ namespace SysaVo.ChartFX
 		internal ElementFlags ControlState;
 		internal ColorPalette StockColors;
 		internal ElementFlags m_nFlags;
-		internal ColorPalette m_SeriesColors;
 		internal Color BorderColor;
 		internal Color PointLabelColor;
 		internal ElementFlags m_dirty;
@@ -116,7 +112,7 @@ namespace SysaVo.ChartFX
 		int GetCommandPosFromID(object p0);
 		void OnCommandChange(object p0, int p1, int p2, int p3, int p4);
 		void ShowCommandMenu(object p0, object p1, object p2, object p3, object p4, object p5, object p6);
-		void Init(object p0, int p1, int p2, int p3, int p4);
+		void Init(System.Resources.ResourceSet res, int size, int first, int last, int reserved);
 		bool IgnoreDirty { get; set; }
 		int GetNextReservedID();
 		void UpdateMargin(object p0);
@@ -127,7 +123,7 @@ namespace SysaVo.ChartFX
 		internal bool m_bUseXData;
 		internal ScaleFlag m_dwFlags;
 		internal bool m_bHorizontal;
-		internal ChartType m_dwTypeProp;
+		internal GalleryProp m_dwTypeProp;
 		internal bool m_bPrint;
 		internal int m_nLogX;
 		internal void ShowHorzLimit(object p0, object p1, object p2, object p3, bool p4) { }
@@ -159,78 +155,27 @@ namespace SysaVo.ChartFX
 		internal int m_nRemainder;
 		internal int m_nFirstVal;
 		internal int m_nLastVal;
-		internal int m_wPaint;
-		internal void CalcChartMargin(object p0, ref object p1, object p2) { }
+		internal PaintBar m_wPaint;
+		internal void CalcChartMargin(object p0, ref System.Drawing.Rectangle p1, object p2) { }
 		internal int m_nVisibleSeries;
 		internal int m_xWall;
-		internal Chart afc;
 		internal bool m_bMultiStacked;
 		internal int m_xyXMax;
 		internal int m_xyMax;
 		internal int m_zSig;
 	}
 
-	partial interface IPersistBase
-	{
-		int FileMask { get; set; }
-		Object Serialize(string p0, object p1, string p2, object p3);
-		ObjFlags Flags { get; set; }
-		object SerializeAsFont(string p0, object p1, object p2);
-		FileFormat FileVersion { get; set; }
-		System.Globalization.CultureInfo Culture { get; set; }
-		bool CanSerialize(object p0);
-	}
-
-	partial class Line
-	{
-		internal MultiFlag Color(object p0, object p1) { return default(MultiFlag); }
-		internal object ColorSlot;
-		internal LineInfo LineSettings;
-		internal static void ds(object p0, object p1, object p2, object p3, object p4, bool p5) { }
-		internal void CreatePen(object p0) { }
-		internal short Width;
-	}
-
-	partial class LabelList
-	{
-		internal void Clear() { }
-		internal object ads;
-		internal int Count;
-		internal static LabelList HY() { return default(LabelList); }
-		internal object GetTextExtent(object p0, object p1, bool p2, out object p3) { p3 = default(object); return default(object); }
-		internal sbyte akz;
-	}
-
 	partial struct Point3D
 	{
 		internal int x;
-		internal Outside y;
+		internal int y;
 		internal int z;
-	}
-
-	partial class DrawText
-	{
-		internal void DrawString(object p0, object p1, object p2, object p3) { }
-		internal void Dispose() { }
-		internal static object FromDT(object p0) { return default(object); }
-		internal MultiFlag Color;
 	}
 
 	partial class AxisBase
 	{
-		internal void CR(object p0, object p1, object p2, object p3, out object p4) { p4 = default(object); }
-		internal LabelList CJ(object p0, object p1, out object p2, out object p3) { p2 = default(object); p3 = default(object); return default(LabelList); }
-		internal bool AutoScale;
-		internal object Label;
-		internal object KeyLabel;
-	}
-
-	partial interface IDataArrayEx
-	{
-		object DataObj { get; set; }
-		void ClearData();
-		bool HasData { get; set; }
-		void ReOrder(object p0, object p1, object p2);
+		internal void CR(object p0, object p1, object p2, object p3, out LayoutInfo p4) { p4 = default(LayoutInfo); }
+		internal LabelList CJ(object p0, object p1, out System.Drawing.Size p2, out int p3) { p2 = default(System.Drawing.Size); p3 = default(int); return default(LabelList); }
 	}
 
 	partial interface IGalleryDesign
@@ -239,47 +184,37 @@ namespace SysaVo.ChartFX
 		double SetRange(object p0, object p1);
 	}
 
-	partial class ChartDataObj
-	{
-		internal object arrayRef;
-	}
-
 	partial class ChartSeriesSet
 	{
 		internal IGalleryTypeEx m_pGalleryTypeEx;
 		internal int m_nGalleryIndex;
 		internal IGalleryType m_pGalleryType;
-		internal AttributeCode m_pChart;
+		internal Chart m_pChart;
 		internal Font m_fontLabel;
 		internal Image m_image;
-		internal void ForeColor(object p0, object p1) { }
 		internal BorderEffect m_nBorderEffect;
 		internal string m_sURL;
 		internal short m_nSeparateSlice;
 		internal MultiFlag m_nDirtyTypes;
-		internal static MultiFlag GetDirtyFlag(object p0) { return default(MultiFlag); }
 		internal ChartType m_dwTypeMask;
 		internal short m_nCylSides;
-		internal void IsType(object p0) { }
-		internal AttributeCode m_Border;
+		internal LineInfo m_Border;
 		internal MarkerShape m_nMarkerShape;
 		internal Scheme m_nScheme;
 		internal short m_nMarkerSize;
 		internal short m_nVolume;
 		internal DT m_wLabelAlign;
 		internal short m_nLabelAngle;
-		internal void GetReqSeries() { }
-		internal void GetGalleryTypeFromGallery(object p0, out object p1, out object p2) { p1 = default(object); p2 = default(object); }
-		internal int m_nGallery;
-		internal void OnSeriesGalleryChanged(object p0, object p1, object p2, bool p3, bool p4) { }
+		internal int GetReqSeries() { return default(int); }
+		internal void GetGalleryTypeFromGallery(object p0, out IGalleryType p1, out IGalleryTypeEx p2) { p1 = default(IGalleryType); p2 = default(IGalleryTypeEx); }
+		internal Gallery m_nGallery;
 		internal Chart ChartReference;
 		internal IAxisBase m_axis;
-		internal bool m_nStacked;
+		internal Stacked m_nStacked;
 		internal short m_nMarkerStep;
 		internal SmoothFlags m_nSmoothFlags;
 		internal GalleryProp m_dwTypeProp;
 		internal short m_nPattern;
-		internal void SetTypeFlag(object p0, object p1) { }
 		internal Color m_clrLabel;
 		internal bool m_bPostback;
 		internal Color m_clrFore;
@@ -291,13 +226,13 @@ namespace SysaVo.ChartFX
 	{
 		internal bool Checked;
 		internal bool Enabled;
-		internal object[] SubCommandID;
+		internal System.Collections.Generic.List<int> SubCommandID;
 		internal void InsertSubCommands(object p0, int p1) { }
-		internal MultiFlag Picture;
+		internal int Picture;
 		internal object Text;
 	}
 
-	partial class CommandBar
+	partial class CommandBar : ICommandBar
 	{
 		internal event CommandEventHandler CommandEvent;
 		internal event DrawItemCmdEventHandler DrawItem;
@@ -305,11 +240,19 @@ namespace SysaVo.ChartFX
 		internal static CommandUiProvider CmdUI;
 		internal int AddPicture(object p0) { return default(int); }
 		internal Command AddCommand(object p0) { return default(Command); }
+		Command ICommandBar.GetCommandFromPos(int p0) { return default(Command); }
+		int ICommandBar.GetCommandPosFromID(object p0) { return default(int); }
+		void ICommandBar.OnCommandChange(object p0, int p1, int p2, int p3, int p4) {  }
+		void ICommandBar.ShowCommandMenu(object p0, object p1, object p2, object p3, object p4, object p5, object p6) {  }
+		void ICommandBar.Init(System.Resources.ResourceSet res, int size, int first, int last, int reserved) {  }
+		bool ICommandBar.IgnoreDirty { get { return default(bool); } set { } }
+		int ICommandBar.GetNextReservedID() { return default(int); }
+		void ICommandBar.UpdateMargin(object p0) {  }
 	}
 
 	partial class ChartCommandController
 	{
-		internal object iq;
+		internal void iq(object sender, CommandsEventArgs e) { }
 		internal bool im(object p0) { return default(bool); }
 		internal bool io(object p0, object p1, object p2) { return default(bool); }
 	}
@@ -317,10 +260,10 @@ namespace SysaVo.ChartFX
 	partial class DrawItemCmdEventArgs
 	{
 		internal System.Drawing.Rectangle Bounds;
-		internal CommandState SubIndex;
+		internal int SubIndex;
 		internal CommandState State;
 		internal int Param;
-		internal IGraphicsEx Graphics;
+		internal Graphics Graphics;
 		internal object Index;
 	}
 
@@ -333,52 +276,58 @@ namespace SysaVo.ChartFX
 
 	partial class DrawHelpers
 	{
-		internal static void SplitChartRectangles(ref object p0, ref object p1, object p2) { }
-		internal static void SubtractRects(ref object p0, ref object p1, object p2) { }
+		internal static System.Drawing.Rectangle[] SplitChartRectangles(ref RECT p0, ref RECT p1, object p2) { return default(System.Drawing.Rectangle[]); }
+		internal static System.Drawing.Rectangle[] SubtractRects(ref RECT p0, ref RECT p1, object p2) { return default(System.Drawing.Rectangle[]); }
 	}
 
 	partial class ZoomOverlay
 	{
 		internal void GR(object p0) { }
 		internal void Dispose() { }
+		internal ZoomOverlay(object p0, object p1, int p2) { }
 	}
 
 	partial interface IFrame
 	{
 		bool FullBorder { get; set; }
 		IAdornment Adornment { get; set; }
-		void RecalcLayout(object p0, object p1);
+		void RecalcLayout(object p0, LayoutFlag p1);
 		int IgnoreLayout { get; set; }
-		object GetAdornmentInfo(ref object p0);
+		object GetAdornmentInfo(ref AdornmentInfo p0);
 		object Ambient { get; set; }
-		PaintBar fs(object p0, ref object p1, object p2);
+		PaintBar fs(object p0, ref System.Drawing.Rectangle p1, object p2);
 		void Add(object p0, object p1, object p2);
 		void PostAdd(object p0);
 	}
 
 	partial class ChartSurface
 	{
-		internal object HitTestButtons(object p0, object p1, object p2, object p3, ref object p4, ref object p5) { return default(object); }
+		internal IUIObject HitTestButtons(object p0, object p1, object p2, object p3, ref System.Drawing.Point p4, ref object p5) { return default(IUIObject); }
+		internal IUIObject yo;
+		internal ToolTipManager yu;
+		internal void GJ(int nPoint, GalleryProp flags, bool broken, bool bDown, int index) { }
 	}
 
 	partial class BarState
 	{
 		internal Docked Docked;
 		internal bool AutoSize;
-		internal AllowEdit BarBounds;
-		internal void SerializeBarMembersOnly(object p0, object p1, ref object p2) { }
+		internal Rectangle BarBounds;
+		internal void SerializeBarMembersOnly(object p0, object p1, ref IBarClient p2) { }
 		internal TitleCollection TitleCollection;
-		internal ObjFlags Flags;
+		internal BarFlags Flags;
 		internal PaintLayers InternalFlags;
+		internal void Init(object p0, int p1, int p2, int p3, int p4) { }
+		internal void Init(object p0) { }
 		internal void Init() { }
 		internal ToolBorder ToolBorderStyle;
-		internal void OnPaintTest(object p0) { }
-		internal void OnPaint(object p0, ref object p1, object p2) { }
+		internal bool OnPaintTest(object p0) { return default(bool); }
+		internal bool OnPaint(object p0, ref PaintInfo p1, object p2) { return default(bool); }
 		internal bool ApplyCompactSettings(object p0, object p1, object p2) { return default(bool); }
 		internal Size GetTotalMargins() { return default(Size); }
 		internal object Width;
 		internal object Height;
-		internal BarFlags GapAtom;
+		internal int GapAtom;
 		internal System.Drawing.Size CaptionGap;
 		internal System.Drawing.Rectangle BarRect;
 		internal void SetDocked(object p0) { }
@@ -387,17 +336,17 @@ namespace SysaVo.ChartFX
 		internal ToolBorder ToolBorder;
 		internal IAdornment BorderObject;
 		internal int ID;
-		internal void AdjustForExternalMargin(ref object p0, bool p1) { }
-		internal object BarSize;
-		internal object Display;
+		internal void AdjustForExternalMargin(ref System.Drawing.Rectangle p0, bool p1) { }
+		internal Size BarSize;
+		internal IDisplayInfo Display;
 		internal bool OnUpdateMargin(object p0, object p1) { return default(bool); }
 	}
 
 	partial class BarLayoutEventArgs
 	{
-		internal object m_rectLastBar;
-		internal BoundFlags m_flags;
-		internal object m_rectLastBarClient;
+		internal Rectangle m_rectLastBar;
+		internal BarFlags m_flags;
+		internal Rectangle m_rectLastBarClient;
 	}
 
 	partial interface IBarClient
@@ -423,11 +372,11 @@ namespace SysaVo.ChartFX
 	partial class BarBestSize
 	{
 		internal int nDockPos;
-		internal object rTotal;
-		internal object sizeAvail;
-		internal IGraphicsEx gx;
+		internal Rectangle rTotal;
+		internal Size sizeAvail;
+		internal GraphicsEx gx;
 		internal bool bPrint;
-		internal object size;
+		internal Size size;
 	}
 
 	partial interface IData
@@ -439,28 +388,57 @@ namespace SysaVo.ChartFX
 		IDataArrayEx Values { get; set; }
 	}
 
-	partial class ToolBar
+	partial class ToolBar : IBarClient
 	{
 		internal bool ShowImages;
 		internal ICommandBar Commands;
+		int IBarClient.BarEvent(BarEvent what, object arg) { return default(int); }
+		int IBarClient.Width { get { return default(int); } set { } }
+		int IBarClient.Height { get { return default(int); } set { } }
+		bool IBarClient.PaintClient(PaintBar whatPaint, ref PaintInfo pi) { return default(bool); }
+		void IBarClient.GetCompactDisplay(Docked docked, ref Rectangle r, ref Size sizeMinimum, ref Size sizeMaximum) {  }
+		Color IBarClient.BackColor { get { return default(Color); } set { } }
+		IBarImpl IBarClient.Bar { get { return default(IBarImpl); } }
+		bool IBarClient.Visible { get { return default(bool); } set { } }
+		bool IBarClient.GetToolTipText(Point p, ref string toolTip) { return default(bool); }
+		void IBarClient.Invalidate() {  }
+		bool IBarClient.ShowToolTips() { return default(bool); }
+		object IBarClient.HitTest(bool exact, int x, int y, ref object hint, ref HitType type) { return default(object); }
+		bool IBarClient.AutoSize { get { return default(bool); } set { } }
+		Docked IBarClient.Docked { get { return default(Docked); } set { } }
 	}
 
 	partial interface IToolBar
 	{
+		void Init(object p0, int p1, int p2, int p3, int p4);
 		void Init(object p0);
 	}
 
-	partial class LegendBoxBase
+	partial class LegendBoxBase : IBarClient
 	{
 		internal int VU;
-		internal IDisplayInfo W4;
+		internal ChartDisplayInfo W4;
 		internal LabelList W1;
 		internal LabelList W2;
 		internal LegendBoxFlag VV;
 		internal void kc(object p0, object p1) { }
-		internal PersistFlags Flags;
+		internal LegendBoxFlag Flags;
 		internal int VO;
 		internal void Invalidate() { }
+		int IBarClient.BarEvent(BarEvent what, object arg) { return default(int); }
+		int IBarClient.Width { get { return default(int); } set { } }
+		int IBarClient.Height { get { return default(int); } set { } }
+		bool IBarClient.PaintClient(PaintBar whatPaint, ref PaintInfo pi) { return default(bool); }
+		void IBarClient.GetCompactDisplay(Docked docked, ref Rectangle r, ref Size sizeMinimum, ref Size sizeMaximum) {  }
+		Color IBarClient.BackColor { get { return default(Color); } set { } }
+		IBarImpl IBarClient.Bar { get { return default(IBarImpl); } }
+		bool IBarClient.Visible { get { return default(bool); } set { } }
+		bool IBarClient.GetToolTipText(Point p, ref string toolTip) { return default(bool); }
+		void IBarClient.Invalidate() {  }
+		bool IBarClient.ShowToolTips() { return default(bool); }
+		object IBarClient.HitTest(bool exact, int x, int y, ref object hint, ref HitType type) { return default(object); }
+		bool IBarClient.AutoSize { get { return default(bool); } set { } }
+		Docked IBarClient.Docked { get { return default(Docked); } set { } }
 	}
 
 	partial struct IntPoint
@@ -476,12 +454,14 @@ namespace SysaVo.ChartFX
 
 	partial interface I3DX
 	{
-		Point Proyect(ref object p0);
+		Point Proyect(ref Point3D p0);
 		void SelectColor(object p0, object p1, object p2, object p3);
 		void DrawLine(object p0, object p1, object p2, object p3, object p4, object p5, object p6, object p7);
-		bool IsVisible(int p0, int p1, int p2, out object p3);
+		bool IsVisible(int p0, int p1, int p2, out Point3D p3);
 		void EndPaint(object p0);
-		void Cube(object p0, object p1, object p2, object p3, object p4, object p5, object p6, int p7, object p8);
+		void Cube(object p0, object p1, object p2, object p3, object p4, object p5, object p6, Flag3D p7, object p8, object p9);
+		void Cube(object p0, object p1, object p2, object p3, object p4, object p5, object p6, Flag3D p7, object p8);
+		object Cylinder(object p0, object p1, object p2, object p3, object p4, object p5, object p6, object p7, object p8, int p9, object p10);
 		object Cylinder(object p0, object p1, object p2);
 		void Sphere(object p0, object p1, object p2, object p3, object p4);
 		void MoveTo3D(object p0, object p1, object p2, object p3);
@@ -489,41 +469,27 @@ namespace SysaVo.ChartFX
 		bool Show3DView { get; set; }
 		int AngleX { get; set; }
 		int AngleY { get; set; }
-		void SelectMarker(object p0, object p1, object p2);
-		object PieSlice(object p0, ref object p1, object p2, object p3, object p4, object p5, object p6, object p7);
+		object PieSlice(object p0, ref System.Drawing.Rectangle p1, object p2, object p3, object p4, object p5, object p6, object p7, ref System.Drawing.Rectangle p8, object p9, object p10);
+		object PieSlice(object p0, ref System.Drawing.Rectangle p1, object p2, object p3, object p4, object p5, object p6, object p7);
 		I3DX Clone();
 		bool Show3D { get; set; }
 		int Perspective { get; set; }
-		void SelectView(ref object p0, ref object p1, int p2, object p3);
+		void SelectView(ref RECT p0, ref RECT p1, int p2, object p3);
 		Shadow Shadow { get; set; }
-		void Resize(ref object p0, object p1, object p2, int p3);
+		void Resize(ref RECT p0, object p1, object p2, int p3);
 		void EraseBkgnd(object p0, object p1);
 		void Plane(object p0, object p1, int p2, object p3, object p4);
 	}
 
 	partial class DefaultBorderCore
 	{
-		internal static object DrawEdge(object p0, ref object p1, object p2, object p3) { return default(object); }
-	}
-
-	partial class DisplayBaseCollection
-	{
-		internal object[] List;
-		internal object FillTo(object p0) { return default(object); }
-		internal object AddItems(object p0) { return default(object); }
-		internal void IndexOf(object p0) { }
-		internal ICommandBar displayInfo;
-		internal int Count;
-	}
-
-	partial class GraphicsEx
-	{
-		internal void FillRectangle(object p0, object p1) { }
+		internal static object DrawEdge(object p0, ref System.Drawing.Rectangle p1, object p2, object p3, object p4, bool p5) { return default(object); }
+		internal static object DrawEdge(object p0, ref System.Drawing.Rectangle p1, object p2, object p3) { return default(object); }
 	}
 
 	partial interface IGalleryTypeEx
 	{
-		object ConvertData(object p0, object p1);
+		bool ConvertData(object p0, object p1);
 		void InitCommands(object p0);
 	}
 
@@ -532,14 +498,81 @@ namespace SysaVo.ChartFX
 		int Decimals { get; set; }
 		String FormatNumber( double v );
 	}
+
+	partial class ChartColors
+	{
+		internal Color[] alb;
+	}
+
+	partial class GalleryInfo
+	{
+		internal bool IsType(object p0) { return default(bool); }
+		internal ChartType m_dwTypeProp;
+	}
+
+	partial class MarginElement
+	{
+		internal void AdjustMargins(object p0, ref System.Drawing.Rectangle p1, object p2) { }
+	}
+
+	partial class AttributeStore
+	{
+		internal PointAttributes GetAttribs(object p0, object p1) { return default(PointAttributes); }
+		internal SeriesAttributes GetSeriesAttributes(object p0) { return default(SeriesAttributes); }
+		internal PointAttributes BG(object p0, object p1) { return default(PointAttributes); }
+		internal PointAttributes HQ(object p0) { return default(PointAttributes); }
+		internal bool Apply(object p0, object p1, object p2) { return default(bool); }
+		internal bool Apply(object p0, object p1) { return default(bool); }
+	}
+
+	partial class ScrollBarInfo
+	{
+		internal bool visible;
+		internal object ScrollPosition;
+	}
+
+	partial class ChartLayer
+	{
+		internal IUIObject KH(object p0, object p1) { return default(IUIObject); }
+		internal IUIObject FU(object p0, object p1, bool p2) { return default(IUIObject); }
+		internal IUIObject KS(object p0, object p1, object p2) { return default(IUIObject); }
+		internal IUIObject HitTest(object p0, object p1) { return default(IUIObject); }
+	}
+
+	partial class ChartCanvas
+	{
+		internal object DrawCanvas(object p0, ref System.Drawing.Rectangle p1, object p2, out LayoutFlag p3, out LayoutFlag p4) { p3 = default(LayoutFlag); p4 = default(LayoutFlag); return default(object); }
+		internal void DrawChart(object p0, ref System.Drawing.Rectangle p1, object p2, object p3) { }
+	}
+
+	partial class TextProvider
+	{
+		internal TextProvider(object p0) { }
+	}
 }
 
 namespace SysaVo.ChartFX.UI
 {
 	partial class PropertyDialogs
 	{
+		internal static bool ShowProperties(object p0, object p1, object p2, object p3, int p4) { return default(bool); }
 		internal static bool ShowProperties(object p0, object p1, object p2, object p3) { return default(bool); }
 		internal static object lz(object p0, object p1, object p2, object p3, object p4) { return default(object); }
+	}
+
+	partial class ah
+	{
+		internal ah(object p0) { }
+	}
+
+	partial class ar
+	{
+		internal ar(object p0) { }
+	}
+
+	partial class ag
+	{
+		internal ag(object p0) { }
 	}
 }
 
@@ -554,7 +587,7 @@ namespace SysaVo.ChartFX.Base
 		internal int m_nCurSer;
 		internal int m_nCurVal;
 		internal Font m_fontLabels;
-		internal ushort m_flags;
+		internal PaintMarkFlags m_flags;
 		internal bool IsMulti(object p0) { return default(bool); }
 		internal int m_nLastSer;
 		internal int m_nFirstSer;
@@ -567,15 +600,15 @@ namespace SysaVo.ChartFX.Base
 		internal Point3D m_p3DMarker;
 		internal int m_zWidth;
 		internal bool IsType(object p0) { return default(bool); }
-		internal System.Drawing.Color IsTypeEx(object p0) { return default(System.Drawing.Color); }
-		internal object m_bitmapDetect;
+		internal bool IsTypeEx(object p0) { return default(bool); }
+		internal Bitmap m_bitmapDetect;
 		internal int m_xDetect;
 		internal int m_yDetect;
 		internal Pen m_penBorder;
 		internal Brush m_brushFill;
 		internal Pen m_penMarker;
 		internal Pen m_penMarkerLeft;
-		internal string m_cultureInfo;
+		internal System.Globalization.CultureInfo m_cultureInfo;
 		internal AttributesBase m_attributesThis;
 		internal bool m_bPaint;
 		internal bool m_bFirst;
@@ -592,7 +625,7 @@ namespace SysaVo.ChartFX.Base
 		internal ScaleInfoBase m_scaleInfo;
 		internal bool m_bBorders;
 		internal int m_xyLastValue;
-		internal RECT m_rcChart;
+		internal Rectangle m_rcChart;
 		internal int m_xyDist;
 		internal int m_xyWidth;
 		internal int m_nSide;
@@ -609,18 +642,18 @@ namespace SysaVo.ChartFX.Base
 		internal int m_nOldVal;
 		internal int m_nOldSer;
 		internal double m_dTotalSeries;
-		internal int m_dAcumMax;
-		internal ACCUMFLAG m_dMarkerValue;
+		internal double m_dAcumMax;
+		internal double m_dMarkerValue;
 		internal int m_cyLabel;
-		internal object CrossHorizontalBoundary(ref object p0, ref object p1, ref object p2, ref object p3, object p4) { return default(object); }
-		internal object CrossVerticalBoundary(ref object p0, ref object p1, ref object p2, ref object p3, object p4) { return default(object); }
+		internal object CrossHorizontalBoundary(ref RECT p0, ref RECT p1, ref IntPoint[] p2, ref int p3, object p4) { return default(object); }
+		internal object CrossVerticalBoundary(ref RECT p0, ref RECT p1, ref IntPoint[] p2, ref int p3, object p4) { return default(object); }
 		internal Stacked m_nStackedVal;
 		internal ACCUMFLAG m_nAccumulate;
-		internal ACCUMFLAG m_dTotalValue;
-		internal ACCUMFLAG m_dAcumMin;
+		internal double m_dTotalValue;
+		internal double m_dAcumMin;
 		internal int m_nDepthVal;
 		internal MultiFlag m_dwMultiMask;
-		internal int m_nOriginalMarkerShape;
+		internal MarkerShape m_nOriginalMarkerShape;
 		internal int m_yLabelOffset;
 		internal int m_xLabelOffset;
 		internal int m_xLabelUserOffset;
@@ -633,55 +666,20 @@ namespace SysaVo.ChartFX.Base
 		internal static MarkerShape GetMarkerShape(object p0, object p1) { return default(MarkerShape); }
 		internal bool m_bConnected;
 		internal int m_zIncre;
-		internal object ScaleInfo;
 		internal int m_nThisCluster;
 		internal double m_dxMin;
 		internal double m_dxMax;
-		internal RECT m_udtLabelsInvert;
-		internal int m_nOldClipped;
+		internal DrawText m_udtLabelsInvert;
+		internal Outside m_nOldClipped;
 		internal int m_nValidated;
 		internal object m_axisX;
-		internal GalleryProp m_nOldHidden;
+		internal int m_nOldHidden;
 		internal int m_xyLastIndex;
-	}
-
-	partial interface IGraphicsEx
-	{
-		void FillRectangle(object p0, object p1);
-		Size MeasureString(object p0, object p1);
-		void Dispose();
-		int Smooth { get; set; }
-		void DrawLine(object p0, object p1, object p2, object p3, object p4);
-		int GetFontHeight(object p0);
-		void DrawImage(object p0, object p1);
-		IGraphicsEx Graphics { get; set; }
-		void DrawRectangle(object p0, object p1, object p2, object p3, object p4);
-		void FillEllipse(object p0, object p1, object p2, object p3, object p4);
-		void DrawEllipse(object p0, object p1, object p2, object p3, object p4);
-		void DrawArc(object p0, object p1, object p2, object p3, object p4, double p5, double p6);
-		void FillPolygon(object p0, object p1);
-		void DrawPolygon(object p0, object p1);
-		void DrawString(object p0, object p1, object p2, object p3, object p4, object p5);
-		System.Drawing.Region Clip { get; set; }
-		object CurrentObject { get; set; }
-		GraphicsExCaps Caps { get; set; }
-	}
-
-	partial class LineInfo
-	{
-		internal MultiFlag Color;
-		internal void CreatePen(object p0) { }
 	}
 
 	partial interface ICommand
 	{
 		CommandState State { get; set; }
-	}
-
-	partial interface IAdornment
-	{
-		void RecalcLayout(object p0, ref object p1, ref object p2, int p3);
-		object Draw(object p0, object p1, ref object p2, ref object p3, ref object p4);
 	}
 
 	partial class AttributesBase
@@ -695,7 +693,7 @@ namespace SysaVo.ChartFX.Base
 		internal MarkerShape m_nMarkerShape;
 		internal short m_nMarkerSize;
 		internal Image m_image;
-		internal AttributeCode m_Border;
+		internal LineInfo m_Border;
 		internal DT m_wLabelAlign;
 		internal short m_nLabelAngle;
 		internal Scheme m_nScheme;
@@ -721,7 +719,7 @@ namespace SysaVo.ChartFX.Base
 
 	partial struct PaintInfo
 	{
-		internal GraphicsEx gx;
+		internal IGraphicsEx gx;
 		internal System.Drawing.Rectangle rAll;
 		internal System.Drawing.Rectangle r;
 		internal System.Drawing.Rectangle rClient;
@@ -736,7 +734,7 @@ namespace SysaVo.ChartFX.Base
 		internal int m_nLabelCount;
 		internal StringBuilder m_sb;
 		internal string m_sFormat;
-		internal object[] m_pLabel;
+		internal ILabelList m_pLabel;
 	}
 
 	partial interface IAxisBase
@@ -747,13 +745,6 @@ namespace SysaVo.ChartFX.Base
 
 namespace SysaVo.ChartFX.Extensions
 {
-	partial interface IMouseXMethod
-	{
-		object MouseDown { get; set; }
-		object MouseUp { get; set; }
-		object MouseMove { get; set; }
-	}
-
 	partial interface IExtensionX
 	{
 		void Attach(object p0);

@@ -12,10 +12,6 @@ namespace SysaVo.ChartFX.Base
 	{
 	}
 
-	public partial class LineInfo
-	{
-	}
-
 	public partial struct PaintInfo
 	{
 	}
@@ -102,10 +98,6 @@ namespace SysaVo.ChartFX
 	{
 	}
 
-	public partial class ChartDataObj
-	{
-	}
-
 	public partial class ChartSeriesSet : AttributesBase
 	{
 	}
@@ -118,17 +110,13 @@ namespace SysaVo.ChartFX
 	{
 	}
 
-	public delegate void CommandEventHandler(object sender, EventArgs e);
+	public delegate void CommandEventHandler(object sender, CommandsEventArgs e);
 
 	public partial class CommandUiProvider
 	{
 	}
 
 	public partial class CommandsEventArgs
-	{
-	}
-
-	public partial class DataArray
 	{
 	}
 
@@ -145,15 +133,7 @@ namespace SysaVo.ChartFX
 	{
 	}
 
-	public delegate void DrawItemCmdEventHandler(object sender, EventArgs e);
-
-	public partial class DrawText
-	{
-	}
-
-	public partial class GraphicsEx
-	{
-	}
+	public delegate void DrawItemCmdEventHandler(object sender, DrawItemCmdEventArgs e);
 
 	public partial struct IntPoint
 	{
@@ -181,15 +161,11 @@ namespace SysaVo.ChartFX
 		public virtual void SizeToFit() { }
 	}
 
-	public partial class Line
-	{
-	}
-
 	public partial class MeasureItemCmdEventArgs
 	{
 	}
 
-	public delegate void MeasureItemCmdEventHandler(object sender, EventArgs e);
+	public delegate void MeasureItemCmdEventHandler(object sender, MeasureItemCmdEventArgs e);
 
 	public partial struct Point3D
 	{
@@ -234,15 +210,15 @@ namespace SysaVo.ChartFX.UI
 	{
 	}
 
-	public partial class ag
+	internal partial class ag : ChartTabPage
 	{
 	}
 
-	public partial class ah
+	internal partial class ah : ChartTabPage
 	{
 	}
 
-	public partial class ar
+	internal partial class ar : ChartTabPage
 	{
 	}
 }

@@ -1,8 +1,10 @@
 // Stand-in for the SR5500 instrument (a device, not rebuilt): a console program that answers the
 // driver (018) and the program (019) the way the unit's shell does, so that they can run without
-// the hardware. `mono SR5500Instrument.exe 127.0.0.1 [options]` listens on that address; several
-// units are several stand-ins on 127.0.0.1, 127.0.0.2, ... `options` is the unit's option flag
-// string (default 11111: '1' at index 1 extended frequency range, 2 mid range, 4 AWGN).
+// the hardware. `mono SR5500Instrument.exe 127.0.0.1 [options [INT|EXT]]` listens on that address;
+// several units are several stand-ins on 127.0.0.1, 127.0.0.2, ... `options` is the unit's option
+// flag string (default 11111: '1' at index 1 extended frequency range, 2 mid range, 4 AWGN); INT
+// or EXT says whether its 10 MHz reference is its own or comes in by cable from another unit
+// (default INT).
 //
 // Port 6000, commands: a shell. On connect it sends the prompt "SR5500> ". It echoes each line
 // it receives (ended by CR, LF or CRLF), then answers "\r\n" [reply "\r\n"] "SR5500> ". Headers
@@ -15,6 +17,7 @@
 //   syst:vers? / syst:date?     firmware version / its release date ("Mon YYYY")
 //   syst:mod?                   module versions
 //   syst:mac?                   MAC address
+//   syst:ref?                   10 MHz reference in use: INT or EXT, as started
 //   supp:pass "<pw>"            no password is ever accepted: error -221,"Invalid ASA password"
 //   supp:pass? / supp:exp?      installed ASA password and its expiry: empty, none is installed
 //   comm:lan:ipad|smas|gat "<v>" and ...?   LAN settings (pending); comm:lan:init applies them
@@ -22,9 +25,10 @@
 //   :syst:conf:esys YES|NO and ?    last unit of a system
 //   res:ftp:host "<ip>","<user>","<pw>" and ?   FTP host the unit fetches files from
 //   emul:play|paus|stop, emul:stat?   emulation state PLAY, PAUSE or STOP
-//   chan<n>:<name> <value>, chan<n>:path<m>:<name> <value>, chan<n>:int:<name> <value>
-//                               parameters (n 1-12, m 1-48), stored as sent; the same with '?'
-//                               answers the stored value (error -230 if never set).
+//   unit:<name> <value>, chan<n>:<name> <value>, chan<n>:path<m>:<name> <value>,
+//   chan<n>:int:<name> <value>  parameters (n 1-12, m 1-48; the name letters, then maybe digits),
+//                               stored as sent; the same with '?' answers the stored value
+//                               (error -230 if never set).
 //                               Names the unit itself uses: ipow (input level, dBm), pow (output
 //                               level, dBm), path<m>:stat (0/1), path<m>:del (s), path<m>:loss (dB)
 //   chan<n>:meas:inp? / chan<n>:meas:outp?   measured input/output level (dBm): the signal at the
@@ -44,7 +48,8 @@
 //                               value is stored as chan<n>:path<m>:shap|dopp|losf|rick|nakm|
 //                               phas|fsh|bdof|bddu|bdid|bded|bdnb, the delay mode (PHB[2] bits
 //                               2-4) as chan<n>:path<m>:dmod
-// Port 6001, real-time data: accepts the driver's real-time client (the packets: issue 11).
+// Port 6001, real-time data: accepts the driver's real-time clients; see RealTimeServer.cs for
+// the rt: commands and the packets, Dee.cs for the dee: commands.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -57,7 +62,7 @@ using System.Threading;
 
 namespace SR5500Instrument
 {
-	public class Program
+	public partial class Program
 	{
 		public const int CommandPort = 6000;
 		public const int RealTimePort = 6001;
@@ -65,6 +70,7 @@ namespace SR5500Instrument
 
 		readonly IPAddress _address;
 		readonly string _options;
+		readonly string _reference;
 		readonly object _lock = new object();
 		readonly Dictionary<string, string> _params = new Dictionary<string, string>();
 		readonly Queue<string> _errors = new Queue<string>();
@@ -80,18 +86,19 @@ namespace SR5500Instrument
 		{
 			if (args.Length < 1)
 			{
-				Console.Error.WriteLine("usage: SR5500Instrument <address> [options]");
+				Console.Error.WriteLine("usage: SR5500Instrument <address> [options [INT|EXT]]");
 				return 2;
 			}
-			Program unit = new Program(IPAddress.Parse(args[0]), args.Length > 1 ? args[1] : "11111");
+			Program unit = new Program(IPAddress.Parse(args[0]), args.Length > 1 ? args[1] : "11111", args.Length > 2 ? args[2].ToUpperInvariant() : "INT");
 			unit.Run();
 			return 0;
 		}
 
-		Program(IPAddress address, string options)
+		Program(IPAddress address, string options, string reference)
 		{
 			_address = address;
 			_options = options;
+			_reference = reference;
 			byte[] b = address.GetAddressBytes();
 			_lan["ipad"] = address.ToString();
 			_lan["smas"] = "255.0.0.0";
@@ -107,6 +114,7 @@ namespace SR5500Instrument
 			commands.Start();
 			realTime.Start();
 			new Thread(() => AcceptRealTime(realTime)) { IsBackground = true }.Start();
+			new Thread(StreamRealTime) { IsBackground = true }.Start();
 			Console.WriteLine("SR5500 stand-in " + Serial + " listening on " + _address + ":" + CommandPort + " (commands) and :" + RealTimePort + " (real-time data)");
 			while (true)
 			{
@@ -129,11 +137,11 @@ namespace SR5500Instrument
 			using (client)
 			{
 				NetworkStream stream = client.GetStream();
-				Write(stream, Prompt);
 				StringBuilder line = new StringBuilder();
 				int last = 0, c;
 				try
 				{
+					Write(stream, Prompt);
 					while ((c = stream.ReadByte()) >= 0)
 					{
 						if (c == '\n' && last == '\r') { last = c; continue; }
@@ -145,14 +153,22 @@ namespace SR5500Instrument
 						}
 						string command = line.ToString();
 						line.Length = 0;
-						Console.WriteLine("< " + command);
+						Log("< " + command);
 						string reply = Execute(command.Trim());
-						if (reply != null) Console.WriteLine("> " + reply);
+						if (reply != null) Log("> " + reply);
 						Write(stream, command + "\r\n" + (reply == null ? "" : reply + "\r\n") + Prompt);
 					}
 				}
 				catch (IOException) { }
+				catch (ObjectDisposedException) { }
 			}
+		}
+
+		/// <summary>Shows a line on standard output; a closed output does not stop the unit.</summary>
+		static void Log(string line)
+		{
+			try { Console.WriteLine(line); }
+			catch (IOException) { }
 		}
 
 		static void Write(Stream stream, string text)
@@ -174,6 +190,8 @@ namespace SR5500Instrument
 			{
 				try
 				{
+					if (header.StartsWith("rt:")) return RealTimeCommand(header, argument, query);
+					if (header.StartsWith("dee:")) return DeeCommand(header, argument, query);
 					return query ? Query(header) : Set(header, argument);
 				}
 				catch (FormatException)
@@ -200,6 +218,7 @@ namespace SR5500Instrument
 				case "syst:vers": return "1.30.02";
 				case "syst:date": return "Mar 2006";
 				case "syst:mod": return "DSP 1.04,FPGA 2.11,RF 1.02";
+				case "syst:ref": return _reference;
 				case "syst:mac":
 					byte[] b = _address.GetAddressBytes();
 					return string.Format("00:50:C2:{0:X2}:{1:X2}:{2:X2}", b[1], b[2], b[3]);
@@ -334,7 +353,7 @@ namespace SR5500Instrument
 
 		static bool IsParameter(string header)
 		{
-			return Regex.IsMatch(header, @"^chan([1-9]|1[0-2]):((path([1-9]|[1-3]\d|4[0-8])|int):)?[a-z]+$");
+			return Regex.IsMatch(header, @"^(unit:|chan([1-9]|1[0-2]):((path([1-9]|[1-3]\d|4[0-8])|int):)?)[a-z]+\d*$");
 		}
 
 		/// <summary>The level at channel n's input; a level above the set input level latches overload.</summary>

@@ -4,7 +4,11 @@
 Public Class BandHeader
     Inherits HeaderBase
 
-    Private _band As UltraGridBand
+    Private ReadOnly _band As UltraGridBand
+
+    Friend Sub New(ByVal band As UltraGridBand)
+        Me._band = band
+    End Sub
 
     Public Overrides ReadOnly Property Band() As UltraGridBand
         Get

@@ -4,6 +4,10 @@
 Public Class BandHeadersUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
     Public Function po(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
         Return Nothing
     End Function

@@ -2,15 +2,30 @@
 ' Only the members that 014's files call, override or implement.
 
 Public Class BandsSerializer
+    Inherits System.Collections.CollectionBase
 
-    Public Function Add(Optional ByVal a0 As Object = Nothing) As Object
-        Return Nothing
+    Private ReadOnly _layout As UltraGridLayout
+
+    Public Sub New(ByVal layout As UltraGridLayout)
+        Me._layout = layout
+    End Sub
+
+    Public Function Add(ByVal band As UltraGridBand) As Integer
+        Return Me.InnerList.Add(band)
     End Function
-    Public Property Count As Integer
+
     Public Function InitLayout(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
-    Public Function py() As Object
-        Return Nothing
-    End Function
+
+    Friend Sub py()
+        Me.InnerList.Clear()
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridBand
+        Get
+            Return DirectCast(Me.InnerList(index), UltraGridBand)
+        End Get
+    End Property
+
 End Class

@@ -4,7 +4,24 @@
 Public Class BeforeColPosChangedEventArgs
     Inherits System.ComponentModel.CancelEventArgs
 
-    Public Sub New(ByVal a0 As Object, ByVal a1 As Object)
+    Private ReadOnly _posChanged As PosChanged
+    Private ReadOnly _items As ColumnHeader()
+
+    Public Sub New(ByVal posChanged As PosChanged, ByVal items As ColumnHeader())
+        Me._posChanged = posChanged
+        Me._items = items
     End Sub
+
+    Public ReadOnly Property PosChanged() As PosChanged
+        Get
+            Return Me._posChanged
+        End Get
+    End Property
+
+    Public ReadOnly Property ColumnHeaders() As ColumnHeader()
+        Get
+            Return Me._items
+        End Get
+    End Property
 
 End Class

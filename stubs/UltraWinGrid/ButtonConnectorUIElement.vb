@@ -4,4 +4,8 @@
 Public Class ButtonConnectorUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
 End Class

@@ -4,5 +4,9 @@
 Public Class CellButtonUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
     Public Property IsPressed As Boolean
 End Class

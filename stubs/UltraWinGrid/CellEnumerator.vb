@@ -4,4 +4,8 @@
 Public Class CellEnumerator
     Inherits Infragistics.Shared.DisposableObjectEnumeratorBase
 
+    Public Sub New(ByVal cells As IEnumerable)
+        MyBase.New(cells)
+    End Sub
+
 End Class

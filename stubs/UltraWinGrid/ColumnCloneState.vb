@@ -4,9 +4,14 @@
 Public Class ColumnCloneState
 
     Public Property colGroup As Object
+
     Public Property colInit As Object
+
     Public Property colLevel As Integer
+
     Public Property colVisiblePos As Object
+
     Public Property colWidth As Integer
+
     Public Property posChanged As Object
 End Class

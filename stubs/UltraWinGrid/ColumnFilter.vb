@@ -7,10 +7,14 @@ Public Class ColumnFilter
     Public Function ClearConditions() As Object
         Return Nothing
     End Function
+
     Public Property Column As UltraGridColumn
+
     Public Function FilterConditions(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property HasFilterConditions As Boolean
+
     Public Property LogicalOperator As Object
 End Class

@@ -3,6 +3,16 @@
 
 Public Class DragDropContext
 
+    Private ReadOnly _band As UltraGridBand
+    Private ReadOnly _grid As UltraGridBase
+    Private ReadOnly _selection As Selected
+
+    Public Sub New(ByVal band As UltraGridBand, ByVal grid As UltraGridBase, ByVal selection As Selected)
+        Me._band = band
+        Me._grid = grid
+        Me._selection = selection
+    End Sub
+
     Public Function InitializeDragItem(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function

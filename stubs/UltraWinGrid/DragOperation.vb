@@ -6,16 +6,21 @@ Public Class DragOperation
     Public Function DoDragDrop() As Object
         Return Nothing
     End Function
+
     Public Property DragStrategy As Object
+
     Public Function Initialize(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function SetDragStrategy(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function StartDrag() As Object
         Return Nothing
     End Function
+
     Public Function UpdateDragImage(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing, Optional ByVal a3 As Object = Nothing) As Object
         Return Nothing
     End Function

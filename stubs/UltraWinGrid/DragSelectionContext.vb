@@ -3,8 +3,21 @@
 
 Public Class DragSelectionContext
 
+    Private ReadOnly _band As UltraGridBand
+    Private ReadOnly _grid As UltraGridBase
+    Private ReadOnly _selection As Selected
+    Private ReadOnly _alwaysBeginDrag As Boolean
+
+    Public Sub New(ByVal band As UltraGridBand, ByVal grid As UltraGridBase, ByVal selection As Selected, Optional ByVal alwaysBeginDrag As Boolean = False)
+        Me._band = band
+        Me._grid = grid
+        Me._selection = selection
+        Me._alwaysBeginDrag = alwaysBeginDrag
+    End Sub
+
     Public Function InitializeFrom(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property IsDraggingGroupByButton As Boolean
 End Class

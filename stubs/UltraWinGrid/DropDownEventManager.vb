@@ -3,15 +3,24 @@
 
 Public Class DropDownEventManager
 
+    Private ReadOnly _owner As UltraDropDownBase
+
+    Public Sub New(ByVal owner As UltraDropDownBase)
+        Me._owner = owner
+    End Sub
+
     Public Function DecrementInProgress(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InProgress(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function IncrementInProgress(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function IsEnabled(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function

@@ -4,11 +4,18 @@
 Public Class DropTargetItem
 
     Public Property ColumnHeader As Object
+
     Public Property DropLocation As Object
+
     Public Property GridItem As Object
+
     Public Property GroupHeader As Object
+
     Public Property IsDropTargetColumn As Boolean
+
     Public Property IsDropTargetEmptyLevel As Boolean
+
     Public Property IsDropTargetGroup As Boolean
+
     Public Property Level As Integer
 End Class

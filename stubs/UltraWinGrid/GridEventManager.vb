@@ -7,8 +7,5 @@ Public Class GridEventManager
         Return Nothing
     End Function
 
-
-
-
     Public Property [Grid] As UltraGrid
 End Class

@@ -4,6 +4,13 @@
 Public Class GroupByBandLabelUIElement
     Inherits Infragistics.Win.UIElement
 
+    Private ReadOnly _buttonDefinition As GroupByBox.ButtonDefinition
+
+    Public Sub New(ByVal parent As UIElement, ByVal buttonDefinition As GroupByBox.ButtonDefinition)
+        MyBase.New(parent)
+        Me._buttonDefinition = buttonDefinition
+    End Sub
+
     Public Function InitBoxDef(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function

@@ -21,26 +21,38 @@ Public Class GroupByBox
     End Property
 
     Public Property ButtonBorderStyleResolved As Object
+
     Public Property GBB_HORZ_OFFSET_STANDARD As Object
+
     Public Property GBB_MARGIN_LEFT As Object
+
     Public Property GBB_MARGIN_RIGHT As Object
+
     Public Property GBB_VERT_OFFSET_STANDARD As Object
+
     Public Function GetButtonImage(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing, Optional ByVal a3 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function GetColumnCaptionSize(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function GetVisibleButtons() As Object
         Return Nothing
     End Function
+
     Public Property HiddenResolved As Object
+
     Public Property IdealHeight As Integer
+
     Public Function ResolveButtonAppearance(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function ResolvePromptAppearance(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property Style As Object
 End Class

@@ -4,6 +4,10 @@
 Public Class GroupByRowConnectorUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
     Public Function bem(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function

@@ -4,8 +4,14 @@
 Public Class GroupByRowUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
     Public Property GroupByRow As Object
+
     Public Property OrigParentSize As Object
+
     Public Function bet(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function

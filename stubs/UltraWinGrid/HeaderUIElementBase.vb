@@ -9,6 +9,10 @@ Public MustInherit Class HeaderUIElementBase
         MyBase.New(parent, True, False)
     End Sub
 
+    Protected Sub New(ByVal parent As UIElement, ByVal supportsLeftRightAdjustments As Boolean, ByVal supportsUpDownAdjustments As Boolean)
+        MyBase.New(parent, supportsLeftRightAdjustments, supportsUpDownAdjustments)
+    End Sub
+
     Protected Overridable ReadOnly Property RequiresSeparator() As Boolean
         Get
             Return False

@@ -4,6 +4,11 @@
 Public Class RowCellAreaUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
     Public Property InFirstCardAreaRow As Object
+
     Public Property InLastCardAreaCol As Object
 End Class

@@ -4,4 +4,8 @@
 Public Class SplitterIntersectionUIElement
     Inherits Infragistics.Win.UIElement
 
+    Public Sub New(ByVal parent As UIElement)
+        MyBase.New(parent)
+    End Sub
+
 End Class

@@ -5,6 +5,18 @@ Public MustInherit Class TextProviderBase
 
     Implements IUIElementTextProvider
 
+    Private ReadOnly _element As UIElement
+
+    Protected Sub New(ByVal element As UIElement)
+        Me._element = element
+    End Sub
+
+    Protected ReadOnly Property Element() As UIElement
+        Get
+            Return Me._element
+        End Get
+    End Property
+
     Public MustOverride Function GetText(ByVal element As DependentTextUIElement) As String Implements IUIElementTextProvider.GetText
 
     Public Overridable Function IsMultiLine(ByVal element As DependentTextUIElement) As Boolean Implements IUIElementTextProvider.IsMultiLine

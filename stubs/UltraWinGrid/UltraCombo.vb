@@ -48,26 +48,39 @@ Public Class UltraCombo
     End Sub
 
     Public Property AlphaBlendMode As Object
+
     Public Property AutoEdit As Object
+
     Public Property BorderStyle As Object
+
     Public Property CurrentState As Object
+
     Public Property DropDownStyle As Object
+
     Public Function GetMatch(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property KeyActionMappings As Object
+
     Public Function ResolveAppearance(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property TextHeight As Integer
+
     Public Function ToggleDropdown() As Object
         Return Nothing
     End Function
+
     Public Function UpdateComboText(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function cno() As Object
         Return Nothing
     End Function
-    Public Property suppressExitEditModeInCombo As Object
+
+    Friend suppressExitEditModeInCombo As Boolean
+    Public Shadows Property [Padding] As Size
 End Class

@@ -38,107 +38,155 @@ Public Class UltraGrid
     End Function
 
     Public Property ActiveCell As UltraGridCell
+
     Public Property ActiveRowAddedIcon As Object
+
     Public Property ActiveRowIcon As Object
+
     Public Property ActiveRowModifiedIcon As Object
-    Public Event AfterRowInsert As EventHandler
-    Public Event AfterRowUpdate As EventHandler
+
+    Public Event AfterRowInsert As RowEventHandler
+
+    Public Event AfterRowUpdate As RowEventHandler
+
     Public Event AfterRowsDeleted As EventHandler
-    Public Event BeforeCellListDropDown As EventHandler
-    Public Event BeforeRowsDeleted As EventHandler
-    Public Event BeforeSelectChange As EventHandler
-    Public Function BeginUpdate() As Object
-        Return Nothing
-    End Function
-    Public Event CellChange As EventHandler
-    Public Event CellListSelect As EventHandler
+
+    Public Event BeforeCellListDropDown As CancelableCellEventHandler
+
+    Public Event BeforeRowsDeleted As BeforeRowsDeletedEventHandler
+
+    Public Event BeforeSelectChange As BeforeSelectChangeEventHandler
+
+    Public Event CellChange As CellEventHandler
+
+    Public Event CellListSelect As CellEventHandler
+
     Public Function ClearActiveRowEditCellAndNullifyLastActions() As Object
         Return Nothing
     End Function
-    Public Function ClearSelectedCellsInternal() As Object
-        Return Nothing
+
+    Public Function ClearSelectedCellsInternal() As Boolean
+        Return False
     End Function
-    Public Function ClearSelectedColumnsInternal() As Object
-        Return Nothing
+
+    Public Function ClearSelectedColumnsInternal() As Boolean
+        Return False
     End Function
-    Public Function ClearSelectedRowsInternal() As Object
-        Return Nothing
+
+    Public Function ClearSelectedRowsInternal() As Boolean
+        Return False
     End Function
+
     Public Property CurrentState As Object
+
     Public Property DragEffect As Object
-    Public Function EndUpdate() As Object
-        Return Nothing
-    End Function
+
     Public Property EventManager As Object
-    Public Property FilterDropDown As Object
+
+    Public Property FilterDropDown As ValueList
+
     Public Function FireEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property HasCaption As Boolean
+
     Public Property HasFilterDropDown As Boolean
+
     Public Property HasFocus As Boolean
+
     Public Property HasSelectedBeenAllocated As Boolean
+
     Public Property HasSwapDropDown As Boolean
+
     Public Property HasTooltipTool As Boolean
+
     Public Function InternalFireError(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InternalFireEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InternalSelectItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InternalSelectSingleRowItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InternalSubclassEvent(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property IsUpdating As Boolean
+
     Public Function IsUpdatingSelection() As Object
         Return Nothing
     End Function
+
     Public Property KeyActionMappings As Object
+
     Public Function OnClickHelper(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function OnDoubleClickHelper(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function PerformAutoSizeOperation(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
-    Public Function PerformNextControlAction() As Object
-        Return Nothing
+
+    Public Function PerformNextControlAction() As Boolean
+        Return False
     End Function
-    Public Function PerformPreviousControlAction() As Object
-        Return Nothing
+
+    Public Function PerformPreviousControlAction() As Boolean
+        Return False
     End Function
+
     Public Property PrintManager As Object
+
     Public Property Printing_DontInitializeRows As Object
+
     Public Function RaiseDataError(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Property RowAddedIcon As Object
+
     Public Property RowModifiedIcon As Object
+
     Public Property RowSummariesDialog As Object
+
     Public Property RowUpdateCancelAction As Object
+
     Public Function SelectHeader(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing, Optional ByVal a2 As Object = Nothing) As Object
         Return Nothing
     End Function
-    Public Property Selected As Object
+
+    Public Property Selected As Selected
+
     Public Function SetPivotItem(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function SetSelectedObjects(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
-    Public Property SwapDropDown As Object
+
+    Public Property SwapDropDown As ValueList
+
     Public Function UpdateAfterRowsDeleted() As Object
         Return Nothing
     End Function
+
     Public Property UpdateMode As Object
+
     Public Function csj(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function

@@ -67,7 +67,7 @@ namespace SysaVo.ChartFX.GalleryObj
 			double eq = (double)rc.Height/(double)rc.Width;
 			int nYdepth = rc.Top;
 			int nAcum = 0;
-			Face faceToDraw = (Face)GalleryFaces.TriWallStyle | m.m_attributesThis.m_nBorderEffect;
+			Face faceToDraw = (Face)GalleryFaces.TriWallStyle | (Face)m.m_attributesThis.m_nBorderEffect;
 			int MaxHeight = rc.Height;
 			int MaxWidth = rc.Width;
 			int midleWidth = (rc.Right + rc.Left)/2;
@@ -105,7 +105,7 @@ namespace SysaVo.ChartFX.GalleryObj
 					m.SelectObjects();
 					m.m_px3D.SelectMarker ( m.m_gx, m.m_nCurSer, i );
 					m.m_px3D.Cylinder(m.m_gx, from, to, m.m_brushFill, m.m_penBorder, null, 
-						Math.Max(Math.Abs(m.m_attributesThis.m_nCylSides), 4),
+						Math.Max((int)Math.Abs(m.m_attributesThis.m_nCylSides), 4),
 						i < (i1-1) ? faceToDraw : faceToDraw | Face.Top, flags, MaxHeight, ba );
 
 					// While hit detecting, labels are skipped; a hit stops the loop and leaves

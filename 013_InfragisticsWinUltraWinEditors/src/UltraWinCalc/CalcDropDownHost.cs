@@ -180,6 +180,16 @@ namespace Infragistics.Win.UltraWinEditors.UltraWinCalc
 
 		
 		/// <summary>
+		/// Creates the host of the calculator that drops down from the control.
+		/// </summary>
+		/// <param name="calculatorDropDown">The UltraCalculatorDropDown the host belongs to.</param>
+		internal CalcDropDownHost(UltraCalculatorDropDown calculatorDropDown)
+		{
+			this.ultraCalcDD = calculatorDropDown;
+			this.InitializeButton(calculatorDropDown);
+		}
+
+		/// <summary>
 		/// Initialize button used for initializing and cleaning up.
 		/// </summary>
 		/// <param name="calculatorDropDown">UltraCalculatorDropDown to userfor initilization.</param>

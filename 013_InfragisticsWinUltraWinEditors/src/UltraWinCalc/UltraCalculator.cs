@@ -1317,6 +1317,14 @@ namespace Infragistics.Win.UltraWinEditors.UltraWinCalc
 		}
 
 		/// <summary>
+		/// Returns True if the ShowCustomButtons property is set to a non-default value.
+		/// </summary>
+		public bool ShouldSerializeShowCustomButtons()
+		{
+			return ( this.showCustomButtons != false );
+		}
+
+		/// <summary>
 		///  Resets the value of the property to its default value.
 		/// </summary>
 		[EditorBrowsable(EditorBrowsableState.Advanced)]

@@ -66,7 +66,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 
         public virtual string InstrumentSWVersion
         {
-            get { NotImplemented("InstrumentSWVersion"); return default(string); }
+            get { return _instrSWVersion; }
         }
 
         public virtual bool IsASAValid

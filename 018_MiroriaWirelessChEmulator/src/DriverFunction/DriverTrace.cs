@@ -314,9 +314,16 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             set { _isSimulationEnabled = value; }
         }
 
+        /// <summary>
+        /// When flag is set and tracing is on, s goes to the listener and to OnDriverTraceWrite.
+        /// </summary>
         public virtual void TraceWrite( bool flag, string s)
         {
-            NotImplemented("TraceWrite");
+            if (!flag || !_isDriverTraceEnabled) return;
+            if (_listener != null) _listener.WriteLine(s);
+            DriverTraceEventArgs args = new DriverTraceEventArgs();
+            args.Message = s;
+            raise_OnDriverTraceWrite(this, args);
         }
 	}
 }

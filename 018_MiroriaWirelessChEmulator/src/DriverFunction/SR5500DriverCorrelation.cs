@@ -9,7 +9,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
     /// here, which use None.
     /// </summary>
     [ClassInterface(ClassInterfaceType.AutoDispatch)]
-    public class SR5500DriverCorrelation : DriverCorrelation, _SR5500DriverCorrelation
+    public partial class SR5500DriverCorrelation : DriverCorrelation, _SR5500DriverCorrelation
     {
         #region Public Methods
         /// <summary>

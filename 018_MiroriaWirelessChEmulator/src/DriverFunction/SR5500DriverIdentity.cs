@@ -5,7 +5,7 @@ using System.Reflection;
 namespace Miroria.WirelessChEmulator.DriverFunction
 {
     [ClassInterface(ClassInterfaceType.None)]
-    public class SR5500DriverIdentity : DriverIdentity, _SR5500DriverIdentity
+    public partial class SR5500DriverIdentity : DriverIdentity, _SR5500DriverIdentity
     {
         public override string DriverVersion
         {

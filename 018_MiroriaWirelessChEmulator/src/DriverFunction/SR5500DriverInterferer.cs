@@ -5,22 +5,16 @@ using System.Runtime.InteropServices;
 namespace Miroria.WirelessChEmulator.DriverFunction
 {
     [ClassInterface(ClassInterfaceType.None)]
-    public class SR5500DriverInterferer : DriverInterferer, _SR5500DriverInterferer
+    public partial class SR5500DriverInterferer : DriverInterferer, _SR5500DriverInterferer
     {
-        /// <summary>
-        /// No receive command is built; always returns null.
-        /// </summary>
         internal override string CreateRcvCmd(ParamElement P)
         {
-            return null;
+            return Channel.Prefix + "int:" + P.Cmd + "?";
         }
 
-        /// <summary>
-        /// Always returns null, whatever string is given.
-        /// </summary>
         internal override object ConvertCmdRcvd(ParamElement P, string str)
         {
-            return null;
+            return SR5500Params.Parse(P, str);
         }
 
         /// <summary>

@@ -351,7 +351,7 @@ namespace Miroria.WirelessChEmulator
 
 		internal DriverEmulation(object chEmulator)
 		{
-			
+			_upPtr = chEmulator;
 		}
 
         public virtual EmulationStateType EmulationState

@@ -324,7 +324,7 @@ public struct SR5500SampleContainer
 
 		[ClassInterface(ClassInterfaceType.None)]
 		[EditorBrowsable(EditorBrowsableState.Never)]
-public class SR5500DriverRealTime: DriverRealTime, _SR5500DriverRealTime
+public partial class SR5500DriverRealTime: DriverRealTime, _SR5500DriverRealTime
 {
 			internal object _upPtr;
 

@@ -38,7 +38,7 @@ namespace Infragistics.Win
 	public enum UIElementButtonState { None = 0, MouseOver = 1, MouseDown = 2, StateButtonDown = 4 }
 
 	[Flags]
-	public enum AppearancePropFlags
+	public enum AppearancePropFlags : long
 	{
 		None = 0,
 		Empty = 0,

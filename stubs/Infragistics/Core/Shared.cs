@@ -84,12 +84,12 @@ namespace Infragistics.Shared
 
 		protected virtual void OnSubObjectPropChanged(PropChangeInfo propChange) { }
 
-		protected virtual void NotifyPropChange(Enum propId)
+		public virtual void NotifyPropChange(Enum propId)
 		{
 			this.NotifyPropChange(propId, null);
 		}
 
-		protected virtual void NotifyPropChange(Enum propId, PropChangeInfo trigger)
+		public virtual void NotifyPropChange(Enum propId, PropChangeInfo trigger)
 		{
 			if (this.SubObjectPropChanged != null)
 				this.SubObjectPropChanged(new PropChangeInfo(this, propId, trigger));
@@ -155,13 +155,13 @@ namespace Infragistics.Shared
 		public override string ToString() { return this.key; }
 	}
 
-	public abstract partial class SubObjectsCollectionBase : SubObjectBase, ICollection
+	public abstract partial class SubObjectsCollectionBase : DisposableObjectCollectionBase, ICollection
 	{
 		private ArrayList list;
 
 		protected virtual int InitialCapacity { get { return 10; } }
 
-		protected ArrayList List
+		protected virtual ArrayList List
 		{
 			get
 			{
@@ -201,20 +201,20 @@ namespace Infragistics.Shared
 
 		public int IndexOf(object item) { return this.list == null ? -1 : this.list.IndexOf(item); }
 
-		protected virtual int InternalAdd(object item)
+		public virtual int InternalAdd(object item)
 		{
 			int index = this.List.Add(item);
 			this.OnItemAdded(item);
 			return index;
 		}
 
-		protected virtual void InternalInsert(int index, object item)
+		public virtual void InternalInsert(int index, object item)
 		{
 			this.List.Insert(index, item);
 			this.OnItemAdded(item);
 		}
 
-		protected virtual void InternalRemove(object item)
+		public virtual void InternalRemove(object item)
 		{
 			if (this.list == null || !this.list.Contains(item))
 				return;
@@ -222,14 +222,14 @@ namespace Infragistics.Shared
 			this.OnItemRemoved(item);
 		}
 
-		protected virtual void InternalRemoveAt(int index)
+		public virtual void InternalRemoveAt(int index)
 		{
 			object item = this.List[index];
 			this.list.RemoveAt(index);
 			this.OnItemRemoved(item);
 		}
 
-		protected virtual void InternalClear()
+		public virtual void InternalClear()
 		{
 			if (this.list == null)
 				return;
@@ -316,7 +316,7 @@ namespace Infragistics.Shared
 		public override string ToString() { return string.Empty; }
 	}
 
-	public abstract partial class DisposableObjectCollectionBase : DisposableObject
+	public abstract partial class DisposableObjectCollectionBase : SubObjectBase
 	{
 	}
 

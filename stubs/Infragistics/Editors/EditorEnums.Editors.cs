@@ -11,6 +11,9 @@ namespace Infragistics.Win
 
 	/// <summary>The part of an editor element an appearance is resolved for.</summary>
 	public enum EmbeddableEditorArea { Default = 0, ElementArea = 1, ClientArea = 2, Text = 3, SelectedText = 4, Button = 5, Item = 6 }
+
+	/// <summary>Raised when the mouse is pressed on an embedded editor element.</summary>
+	public delegate void EmbeddableMouseDownEventHandler(object sender, EmbeddableMouseDownEventArgs e);
 }
 
 namespace Infragistics.Win.UltraWinEditors
@@ -30,6 +33,4 @@ namespace Infragistics.Win.UltraWinEditors
 	/// <summary>How a check box is drawn.</summary>
 	public enum EditCheckStyle { Default = 0, Check = 1, Image = 2 }
 
-	/// <summary>Raised when the mouse is pressed on an embedded editor element.</summary>
-	public delegate void EmbeddableMouseDownEventHandler(object sender, EmbeddableMouseDownEventArgs e);
 }

@@ -13,15 +13,14 @@ namespace Infragistics.Win
 	public abstract partial class EmbeddableEditorOwnerBase { }
 	public partial class EditorWithText : EmbeddableEditorBase { }
 	public partial class EditorWithMask : EmbeddableEditorBase { }
-	public partial class EditorWithCombo : EditorWithText { }
-	public partial class ColorPickerEditor : EditorWithCombo { }
+	public partial class EditorWithCombo : Infragistics.Win.UltraWinEditors.EditorWithTextAndDropDownBase { }
+	public partial class ColorPickerEditor : Infragistics.Win.UltraWinEditors.EditorWithTextAndDropDownBase { }
 	public partial class CheckEditor : EmbeddableEditorBase { }
 }
 
 namespace Infragistics.Win.UltraWinEditors
 {
-	public class CheckEditor : Infragistics.Win.CheckEditor { }
-	public abstract class EditorWithTextAndDropDownBase : Infragistics.Win.EditorWithCombo { }
+	public abstract partial class EditorWithTextAndDropDownBase : Infragistics.Win.EditorWithText { }
 	public class EditorWithTextUIElement : EmbeddableUIElementBase
 	{
 		public EditorWithTextUIElement(UIElement parent, EmbeddableEditorBase editor, EmbeddableEditorOwnerBase owner, object ownerContext)
@@ -43,11 +42,5 @@ namespace Infragistics.Win.UltraWinEditors
 			object ownerContext, bool includeEditElements, bool reserveSpaceForEditElements, bool drawOuterBorders, bool isToolTip)
 			: base(parentElement, editor, owner, ownerContext) { }
 	}
-	public interface IEmbeddableTextBoxListener { }
-	public class CustomColor { }
 	public class EmbeddableMouseEventArgs : EventArgs { }
-}
-
-namespace Infragistics.Win.Design
-{
 }

@@ -1,7 +1,7 @@
 // Stand-in for the control suite's element types (Infragistics.Win) that only the grid (part 014) uses:
 // DependentTextUIElement with its IUIElementTextProvider, DropDownButtonUIElement and ExpansionIndicatorUIElement.
-using System.Drawing;
 using System.Drawing.Text;
+using System.Drawing;
 
 namespace Infragistics.Win
 {
@@ -26,6 +26,8 @@ namespace Infragistics.Win
         {
             this.provider = provider;
         }
+
+        public void InitProvider(IUIElementTextProvider provider) { this.provider = provider; }
 
         public IUIElementTextProvider Provider
         {

@@ -19,7 +19,7 @@ namespace Infragistics.Win
     }
 
     /// <summary>An editor that draws and edits a value inside an element owned by another control, such as a grid cell.</summary>
-    public abstract partial class EmbeddableEditorBase : IDisposable
+    public abstract partial class EmbeddableEditorBase : Infragistics.Shared.DisposableObject
     {
         private object value;
         private bool inEditMode;
@@ -51,6 +51,9 @@ namespace Infragistics.Win
 
         public virtual bool Focus() { return false; }
 
+        /// <summary>Releases what the editor holds; derived editors add their own resources.</summary>
+        public new virtual void Dispose() { base.Dispose(); }
+
         /// <summary>The element that shows the owner's value in <paramref name="parent"/>; the previous one is reused when it fits.</summary>
         public virtual EmbeddableUIElementBase GetEmbeddableElement(UIElement parent, EmbeddableEditorOwnerBase owner, object ownerContext,
             bool includeEditElements, bool reserveSpaceForEditElements, bool drawAsActive, EmbeddableUIElementBase previousElement)
@@ -69,7 +72,6 @@ namespace Infragistics.Win
             return TextRenderer.MeasureText(text, Control.DefaultFont);
         }
 
-        public virtual void Dispose() { }
     }
 
     /// <summary>The element an embeddable editor places into its owner's element.</summary>
@@ -122,11 +124,7 @@ namespace Infragistics.Win
         public bool EatMessage { get; set; }
     }
 
-    public partial class EditorWithText : EmbeddableEditorBase
-    {
-    }
-
-    public partial class EditorWithMask : EmbeddableEditorBase
+    public partial class EditorWithMask
     {
         private readonly ArrayList displayChars = new ArrayList();
 
@@ -150,7 +148,7 @@ namespace Infragistics.Win
         }
     }
 
-    public partial class CheckEditor : EmbeddableEditorBase
+    public partial class CheckEditor
     {
         public ContentAlignment CheckAlign { get; set; }
 

@@ -49,6 +49,7 @@ namespace Infragistics.Win
         bool IsSingleSelect { get; }
         bool IsMultiSelect { get; }
         bool CanItemBeNavigatedTo(ISelectableItem item, bool shiftKeyDown, bool ctrlKeyDown);
+        bool ProcessKeyBoardItem(ISelectableItem item, bool shiftKeyDown, bool ctrlKeyDown, bool selectIsTransparent);
     }
 
     /// <summary>How a selection strategy lets items be selected: one, many or none.</summary>
@@ -70,6 +71,20 @@ namespace Infragistics.Win
         public virtual bool CanItemBeNavigatedTo(ISelectableItem item, bool shiftKeyDown, bool ctrlKeyDown)
         {
             return item != null && item.IsSelectable;
+        }
+
+        /// <summary>Selects the item reached with the keyboard: alone, or added to the selection with Ctrl or Shift when many may be selected.</summary>
+        public virtual bool ProcessKeyBoardItem(ISelectableItem item, bool shiftKeyDown, bool ctrlKeyDown, bool selectIsTransparent)
+        {
+            if (item == null || !item.IsSelectable || selectIsTransparent)
+                return false;
+            if (this.IsMultiSelect && shiftKeyDown)
+                return this.manager.SelectRange(item, !ctrlKeyDown);
+            if (this.IsMultiSelect && ctrlKeyDown)
+                return this.manager.ActivateItem(item);
+            if (this.IsSingleSelect || this.IsMultiSelect)
+                return this.manager.SelectItem(item, true);
+            return this.manager.ActivateItem(item);
         }
     }
 

@@ -64,6 +64,12 @@ namespace Infragistics.Win
 
         public KeyActionMappingBase this[int index] { get { return (KeyActionMappingBase)this.list[index]; } }
 
+        protected ArrayList List { get { return this.list; } }
+
+        protected object GetItem(int index) { return this.list[index]; }
+
+        public void CopyTo(Array array, int index) { this.list.CopyTo(array, index); }
+
         public int Add(KeyActionMappingBase mapping) { return this.list.Add(mapping); }
 
         public void Remove(KeyActionMappingBase mapping) { this.list.Remove(mapping); }

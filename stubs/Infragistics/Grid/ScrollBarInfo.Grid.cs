@@ -7,6 +7,9 @@ namespace Infragistics.Win.UltraWinScrollBar
 {
     public class ScrollBarLook : Infragistics.Shared.SubObjectBase
     {
+        public AppearancesCollection Appearances { get; private set; }
+
+        public void InitializeAppearances(AppearancesCollection appearances) { this.Appearances = appearances; }
     }
 
     /// <summary>Value, range and visibility of one scroll bar; raises Scroll when the value is moved by Scroll().</summary>
@@ -25,6 +28,8 @@ namespace Infragistics.Win.UltraWinScrollBar
 
         public event ScrollEventHandler Scroll;
 
+        public event EventHandler ValueChanged;
+
         public Orientation Orientation { get { return this.orientation; } }
         public int Minimum { get { return this.minimum; } set { this.minimum = value; } }
         public int Maximum { get { return this.maximum; } set { this.maximum = value; } }
@@ -41,14 +46,22 @@ namespace Infragistics.Win.UltraWinScrollBar
         public int Value
         {
             get { return this.value; }
-            set { this.value = Math.Max(this.minimum, Math.Min(this.maximum, value)); }
+            set
+            {
+                int newValue = Math.Max(this.minimum, Math.Min(this.maximum, value));
+                if (newValue == this.value)
+                    return;
+                this.value = newValue;
+                if (this.ValueChanged != null)
+                    this.ValueChanged(this, EventArgs.Empty);
+            }
         }
 
         public void Show() { this.visible = true; }
         public void Hide() { this.visible = false; }
-        public void CancelScroll() { this.IsThumbInDrag = false; }
+        public void CancelScroll(bool restoreValue) { this.IsThumbInDrag = false; }
 
-        public void Dispose() { this.Scroll = null; }
+        public void Dispose() { this.Scroll = null; this.ValueChanged = null; }
     }
 
     public class ScrollBarUIElement : UIElement

@@ -44,6 +44,13 @@ namespace Infragistics.Win
             this.ShowAt(this.control.PointToClient(rect.Location));
         }
 
+        /// <summary>Shows the text over a rectangle in screen coordinates, for an editor's element.</summary>
+        public void Show(Rectangle rect, bool a, bool b, bool c, Rectangle exclusionRect, bool d, bool e,
+            EmbeddableEditorBase editor, EmbeddableEditorOwnerBase owner, object ownerContext)
+        {
+            this.ShowAt(this.control.PointToClient(rect.Location));
+        }
+
         private void ShowAt(Point clientPoint)
         {
             if (this.control == null || string.IsNullOrEmpty(this.ToolTipText))

@@ -1,5 +1,7 @@
-// Stand-in members of the control suite's UIElement (Infragistics.Win) that only the grid (part 014) overrides.
+// Stand-in members of the control suite's UIElement (Infragistics.Win) that the grid (part 014) uses.
 using System;
+using System.Drawing;
+using System.Windows.Forms;
 using Infragistics.Shared;
 
 namespace Infragistics.Win
@@ -27,36 +29,42 @@ namespace Infragistics.Win
 
         protected virtual void OnMousePanHorizontal(int delta) { }
 
+        public void VerifyChildElements(ControlUIElementBase controlElement, bool recursive)
+        {
+            this.VerifyChildElements(recursive);
+        }
+
+        public void Invalidate(bool invalidateChildren)
+        {
+            this.Invalidate();
+        }
+
+        /// <summary>The working area of the screen that holds the rectangle.</summary>
+        public static System.Drawing.Rectangle GetDeskTopWorkArea(System.Drawing.Rectangle rect)
+        {
+            return System.Windows.Forms.Screen.FromRectangle(rect).WorkingArea;
+        }
+
+        /// <summary>Moves the element, and with <paramref name="recursive"/> its descendants, by the offsets.</summary>
+        public void Offset(int dx, int dy, bool recursive)
+        {
+            System.Drawing.Rectangle r = this.Rect;
+            r.Offset(dx, dy);
+            this.Rect = r;
+            if (recursive && this.ChildElements != null)
+                foreach (UIElement child in this.ChildElements)
+                    child.Offset(dx, dy, true);
+        }
+
+        /// <summary>The area inside the borders that children are clipped to.</summary>
+        public System.Drawing.Rectangle ClipRectChildren { get { return this.RectInsideBorders; } }
+
+        public bool PointInElement(System.Drawing.Point point) { return this.Rect.Contains(point); }
+
         /// <summary>The selectable item this element shows; by default its parent's.</summary>
         public virtual ISelectableItem SelectableItem
         {
             get { return this.Parent == null ? null : this.Parent.SelectableItem; }
         }
-    }
-
-    public abstract partial class AdjustableUIElement
-    {
-        public virtual bool SupportsLeftRightAdjustmentsFromPoint(System.Drawing.Point point)
-        {
-            return this.SupportsLeftRightAdjustmentsFromRightBorder;
-        }
-
-        public virtual bool SupportsUpDownAdjustmentsFromPoint(System.Drawing.Point point)
-        {
-            return this.SupportsUpDownAdjustmentsFromBottomBorder;
-        }
-    }
-
-    public abstract partial class ControlUIElementBase
-    {
-        /// <summary>The key mappings of the control; none by default.</summary>
-        protected virtual KeyActionMappingsBase KeyActionMappings { get { return null; } }
-
-        /// <summary>The control's state bits that the key mappings test.</summary>
-        protected virtual long CurrentState { get { return 0; } }
-
-        protected virtual bool PerformKeyAction(Enum actionCode, bool shiftKeyDown, bool ctlKeyDown) { return false; }
-
-        public virtual bool IsPrint { get { return false; } }
     }
 }

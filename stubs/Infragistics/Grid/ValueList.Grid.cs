@@ -48,6 +48,21 @@ namespace Infragistics.Win
             this.displayText = displayText;
         }
 
+        private Appearance appearance;
+
+        public bool HasAppearance { get { return this.appearance != null; } }
+
+        public Appearance Appearance
+        {
+            get
+            {
+                if (this.appearance == null)
+                    this.appearance = new Appearance();
+                return this.appearance;
+            }
+            set { this.appearance = value; }
+        }
+
         public object DataValue
         {
             get { return this.dataValue; }
@@ -81,6 +96,19 @@ namespace Infragistics.Win
             return item;
         }
 
+        public ValueListItem Insert(int index, object dataValue, string displayText)
+        {
+            ValueListItem item = new ValueListItem(dataValue, displayText);
+            this.InternalInsert(index, item);
+            return item;
+        }
+
+        public void Remove(ValueListItem item) { this.InternalRemove(item); }
+
+        public void Remove(int index) { this.InternalRemoveAt(index); }
+
+        public void RemoveAt(int index) { this.InternalRemoveAt(index); }
+
         public void Clear() { this.InternalClear(); }
     }
 
@@ -104,12 +132,50 @@ namespace Infragistics.Win
 
         public int ContentsVersion { get { return this.contentsVersion; } }
 
+        /// <summary>The owner the list was last activated for.</summary>
+        public IValueListOwner Owner { get; set; }
+
+        /// <summary>A number that identifies the list within its collection (0 until it is added to one).</summary>
+        public int InternalID { get; internal set; }
+
+        /// <summary>The appearances collection that the items' appearances come from.</summary>
+        public AppearancesCollection Appearances { get; private set; }
+
+        public void InitAppearances(AppearancesCollection appearances) { this.Appearances = appearances; }
+
         public void BumpContentsVersion() { this.contentsVersion++; }
     }
 
     public class ValueListsCollection : KeyedSubObjectsCollectionBase
     {
+        private AppearancesCollection appearances;
+        private int lastInternalID;
+
+        public ValueListsCollection() { }
+
+        public ValueListsCollection(AppearancesCollection appearances)
+        {
+            this.appearances = appearances;
+        }
+
         public override bool IsReadOnly { get { return false; } }
+
+        public void InitAppearances(AppearancesCollection appearances)
+        {
+            this.appearances = appearances;
+            foreach (ValueList list in this)
+                list.InitAppearances(appearances);
+        }
+
+        public ValueList GetValueListFromInternalID(int internalID)
+        {
+            foreach (ValueList list in this)
+                if (list.InternalID == internalID)
+                    return list;
+            return null;
+        }
+
+        public void Clear() { this.InternalClear(); }
 
         public ValueList this[int index] { get { return (ValueList)this.GetItem(index); } }
 
@@ -118,6 +184,8 @@ namespace Infragistics.Win
         public ValueList Add(string key)
         {
             ValueList list = new ValueList(key);
+            list.InternalID = ++this.lastInternalID;
+            list.InitAppearances(this.appearances);
             this.InternalAdd(list);
             return list;
         }

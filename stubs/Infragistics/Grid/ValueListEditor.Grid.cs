@@ -1,5 +1,6 @@
 // Stand-in for the control suite's design-time helpers (Infragistics.Win) that the grid's column (part 014) names in attributes,
-// and for its DateTimeEditor, the embeddable editor the grid gives date columns.
+// for its DateTimeEditor, the embeddable editor the grid gives date columns, and for AssemblyRef, which names the suite's
+// core assembly in the grid's serialization streams.
 using System.ComponentModel;
 using System.Drawing.Design;
 

@@ -1,5 +1,5 @@
-// Stand-in for the control suite's appearance and sub-object types: the members part 015
-// (UltraWinListBar) calls beyond those of the shared core.
+// Stand-in for the control suite's appearance and sub-object types: the members parts 015
+// (UltraWinListBar) and 013 (UltraWinEditors) call beyond those of the shared core.
 using System;
 using System.Drawing;
 using System.IO;
@@ -13,7 +13,13 @@ namespace Infragistics.Win
 
 	public partial struct AppearanceData
 	{
-		private Alpha imageBackgroundAlpha;
+		private Alpha imageBackgroundAlpha, borderAlpha;
+
+		public Alpha BorderAlpha
+		{
+			get { return this.borderAlpha; }
+			set { this.borderAlpha = value; this.set |= AppearancePropFlags.BorderAlpha; }
+		}
 
 		public Alpha ImageBackgroundAlpha
 		{

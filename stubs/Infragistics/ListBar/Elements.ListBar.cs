@@ -12,11 +12,17 @@ namespace Infragistics.Win
 		/// <summary>How many child elements the element expects to hold.</summary>
 		protected virtual int ChildElementArrayCapacity { get { return 4; } }
 
+		/// <summary>The element's parent.</summary>
+		protected UIElement parentElement
+		{
+			get { return this.parent; }
+		}
+
 		/// <summary>The element's rectangle.</summary>
 		protected Rectangle rectValue
 		{
-			get { return this.Rect; }
-			set { this.Rect = value; }
+			get { return this.rect; }
+			set { this.rect = value; }
 		}
 
 		/// <summary>The part of the element that is drawn: its rectangle clipped by its ancestors'.</summary>
@@ -99,7 +105,7 @@ namespace Infragistics.Win
 
 	public partial class ButtonUIElement
 	{
-		private TextUIElement textElement;
+		protected TextUIElement textElement;
 
 		/// <summary>The text shown on the button.</summary>
 		public string Text { get; set; }

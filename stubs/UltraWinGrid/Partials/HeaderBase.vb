@@ -5,9 +5,9 @@ Partial Class HeaderBase
     Public Function GetExtentLimits(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function UpdateOrigin() As Object
         Return Nothing
     End Function
-
 
 End Class

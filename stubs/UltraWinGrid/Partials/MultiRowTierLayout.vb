@@ -3,6 +3,7 @@
 Partial Class MultiRowTierLayout
 
     Public Property CurrentVisibleRow As Object
+
     Public Function GetRowAreaTop() As Object
         Return Nothing
     End Function

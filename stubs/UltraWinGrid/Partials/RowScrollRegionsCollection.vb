@@ -5,24 +5,29 @@ Partial Class RowScrollRegionsCollection
     Public Function ApplyScrollState() As Object
         Return Nothing
     End Function
+
     Public Function ClearLastSave() As Object
         Return Nothing
     End Function
+
     Public Function DirtyItems(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function DirtyVisibleRowsPerScrollRegion() As Object
         Return Nothing
     End Function
+
     Public Function InitializeAllVisibleIndexes(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function InvalidateRowScrollRegions() As Object
         Return Nothing
     End Function
+
     Public Function Remove(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
-
 
 End Class

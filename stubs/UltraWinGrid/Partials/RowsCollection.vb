@@ -5,9 +5,11 @@ Partial Class RowsCollection
     Public Function GetFirstRow() As Object
         Return Nothing
     End Function
+
     Public Function GetNumberOfCardsThatFit(Optional ByVal a0 As Object = Nothing) As Object
         Return Nothing
     End Function
+
     Public Function GetRowForCardArea() As Object
         Return Nothing
     End Function

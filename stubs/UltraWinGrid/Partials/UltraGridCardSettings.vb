@@ -6,5 +6,4 @@ Partial Class UltraGridCardSettings
         Return Nothing
     End Function
 
-
 End Class

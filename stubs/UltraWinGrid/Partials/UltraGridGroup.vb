@@ -6,5 +6,4 @@ Partial Class UltraGridGroup
         Return Nothing
     End Function
 
-
 End Class

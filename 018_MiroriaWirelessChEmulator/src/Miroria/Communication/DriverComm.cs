@@ -272,11 +272,12 @@ namespace Miroria.Communication
 				throw new Miroria.WirelessChEmulator.Errors.CommFailedException(Module.GetCommFailureName(12) + " " + _ipAddr + ": " + e.Message, e);
 			}
 			_isConnected = true;
+			_intfc.portReset += PortReset;
 			try
 			{
 				if (OnInstrumentInit != null) OnInstrumentInit();
 			}
-			catch
+			catch (Exception e) when (!(e is Miroria.WirelessChEmulator.Errors.ConnectionException))
 			{
 				DisConnect();
 				throw;
@@ -299,7 +300,6 @@ namespace Miroria.Communication
 				_isDisconnecting = false;
 				if (_mode == CommType.Ethernet) CommEthernetReInitFunction();
 				if (OnInstrumentPostDisconnect != null) OnInstrumentPostDisconnect();
-				raise_OnDisconnection();
 			}
 		}
 
@@ -312,7 +312,7 @@ namespace Miroria.Communication
 		public virtual string Receive(string s)
 		{
 			Trace("-> " + s);
-			string r = ExtractResponse(s, ReceiveFunction(s));
+			string r = ExtractResponse(s, Transact(() => ReceiveFunction(s), s));
 			Trace("<- " + r);
 			return r;
 		}
@@ -326,7 +326,7 @@ namespace Miroria.Communication
 		public virtual Byte[] Receive(Byte[] s)
 		{
 			Trace("-> " + s.Length + " bytes");
-			Byte[] r = ReceiveByteFunction(s);
+			Byte[] r = Transact(() => ReceiveByteFunction(s), System.Text.Encoding.ASCII.GetString(s));
 			Trace("<- " + (r == null ? 0 : r.Length) + " bytes");
 			return r;
 		}

@@ -1,0 +1,8 @@
+' Members that part 014's own class SelectedCellsCollection uses but its files do not hold (plain stand-ins).
+
+Partial Class SelectedCellsCollection
+
+    Friend Sub RemoveInternal(ByVal item As Object)
+        Me.InternalRemove(item)
+    End Sub
+End Class

@@ -1,0 +1,139 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+Imports Miroria.WirelessChEmulator
+Imports SR5500_Remote_Interface
+
+Namespace Remote
+
+    ''' <summary>
+    ''' The remote interface as its Main starts it (-ip, -port), against the instrument stand-in
+    ''' on 127.0.1.2, with one client on its listen port.
+    ''' </summary>
+    Public NotInheritable Class RemoteInterfaceFixture
+        Implements IDisposable
+
+        Public Const Port As Integer = 6112
+        Public ReadOnly StandIn As New StandIn("127.0.1.2")
+        Public ReadOnly Form As frmRemoteInterface
+        Private ReadOnly m_main As Thread
+        Private ReadOnly m_client As TcpClient
+        Private ReadOnly m_stream As NetworkStream
+
+        Public Sub New()
+            m_main = New Thread(Sub() frmRemoteInterface.Main(New String() {"-ip:" & StandIn.Address, "-port:" & Port}))
+            m_main.IsBackground = True
+            m_main.Start()
+            For i As Integer = 0 To 299
+                Try
+                    m_client = New TcpClient("127.0.0.1", Port)
+                    Exit For
+                Catch ex As SocketException
+                    Thread.Sleep(100)
+                End Try
+            Next
+            m_stream = m_client.GetStream()
+            m_stream.ReadTimeout = 20000
+            ReadToPrompt()
+            Form = Application.OpenForms.OfType(Of frmRemoteInterface)().Single()
+        End Sub
+
+        ''' <summary>Sends one command line and gives the reply that comes after its echo ("" if none).</summary>
+        Public Function Send(ByVal command As String) As String
+            Dim bytes() As Byte = Encoding.ASCII.GetBytes(command & vbCr & vbLf)
+            m_stream.Write(bytes, 0, bytes.Length)
+            Dim lines() As String = ReadToPrompt().Split(New String() {vbCrLf}, StringSplitOptions.None)
+            Return If(lines.Length > 2, lines(1), "")
+        End Function
+
+        Private Function ReadToPrompt() As String
+            Dim text As New StringBuilder
+            Dim buffer(1023) As Byte
+            Do Until text.ToString().EndsWith("SR5500> ")
+                Dim n As Integer = m_stream.Read(buffer, 0, buffer.Length)
+                If n = 0 Then Exit Do
+                text.Append(Encoding.ASCII.GetString(buffer, 0, n))
+            Loop
+            Return text.ToString()
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            m_client.Close()
+            Form.Invoke(New MethodInvoker(AddressOf Form.Close))
+            m_main.Join(30000)
+            StandIn.Dispose()
+        End Sub
+    End Class
+
+    Public Class RemoteInterfaceTests
+        Implements IClassFixture(Of RemoteInterfaceFixture)
+
+        Private ReadOnly m_remote As RemoteInterfaceFixture
+
+        Public Sub New(ByVal remote As RemoteInterfaceFixture)
+            m_remote = remote
+        End Sub
+
+        ''' <summary>
+        ''' The stand-in has no service agreement (ASA) password and the remote interface leaves
+        ''' ShouldConnectOnError off, so the driver does not stay connected; the levels that a client
+        ''' sets reach the driver.
+        ''' </summary>
+        <Fact>
+        Public Sub ChannelLevelsReachTheDriver()
+            Assert.False(m_remote.Form.myInstr.Comm.IsConnected)
+            m_remote.Send("CHAN1:POW -45")
+            m_remote.Send("chan2:ipow -12.5")
+            Assert.Equal("No error", m_remote.Send("ERR?"))
+            Assert.Equal(-45.0, m_remote.Form.myInstr.Channel(0).ChanOutputLevel)
+            Assert.Equal(-12.5, m_remote.Form.myInstr.Channel(1).ChanInputLevel)
+        End Sub
+
+        ''' <summary>FREC loads a configuration file (instrument handle "myFader") into the unit.</summary>
+        <Fact>
+        Public Sub FrecLoadsTheConfigurationFile()
+            Dim saved As New Miroria.WirelessChEmulator.SR5500()
+            saved.AddChannel(ChanInputSourceType.Analog, ChanOutputSinkType.None, 12)
+            saved.AddChannel(ChanInputSourceType.None, ChanOutputSinkType.Analog, 12)
+            saved.Channel(1).ChanOutputLevel = -77
+            Dim file As String = Path.Combine(Path.GetTempPath(), "Remote" & Guid.NewGuid().ToString("N") & ".xml")
+            Using strm As New FileStream(file, FileMode.Create)
+                saved.SaveConfigFile(strm, "myFader")
+            End Using
+            Try
+                m_remote.Send("FREC " & file)
+                Assert.Equal("No error", m_remote.Send("ERR?"))
+                Assert.Equal(-77.0, m_remote.Form.myInstr.Channel(1).ChanOutputLevel)
+            Finally
+                IO.File.Delete(file)
+            End Try
+        End Sub
+
+        ''' <summary>The API Panel button opens the driver's front panel on the unit.</summary>
+        <Fact>
+        Public Sub ApiPanelButtonOpensTheFrontPanel()
+            Dim button As Button = m_remote.Form.Controls.OfType(Of Button)().Single(Function(b) b.Name = "btnAPIPanel")
+            m_remote.Form.Invoke(New MethodInvoker(AddressOf button.PerformClick))
+            Dim panel As Form = Application.OpenForms.OfType(Of API_viewer.API_viewer_Form)().Single()
+            panel.Invoke(New MethodInvoker(AddressOf panel.Close))
+        End Sub
+
+        ''' <summary>Each failing command leaves its error; ERR? gives them in order, then "No error".</summary>
+        <Fact>
+        Public Sub FailingCommandsLeaveTheirErrorsForErrQuery()
+            m_remote.Send("CHAN1:POW -20")
+            m_remote.Send("CHAN1:POW low")
+            m_remote.Send("CHAN3:POW -40")
+            m_remote.Send("FREC " & Path.Combine(Path.GetTempPath(), "NoSuchRemoteFile.xml"))
+            m_remote.Send("CHAN1:BAUT")
+            Assert.Equal("Data out of range", m_remote.Send("ERR?"))
+            Assert.Equal("Parameter error", m_remote.Send("ERR?"))
+            Assert.Equal("Command error", m_remote.Send("ERR?"))
+            Assert.Equal("File name not found", m_remote.Send("ERR?"))
+            Assert.Equal("Execution error", m_remote.Send("ERR?"))
+            Assert.Equal("No error", m_remote.Send("ERR?"))
+        End Sub
+    End Class
+
+End Namespace
