@@ -22,6 +22,7 @@ internal class PaneSettingsKeyIndex
 	internal static System.Collections.Hashtable SecondTable;
 	internal static System.Collections.Hashtable ThirdTable;
 	internal static System.Collections.Hashtable FourthTable;
+	internal static System.Collections.Hashtable PropertyIndex;
 }
 
 #endregion // PaneSettingsKeyIndex
@@ -55,7 +56,11 @@ namespace Infragistics.Win
 		Caption = 0,
 		Content = 1,
 		Edge = 2,
-		Grip = 3
+		Grip = 3,
+		MouseDown = 4,
+		MouseUp = 5,
+		MouseMove = 6,
+		DoubleClick = 7
 	}
 
 	/// <summary>
@@ -64,6 +69,37 @@ namespace Infragistics.Win
 	internal delegate void MouseHookHandler( object sender, MouseHookEventArgs e );
 
     #endregion // Hook types
+
+    #region DefaultableOrientation
+
+	/// <summary>
+	/// Specifies the orientation of a the splitters between <see cref="DockablePaneBase"/> objects in the event that a pane has a default
+	/// setting based on its parent.
+	/// </summary>
+	/// <remarks>
+	/// <p class="body"><b>Horizontal</b> and <b>Vertical</b> both refer to the orientation of the splitter.</p>
+	/// <p class="body"><b>Default</b> is only valid when the property receiving the value is on a <see cref="DockAreaPane"/>
+	/// and refers to the <see cref="ControlPane.DefaultHeaderPlacement"/> property.</p>
+	/// </remarks>
+	/// <seealso cref="DockAreaPane.DefaultHeaderPlacement"/>
+	public enum DefaultableOrientation
+	{
+        /// <summary>
+        /// The setting should be inherited from the container.
+        /// </summary>
+		Default,
+        /// <summary>
+        /// The pane will be placed so that the splitters are horizontal so that
+        /// panes will be one above the other.
+        /// </summary>
+		Horizontal,
+        /// <summary>
+        /// The pane will be placed so that the splitters are vertical so that panes
+        /// will be side by side.
+        /// </summary>
+		Vertical
+	}
+	#endregion // DefaultableOrientation
 }
 
 namespace Infragistics.Win.UltraWinDock
@@ -388,7 +424,8 @@ namespace Infragistics.Win.UltraWinDock
 		/// Dock the pane as the previous child of the <see cref="DockablePaneBase.ParentPane"/>
 		/// before the specified pane.
 		/// </summary>
-		Previous
+		Previous,
+		Within
 	}
 	#endregion // PanePosition
 
@@ -414,7 +451,8 @@ namespace Infragistics.Win.UltraWinDock
         /// <summary>
         /// The buttons will be aligned to the right after the text.
         /// </summary>
-        Near
+        Near,
+		Default = Far
 	}
 
 	#endregion // CaptionButtonAlignment
@@ -529,36 +567,6 @@ namespace Infragistics.Win.UltraWinDock
 
 	#endregion // ChildPaneStyle
 
-    #region DefaultableOrientation
-
-	/// <summary>
-	/// Specifies the orientation of a the splitters between <see cref="DockablePaneBase"/> objects in the event that a pane has a default
-	/// setting based on its parent.
-	/// </summary>
-	/// <remarks>
-	/// <p class="body"><b>Horizontal</b> and <b>Vertical</b> both refer to the orientation of the splitter.</p>
-	/// <p class="body"><b>Default</b> is only valid when the property receiving the value is on a <see cref="DockAreaPane"/>
-	/// and refers to the <see cref="ControlPane.DefaultHeaderPlacement"/> property.</p>
-	/// </remarks>
-	/// <seealso cref="DockAreaPane.DefaultHeaderPlacement"/>
-	public enum DefaultableOrientation
-	{
-        /// <summary>
-        /// The setting should be inherited from the container.
-        /// </summary>
-		Default,
-        /// <summary>
-        /// The pane will be placed so that the splitters are horizontal so that
-        /// panes will be one above the other.
-        /// </summary>
-		Horizontal,
-        /// <summary>
-        /// The pane will be placed so that the splitters are vertical so that panes
-        /// will be side by side.
-        /// </summary>
-		Vertical
-	}
-	#endregion // DefaultableOrientation
 
     #region DockedState
 
@@ -691,7 +699,8 @@ namespace Infragistics.Win.UltraWinDock
         /// <summary>
         /// Uses a transparent layered window for the drag window.
         /// </summary>
-        LayeredWindow
+        LayeredWindow,
+		Default = Outline
     }
     #endregion DragWindowStyle
 
@@ -912,7 +921,8 @@ namespace Infragistics.Win.UltraWinDock
         /// <summary>
         /// Displays captions as they would appear if they were part of a Windows Form in Windows.
         /// </summary>
-        Windows
+        Windows,
+		Default = VSNet
     }
     #endregion WindowStyle
 
@@ -933,6 +943,7 @@ namespace Infragistics.Win.UltraWinDock
     [Flags()]
     public enum PropertyCategories
     {
+		None = 0,
         /// <summary>
         /// The general category is used for general properties of the docking window.
         /// </summary>

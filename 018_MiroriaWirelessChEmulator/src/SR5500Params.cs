@@ -17,7 +17,7 @@ namespace Miroria.WirelessChEmulator
 	{
 		internal static readonly object[][] Unit = {
 			new object[] { RangeCheckType.SR5500_RFFreqMode, RFFrequencyModeType.BothLowerBand, "rfm" },
-			new object[] { RangeCheckType.SR5500_ShouldConnectOnError, false, null },
+			new object[] { RangeCheckType.SR5500_ShouldConnectOnError, true, null },
 			new object[] { RangeCheckType.SR5500_AsyncCmdTimeInterval, 100, null },
 			new object[] { RangeCheckType.SR5500_AsyncCmdTimeout, 60000, null },
 			new object[] { RangeCheckType.SR5500_UnitNum, 0, "num" },

@@ -114,12 +114,22 @@ namespace Miroria.WirelessChEmulator
 			set { Set(RangeCheckType.SR5500_PathDelayOscFreq, value); }
 		}
 
-		/// <summary>The mobile velocity (km/h); it sets the Doppler frequency at the channel's carrier frequency.</summary>
+		/// <summary>
+		/// The mobile velocity (km/h); it sets the Doppler frequency at the channel's carrier
+		/// frequency, which may not exceed the unit's 2000 Hz.
+		/// </summary>
 		public override double FadingDoppVelocity
 		{
 			get { return (double)Param(RangeCheckType.SR5500_PathFadDoppVelocity).CurrValue; }
 			set
 			{
+				double max = 2000.0 * 3.6 * SpeedOfLight / (double)Channel.Param(RangeCheckType.SR5500_ChanFc).CurrValue;
+				if (Math.Abs(value) > max)
+				{
+					RangeListContainer range = new RangeListContainer();
+					range.Add(-max, max);
+					throw new PropOutOfRangeException("Velocity out of range for the carrier frequency", "FadingDoppVelocity", value.ToString(CultureInfo.InvariantCulture), range);
+				}
 				SR5500.StoreParam(Param(RangeCheckType.SR5500_PathFadDoppVelocity), value, _pathrangechecker);
 				UpdateDoppler(false);
 				Channel.Unit.ExposeAndSendDirtyParams();

@@ -535,9 +535,17 @@ Public Class clsTableConfiguration
        Private m_encoding As System.Text.UnicodeEncoding = Nothing
        ''' <summary>
        ''' Used here only to send WM_VSCROLL with SB_BOTTOM after an append, which keeps the latest
-       ''' text in view.
+       ''' text in view. Managed, as user32 exists only on Windows: it moves the caret of the text box
+       ''' behind hwnd to the end and scrolls to it.
        ''' </summary>
-       Public Declare Unicode Function SendMessage Lib "user32.dll" Alias "SendMessageW" (ByVal hwnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As IntPtr
+       Public Shared Function SendMessage(ByVal hwnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As IntPtr
+           Dim box As System.Windows.Forms.TextBoxBase = TryCast(System.Windows.Forms.Control.FromHandle(hwnd), System.Windows.Forms.TextBoxBase)
+           If msg = WM_VSCROLL AndAlso wParam = SB_BOTTOM AndAlso box IsNot Nothing Then
+               box.SelectionStart = box.TextLength
+               box.ScrollToCaret()
+           End If
+           Return IntPtr.Zero
+       End Function
        Private _isOpen As Boolean
        Private _textbox As System.Windows.Forms.RichTextBox
        ''' <summary>

@@ -16,6 +16,8 @@ Public Class PDPRefreshThread
     Private m_dSequenceTime As Double = 0
     Private m_TimerThread As TimerThread
     Private m_UpdateControls As RealTimeManager.UpdateControlsStructure
+    ' A Structure is boxed anew on each Monitor call, so the lock is held on this object.
+    Private ReadOnly m_UpdateControlsLock As New Object
     Private m_PurgeSamplesQueue As Boolean = False
     Private m_iActiveChanNumber As Integer = 0
     Private m_iLastStateNum As Integer = -1
@@ -36,17 +38,17 @@ Public Class PDPRefreshThread
     'Property definitions
     Public Property UpdateControls() As RealTimeManager.UpdateControlsStructure
         Get
-            Monitor.Enter(m_UpdateControls)
+            Monitor.Enter(m_UpdateControlsLock)
             Try
                 Return m_UpdateControls
             Finally
-                Monitor.Exit(m_UpdateControls)
+                Monitor.Exit(m_UpdateControlsLock)
             End Try
         End Get
         Set(ByVal Value As RealTimeManager.UpdateControlsStructure)
-            Monitor.Enter(m_UpdateControls)
+            Monitor.Enter(m_UpdateControlsLock)
             m_UpdateControls = Value
-            Monitor.Exit(m_UpdateControls)
+            Monitor.Exit(m_UpdateControlsLock)
         End Set
     End Property
 
@@ -114,12 +116,12 @@ Public Class PDPRefreshThread
         m_dSequenceTime = 0
 
         ' Reset the value on the Update Control
-        Monitor.Enter(m_UpdateControls)
+        Monitor.Enter(m_UpdateControlsLock)
         Try
             ' With the time at zero this shows "00:00:00.0".
             m_UpdateControls.SequenceTimeDisplay.Text = convDoubleToElapsedTime(m_dSequenceTime)
         Finally
-            Monitor.Exit(m_UpdateControls)
+            Monitor.Exit(m_UpdateControlsLock)
         End Try
 
     End Sub
@@ -475,11 +477,11 @@ Public Class PDPRefreshThread
             m_dSequenceTime = Sample.StateNum * 0.1
             ' Skipped for ignored duplicate samples, so the displayed time holds at the first
             ' occurrence of that state.
-            Monitor.Enter(m_UpdateControls)
+            Monitor.Enter(m_UpdateControlsLock)
             Try
                 m_UpdateControls.SequenceTimeDisplay.Text = convDoubleToElapsedTime(m_dSequenceTime)
             Finally
-                Monitor.Exit(m_UpdateControls)
+                Monitor.Exit(m_UpdateControlsLock)
             End Try
         End If
 

@@ -457,6 +457,16 @@ Partial Public Class frmMain
             Case "MenuDebugCommLogAllUnitsDefaultLocation"
                 frmShow(LogForm_Type.CommLogAllUnitsDefaultLocation)
 
+            ' The View menu's Toolbars entries show or hide the tool bar and the panels they name.
+            Case "MenuViewToolbarsMain"
+                UltraToolbarsManager1.Toolbars("ToolBar").Visible = Not UltraToolbarsManager1.Toolbars("ToolBar").Visible
+            Case "MenuViewToolbarsViews"
+                pnlView.Visible = Not pnlView.Visible
+            Case "MenuViewToolbarsChannels"
+                pnlChannel.Visible = Not pnlChannel.Visible
+            Case "MenuViewToolbarsPlaybackControls"
+                pnlPlayer.Visible = Not pnlPlayer.Visible
+
             Case "SetToDefaultSize"
                 ' Restores the default 1288 by 778 size and leaves the maximized or minimized
                 ' state.
@@ -689,7 +699,7 @@ Partial Public Class frmMain
                     MessageBox.Show("API front panel is throwing an exception :" + ControlChars.CrLf + ex.ToString, "API Front Panel Exeption", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
 
-            Case "btnHardwareInfo"
+            Case "btnHardwareInfo", "menuInstrumentOptions"
 
                 Dim hardwareInfo As New frmInstrumentOptions(APIInterface)
 

@@ -2000,6 +2000,50 @@ namespace Infragistics.Win.UltraWinDock
 
 		#endregion //AdjustChildPaneSize
 
+		#region DoSplitterBarLayout
+
+		/// <summary>
+		/// Shares the space among the visible child panes side by side (vertical split) or one above
+		/// the other (horizontal split), in proportion to their sizes, less the splitter bars
+		/// between them.
+		/// </summary>
+		private void DoSplitterBarLayout(Size remainingSize)
+		{
+			bool vertical = this.ChildPaneStyle == ChildPaneStyle.VerticalSplit;
+			System.Collections.ArrayList visiblePanes = new System.Collections.ArrayList();
+			long total = 0;
+
+			foreach (DockablePaneBase pane in this.Panes)
+			{
+				if (pane.IsVisible && !pane.IsUnpinned)
+				{
+					visiblePanes.Add(pane);
+					total += vertical ? pane.Size.Width : pane.Size.Height;
+				}
+			}
+
+			if (visiblePanes.Count == 0)
+				return;
+
+			int splitterWidth = null == this.Manager ? 0 : this.Manager.SplitterBarWidth;
+			int available = Math.Max(0, (vertical ? remainingSize.Width : remainingSize.Height) - splitterWidth * (visiblePanes.Count - 1));
+			int used = 0;
+
+			for (int i = 0; i < visiblePanes.Count; i++)
+			{
+				DockablePaneBase pane = (DockablePaneBase)visiblePanes[i];
+				int extent = vertical ? pane.Size.Width : pane.Size.Height;
+				int display = i == visiblePanes.Count - 1 ? available - used
+					: total > 0 ? (int)(available * extent / total) : available / visiblePanes.Count;
+				used += display;
+
+				Size displaySize = vertical ? new Size(display, remainingSize.Height) : new Size(remainingSize.Width, display);
+				pane.InternalProcessPaneSize(false, pane.Size, displaySize);
+			}
+		}
+
+		#endregion //DoSplitterBarLayout
+
 		#region SplitterBarMoved
 
 		/// <summary>

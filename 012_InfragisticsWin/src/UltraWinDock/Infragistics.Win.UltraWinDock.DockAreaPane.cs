@@ -17,7 +17,6 @@ namespace Infragistics.Win.UltraWinDock
 
 	using Infragistics.Win;
 	using Infragistics.Shared;
-	using Infragistics.Win.Layout;
     using Infragistics.Shared.Serialization;
 
 	#endregion Using directives

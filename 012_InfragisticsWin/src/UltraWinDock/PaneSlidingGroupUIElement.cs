@@ -117,7 +117,7 @@ namespace Infragistics.Win.UltraWinDock
 				if ( string.Compare( thisPane.Text, this.Text, false, CultureInfo.CurrentCulture ) != 0 )
 					this.Text = thisPane.Text;
 
-				thisPane.SettingsResolved.InitSlidingGroupButtonAppearance( ref appearance, ref requestedProps );
+				thisPane.SettingsResolved.MergeSlidingGroupAppearance( ref appearance, ref requestedProps );
 			}
 
 			base.InitAppearance( ref appearance, ref requestedProps );

@@ -190,9 +190,9 @@ namespace Infragistics.Win.UltraWinDock
 				AppearancePropFlags requestedProps = AppearancePropFlags.AllRender;
 
 				if ( slidingGroup )
-					thePane.SettingsResolved.ResolveSlidingGroupButtonAppearance( ref appData, ref requestedProps, false, false );
+					thePane.SettingsResolved.MergeSlidingGroupAppearanceLayers( ref appData, ref requestedProps, false, false );
 				else
-					thePane.SettingsResolved.ResolveCaptionAppearance( ref appData, ref requestedProps, false, false );
+					thePane.SettingsResolved.MergeCaptionAppearanceLayers( ref appData, ref requestedProps, false, false );
 				
 				// The image comes from the resolved appearance, using the manager's image list.
 				Image img    = appData.GetImage( thePane.Manager.ImageList );

@@ -656,7 +656,7 @@ namespace Infragistics.Win.UltraWinDock
     {
         // Summary:
         //      Constructor.
-        public DockablePaneBaseEnumerator( DockablePanesCollection collection ) : base( (DisposableObjectCollectionBase)collection )
+        public DockablePaneBaseEnumerator( DockablePanesCollection collection ) : base( collection )
         {
         }
 

@@ -297,7 +297,7 @@ namespace Infragistics.Win.UltraWinDock
 			{
 				// Floating areas are left out here because they are covered by the floating-window
 				// loop. They are skipped entirely when ignoreFloatingWindows is set.
-				if ( area.Visible && DockedLocation.Floating != area.DockAreaPane.DockedState &&
+				if ( area.Visible && DockedState.Floating != area.DockAreaPane.DockedState &&
 					area != dontCheckWindowDockingArea )
 				{
 					Rectangle bounds1 = area.RectangleToScreen( area.ClientRectangle );
@@ -448,7 +448,7 @@ namespace Infragistics.Win.UltraWinDock
 			foreach ( DockAreaPane areaPane in this.DockAreas )
 			{
 				// Floating areas are skipped because floating panes cannot be unpinned.
-				if ( areaPane.DockedState != DockedLocation.Floating )
+				if ( areaPane.DockedState != DockedState.Floating )
 					areaPane.Pin();
 			}
 		}
@@ -461,7 +461,7 @@ namespace Infragistics.Win.UltraWinDock
 		{
 			foreach ( DockAreaPane areaPane in this.DockAreas )
 			{
-				if ( areaPane.DockedState != DockedLocation.Floating )
+				if ( areaPane.DockedState != DockedState.Floating )
 					areaPane.Unpin();
 			}
 		}
@@ -498,7 +498,7 @@ namespace Infragistics.Win.UltraWinDock
 
 			foreach ( WindowDockingArea area in this.WindowDockingAreas )
 			{
-				if ( DockedLocation.Floating != area.DockAreaPane.DockedState && this.HitTestControl(pt, callback, area) )
+				if ( DockedState.Floating != area.DockAreaPane.DockedState && this.HitTestControl(pt, callback, area) )
 					return;
 			}
 
@@ -691,7 +691,7 @@ namespace Infragistics.Win.UltraWinDock
 				//
 				foreach ( DockablePaneBase child in group.Panes )
 				{
-					if ( pane.DockedState == DockedLocation.Floating )
+					if ( pane.DockedState == DockedState.Floating )
 						pane.SetFloatingParent( null );
 					else
 						pane.SetDockedParent( null );
@@ -851,7 +851,7 @@ namespace Infragistics.Win.UltraWinDock
 				return;
 
 			// Floating panes cannot be unpinned.
-			if ( DockedLocation.Floating == pane.DockedState )
+			if ( DockedState.Floating == pane.DockedState )
 				throw new NotSupportedException(ResourceStringLookup.GetString("LE_V2_Exception_45"));
 
 			UnpinnedTabArea area = this.FindUnpinnedTabArea(pane);

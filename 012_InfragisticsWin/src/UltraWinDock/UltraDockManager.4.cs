@@ -75,7 +75,7 @@ namespace Infragistics.Win.UltraWinDock
 
 				if ( false == isDockArea )
 				{
-					DockableGroupPanesCollection groupPanes = pane.Panes;
+					DockablePanesCollection groupPanes = pane.Panes;
 
 					// A group holding just one control pane is replaced by that pane at the
 					// group's own index in the parent.
@@ -796,7 +796,7 @@ namespace Infragistics.Win.UltraWinDock
 		private void RebuildWindowLayout( )
 		{
 			// wire the new collections
-			this.DockAreas.InitializeOwner( this );
+			this.DockAreas.AttachManager( this );
 			this.ControlPanes.InitializeOwner( this );
                 
 			this.UpdateUnpinnedTabAreas();

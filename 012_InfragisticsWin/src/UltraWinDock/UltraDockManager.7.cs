@@ -76,7 +76,11 @@ namespace Infragistics.Win.UltraWinDock
 			First,
 			Second,
 			Third,			
-			Fourth
+			Fourth,
+			NotifyMenuItemKind_Close = First,
+			NotifyMenuItemKind_Floating = Second,
+			NotifyMenuItemKind_AutoHide = Third,
+			NotifyMenuItemKind_Activate = Fourth
 		}
 
 		#endregion // Constants

@@ -191,7 +191,7 @@ namespace Infragistics.Win.UltraWinDock
 
 		private bool isDisposing = false;
 
-		private ToolTip toolTipControl = null;
+		private System.Windows.Forms.ToolTip toolTipControl = null;
 
 		private System.EventHandler activePaneChangedHandler = null;
 
@@ -1150,5 +1150,100 @@ namespace Infragistics.Win.UltraWinDock
 		}
 		#endregion DragWindowStyle
 
+	
+		#region Pane index and layout hooks
+
+		// The index of all panes by their internal id, rebuilt by RebuildPaneIndex.
+		private System.Collections.Specialized.HybridDictionary allPanes = null;
+
+		// The streams the caption button images were read from, kept open while the images live.
+		private Stream[] app = null;
+
+		// Set while the docking layout is suspended.
+		private bool arg = false;
+
+		private ArrayList windowDockingAreas = null;
+
+		private System.Collections.Specialized.HybridDictionary m_dockablePanesModelIdMap
+		{
+			get
+			{
+				this.RebuildPaneIndex();
+				return this.allPanes ?? new System.Collections.Specialized.HybridDictionary();
+			}
+		}
+
+		private Stream[] m_backdropImageStreams
+		{
+			get { return this.app; }
+			set { this.app = value; }
+		}
+
+		/// <summary>Returns the pane with the internal id, or null.</summary>
+		internal KeyedSubObjectBase GetPaneFromInternalId( Guid internalId )
+		{
+			return this.m_dockablePanesModelIdMap[ internalId.ToString() ] as KeyedSubObjectBase;
+		}
+
+		/// <summary>A pane was added to a group: it is indexed and placed in the layout.</summary>
+		internal void OnPaneAdded( DockablePaneBase pane )
+		{
+			this.IncrementPanesVersion();
+			if ( !this.IsInitializing && null != this.HostControl && null != pane.DockAreaPane )
+				this.RepositionPaneWithLayout( pane );
+		}
+
+		/// <summary>A pane was removed from a group: a control pane gives up its window.</summary>
+		internal void OnPaneRemoved( DockablePaneBase pane )
+		{
+			this.IncrementPanesVersion();
+			DockableControlPane controlPane = pane as DockableControlPane;
+			if ( null != controlPane && !controlPane.IsBeingRepositioned && null != controlPane.Container )
+				this.RemoveControlPaneContainer( controlPane );
+		}
+
+		/// <summary>A dock area was added: its panes are placed in the layout.</summary>
+		internal void HookupToPane( DockAreaPane pane )
+		{
+			this.IncrementPanesVersion();
+			if ( this.IsInitializing || null == this.HostControl )
+				return;
+			foreach ( DockablePaneBase child in pane.Panes )
+				this.RepositionPaneWithLayout( child );
+		}
+
+		/// <summary>A dock area was removed: its containers are taken off the form.</summary>
+		internal void UnhookFromPane( DockAreaPane pane )
+		{
+			this.IncrementPanesVersion();
+			if ( null != this.HostControl )
+				this.RemoveDockAreaPane( pane );
+		}
+
+		/// <summary>Shows a floating dock area's window only while the area has a visible pane.</summary>
+		private void VerifyParentFloatingPane_HelperMethod( DockAreaPane pane )
+		{
+			if ( DockedLocation.Floating != pane.DockedLocation || null == pane.Container )
+				return;
+			FloatingWindowContainer window = pane.Container.Parent as FloatingWindowContainer;
+			if ( null != window )
+				window.Visible = this.Visible && pane.IsVisible;
+		}
+
+		#endregion Pane index and layout hooks
+
+		#region ButtonIcon
+
+		/// <summary>
+		/// The images of the pane caption buttons; the values index the cached images, so they run
+		/// from zero without gaps.
+		/// </summary>
+		internal enum ButtonIcon
+		{
+			Close, CloseVC, Maximize, MaximizeWinVC, MaximizeWinVCRotated, Minimize, MinimizeWinVC,
+			MinimizeWinVCRotated, PinIn, PinOut, Restore
+		}
+
+		#endregion ButtonIcon
 	}
 }

@@ -289,7 +289,7 @@ namespace Infragistics.Win
 
 	public partial class AppearancesCollection : KeyedSubObjectsCollectionBase
 	{
-		private readonly IImageListProvider owner;
+		private IImageListProvider owner;
 
 		public AppearancesCollection(IImageListProvider owner)
 		{

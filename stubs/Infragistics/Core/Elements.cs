@@ -310,7 +310,7 @@ namespace Infragistics.Win
 
 		public UIElementButtonType ButtonType { get; set; }
 
-		protected bool CanClickButton { get { return this.Enabled && (this.buttonState & UIElementButtonState.MouseOver) != 0; } }
+		protected virtual bool CanClickButton { get { return this.Enabled && (this.buttonState & UIElementButtonState.MouseOver) != 0; } }
 
 		protected void ResetButtonState()
 		{

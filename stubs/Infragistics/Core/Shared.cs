@@ -50,9 +50,17 @@ namespace Infragistics.Shared
 			return null;
 		}
 
-		/// <summary>Returns the first change in the chain raised by the given source, or null.</summary>
+		/// <summary>Returns the first change in the chain raised by the given source (the root change for a null source), or null.</summary>
 		public PropChangeInfo FindTrigger(object source)
 		{
+			// A null source asks for the root trigger: the change the chain started from.
+			if (source == null)
+			{
+				PropChangeInfo root = this;
+				while (root.Trigger != null)
+					root = root.Trigger;
+				return root;
+			}
 			for (PropChangeInfo info = this; info != null; info = info.Trigger)
 				if (info.Source == source)
 					return info;

@@ -29,9 +29,6 @@ namespace Infragistics.Win
 		public event KeyPressEventHandler KeyPress;
 		public event KeyEventHandler KeyUp;
 
-		/// <summary>The element being edited, while in edit mode.</summary>
-		public EmbeddableUIElementBase ElementBeingEdited { get { return this.inEditMode ? this.editElement : null; } }
-
 		/// <summary>Whether the editor's current edit text is a valid value.</summary>
 		public virtual bool IsValid { get { return true; } }
 

@@ -15,7 +15,7 @@ namespace Infragistics.Win
     public static partial class XPThemes
     {
         /// <summary>Explorer-bar theme parts; no themes are drawn here, so drawing reports false and colours are the system ones.</summary>
-        public static class Explorer
+        public static partial class Explorer
         {
             public static Color GroupHeaderColor { get { return SystemColors.ControlText; } }
             public static Color ActiveGroupHeaderColor { get { return SystemColors.HotTrack; } }

@@ -157,9 +157,6 @@ namespace Infragistics.Win
 
 	public partial class ImageUIElement
 	{
-		/// <summary>Whether the image is stretched to its rectangle rather than centred in it.</summary>
-		public bool Scaled { get; set; }
-
 		protected override void DrawImage(ref UIElementDrawParams drawParams)
 		{
 			Image image = this.Image;

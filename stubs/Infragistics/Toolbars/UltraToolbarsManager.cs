@@ -70,6 +70,7 @@ namespace Infragistics.Win.UltraWinToolbars
 	public class UltraToolbar
 	{
 		private bool isMainMenuBar;
+		private bool visible = true;
 
 		public UltraToolbar(string key)
 		{
@@ -99,6 +100,18 @@ namespace Infragistics.Win.UltraWinToolbars
 			set
 			{
 				this.isMainMenuBar = value;
+				if (this.ToolbarsManager != null)
+					this.ToolbarsManager.OnStructureChanged();
+			}
+		}
+
+		/// <summary>Whether the toolbar is shown.</summary>
+		public bool Visible
+		{
+			get { return this.visible; }
+			set
+			{
+				this.visible = value;
 				if (this.ToolbarsManager != null)
 					this.ToolbarsManager.OnStructureChanged();
 			}
@@ -340,6 +353,8 @@ namespace Infragistics.Win.UltraWinToolbars
 			for (int i = ordered.Count - 1; i >= 0; i--)
 			{
 				UltraToolbar toolbar = ordered[i];
+				if (!toolbar.Visible)
+					continue;
 				ToolStrip strip = toolbar.IsMainMenuBar ? new MenuStrip() : new ToolStrip();
 				strip.Name = toolbar.Key;
 				strip.Text = toolbar.Text;

@@ -16,7 +16,6 @@ namespace SR5500.Tests.CS.Instrument
 		public InstrumentTests()
 		{
 			_unit.Comm.IPAddress = _standIn.Address;
-			_unit.ShouldConnectOnError = true;
 			_unit.AddChannel(ChanInputSourceType.IF1, ChanOutputSinkType.IF1, 12);
 			_unit.AddChannel(ChanInputSourceType.RF2, ChanOutputSinkType.RF2, 12);
 		}

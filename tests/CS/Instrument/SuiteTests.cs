@@ -33,7 +33,6 @@ namespace SR5500.Tests.CS.Instrument
 				Miroria.WirelessChEmulator.Instrument unit = _suite[_suite.NumUnits - 1];
 				unit.Comm.IPAddress = standIn.Address;
 				unit.IsActiveInSuite = true;
-				unit.ShouldConnectOnError = true;
 				unit.AddChannel(ChanInputSourceType.RF1, ChanOutputSinkType.RF1, 6);
 			}
 			// Neither stand-in has an ASA password: each unit reports it and stays connected.

@@ -27,6 +27,7 @@ namespace SR5500.Tests.CS.Suite2
                     group.Selected = true;
 
                     Assert.Same(item, bar.Groups["files"].Items["readme"]);
+                    Assert.ThrowsAny<System.ArgumentException>(() => bar.Groups.Add("files", "Again"));
                     Assert.Equal("Readme", bar.Groups["files"].Items[0].Text);
 
                     bar.UIElement.VerifyChildElements(true);

@@ -1,0 +1,129 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+Imports Infragistics.Win.UltraWinToolbars
+Imports SR5500
+
+Namespace Jobs1
+
+    ''' <summary>
+    ''' The main program started as its users start it (MainMod.Main, registry name "Jobs1") on a
+    ''' thread of its own, so that the test works its window and dialogs from outside. The units'
+    ''' addresses are written to the program's own registry settings before the start.
+    ''' </summary>
+    Public NotInheritable Class Program
+        Implements IDisposable
+
+        Private Const KEY As String = "SOFTWARE\Miroria Communications\SR5500_Jobs1"
+        Private ReadOnly m_thread As Thread
+        Public ReadOnly Form As frmMain
+
+        Public Sub New(ByVal ParamArray unitIPs As String())
+            Registry.LocalMachine.DeleteSubKeyTree(KEY, False)
+            Using root As RegistryKey = Registry.LocalMachine.CreateSubKey(KEY)
+                root.CreateSubKey("Sync All Units").SetValue("Synchronize All", "False")
+                root.CreateSubKey("Number of Units").SetValue("Number Of Available Units", CStr(unitIPs.Length))
+                For i As Integer = 0 To unitIPs.Length - 1
+                    Dim unitKey As RegistryKey = If(i = 0, root, root.CreateSubKey("Unit " & (i + 1) & " Info"))
+                    unitKey.CreateSubKey("Communication").SetValue("IP Address", unitIPs(i))
+                Next
+            End Using
+            Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            m_thread = New Thread(Sub() MainMod.Main(New String() {"-ami", "Jobs1"}))
+            m_thread.SetApartmentState(ApartmentState.STA)
+            m_thread.IsBackground = True
+            m_thread.Start()
+            Try
+                WaitFor(Function() MainMod.MainForm IsNot Nothing AndAlso MainMod.MainForm.IsHandleCreated AndAlso Run(Function() MainMod.MainForm.Visible), 60)
+            Catch ex As TimeoutException
+                Throw New TimeoutException("Open forms: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "' " & f.Visible & Texts(f))), ex)
+            End Try
+            Form = MainMod.MainForm
+        End Sub
+
+        Private Shared Function Texts(ByVal c As Control) As String
+            Dim s As String = ""
+            For Each child As Control In c.Controls
+                s &= " [" & child.Text & "]" & Texts(child)
+            Next
+            Return s
+        End Function
+
+        Public Function Run(Of T)(ByVal f As Func(Of T)) As T
+            Return CType(MainMod.MainForm.Invoke(f), T)
+        End Function
+
+        Public Sub Run(ByVal a As Action)
+            Form.Invoke(a)
+        End Sub
+
+        ''' <summary>Clicks a menu tool as the toolbar does; returns at once, as the tool may open a modal dialog.</summary>
+        Public Sub Click(ByVal key As String)
+            Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Form.BeginInvoke(New Action(Sub() handler.Invoke(Form, New Object() {Form.UltraToolbarsManager1, New ToolClickEventArgs(Form.UltraToolbarsManager1.Tools(key))})))
+        End Sub
+
+        ''' <summary>Clicks and waits until the window thread has handled the click.</summary>
+        Public Sub ClickAndWait(ByVal key As String)
+            Click(key)
+            Run(Sub() Return)
+        End Sub
+
+        Public Function WaitForForm(Of T As Form)(Optional ByVal seconds As Integer = 30) As T
+            Dim found As T = Nothing
+            WaitFor(Function()
+                        found = Run(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible))
+                        Return found IsNot Nothing
+                    End Function, seconds)
+            Return found
+        End Function
+
+        ''' <summary>Waits for the program's message box, closes it and returns its texts.</summary>
+        Public Function CloseMessage(Optional ByVal seconds As Integer = 30) As String
+            Dim message As frmMessage = WaitForForm(Of frmMessage)(seconds)
+            Return Run(Function()
+                           Dim text As String = Texts(message)
+                           message.Close()
+                           Return text
+                       End Function)
+        End Function
+
+        ''' <summary>Closes the messages that come until none comes for the given time; returns their texts.</summary>
+        Public Function CloseMessages(Optional ByVal seconds As Integer = 5) As String
+            Dim text As String = ""
+            Try
+                While True
+                    text &= CloseMessage(seconds) & vbLf
+                End While
+            Catch ex As TimeoutException
+            End Try
+            Return text
+        End Function
+
+        Public Function StatusPanel(ByVal i As Integer) As String
+            Return Run(Function() Form.UltraStatusBar1.Panels(i).Text)
+        End Function
+
+        Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer)
+            Dim until As Date = Date.Now.AddSeconds(seconds)
+            While Not condition()
+                If Date.Now > until Then Throw New TimeoutException("Waited " & seconds & " s in vain")
+                Thread.Sleep(100)
+            End While
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Form IsNot Nothing AndAlso Not Form.IsDisposed Then
+                Form.BeginInvoke(New Action(Sub()
+                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                    If f IsNot Form AndAlso f.Modal Then f.Close()
+                                                Next
+                                                MainMod.APIInterface.IsDirty = False
+                                                Form.Close()
+                                            End Sub))
+            End If
+            m_thread.Join(60000)
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,128 @@
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+Imports Infragistics.Win.UltraWinToolbars
+Imports SR5500
+
+Namespace Jobs2
+
+    ''' <summary>
+    ''' The main program as its users start it: MainMod.Main with a registry name of its own, run on
+    ''' a thread of its own so that the test can work its window (and the modal dialogs it opens)
+    ''' from outside. Its settings are written to that registry key before the start.
+    ''' </summary>
+    Public NotInheritable Class MainProgram
+        Implements IDisposable
+
+        Public Const RegistryName As String = "Jobs2"
+        Private ReadOnly m_thread As Thread
+        Private m_failure As Exception
+        Public ReadOnly Form As frmMain
+
+        Public Shared Function Settings() As RegistryKey
+            Return Registry.LocalMachine.CreateSubKey("SOFTWARE\Miroria Communications\SR5500_" & RegistryName)
+        End Function
+
+        ''' <summary>Starts the program with these unit addresses (unit 1 first) and debug password.</summary>
+        Public Sub New(ByVal unitIPs As String(), Optional ByVal debugPassword As String = "")
+            Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Miroria Communications\SR5500_" & RegistryName, False)
+            Using root As RegistryKey = Settings()
+                root.CreateSubKey("Number of Units").SetValue("Number Of Available Units", CStr(unitIPs.Length))
+                root.CreateSubKey("Software Configuration").SetValue("Debug Password", debugPassword)
+                root.CreateSubKey("My IP").SetValue("IP of this PC", unitIPs(0).Substring(0, unitIPs(0).LastIndexOf("."c)) & ".1")
+                For i As Integer = 0 To unitIPs.Length - 1
+                    Dim unitKey As RegistryKey = If(i = 0, root, root.CreateSubKey("Unit " & (i + 1) & " Info"))
+                    unitKey.CreateSubKey("Communication").SetValue("IP Address", unitIPs(i))
+                Next
+            End Using
+            Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            m_thread = New Thread(Sub()
+                                      Try
+                                          MainMod.Main(New String() {"-ami", RegistryName})
+                                      Catch ex As Exception
+                                          m_failure = ex
+                                      End Try
+                                  End Sub)
+            m_thread.SetApartmentState(ApartmentState.STA)
+            m_thread.IsBackground = True
+            m_thread.Start()
+            WaitFor(Function() m_failure IsNot Nothing OrElse Not m_thread.IsAlive OrElse
+                        (MainMod.MainForm IsNot Nothing AndAlso MainMod.MainForm.IsHandleCreated AndAlso Run(Function() MainMod.MainForm.Visible)), 60)
+            If m_failure IsNot Nothing Then Throw New InvalidOperationException("The program failed to start", m_failure)
+            Form = MainMod.MainForm
+        End Sub
+
+        ''' <summary>Runs f on the program's window thread.</summary>
+        Public Function Run(Of T)(ByVal f As Func(Of T)) As T
+            Return CType(MainMod.MainForm.Invoke(f), T)
+        End Function
+
+        Public Sub Run(ByVal a As Action)
+            Form.Invoke(a)
+        End Sub
+
+        ''' <summary>Clicks a menu tool, as the toolbar does; returns at once (the tool may open a modal dialog).</summary>
+        Public Sub Click(ByVal key As String)
+            Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Form.BeginInvoke(New Action(Sub() handler.Invoke(Form, New Object() {Form.UltraToolbarsManager1, New ToolClickEventArgs(Form.UltraToolbarsManager1.Tools(key))})))
+        End Sub
+
+        ''' <summary>The open window of that type, once it is there.</summary>
+        Public Function WaitForForm(Of T As Form)(Optional ByVal seconds As Integer = 30) As T
+            Dim found As T = Nothing
+            WaitFor(Function()
+                        found = Run(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible))
+                        Return found IsNot Nothing
+                    End Function, seconds)
+            Return found
+        End Function
+
+        ''' <summary>Waits for the window of that type and closes it, as its user does.</summary>
+        Public Sub Dismiss(Of T As Form)(Optional ByVal seconds As Integer = 30)
+            Dim found As T = WaitForForm(Of T)(seconds)
+            Run(Sub() found.Close())
+        End Sub
+
+        ''' <summary>Connects the units from the Execute menu and closes the ASA message that the unit's missing password brings.</summary>
+        Public Sub Connect()
+            Click("MenuExecuteConnect")
+            Dismiss(Of frmMessage)()
+            WaitFor(Function() MainMod.APIInterface.HardwareManager.IsConnected, 30)
+        End Sub
+
+        Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), ByVal seconds As Integer)
+            Dim until As Date = Date.Now.AddSeconds(seconds)
+            While Not condition()
+                If Date.Now > until Then Throw New TimeoutException("Waited " & seconds & " s in vain; open: " & OpenWindows())
+                Thread.Sleep(100)
+            End While
+        End Sub
+
+        ''' <summary>What the open windows say (for a failure's message).</summary>
+        Public Shared Function OpenWindows() As String
+            Dim text As New System.Text.StringBuilder
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                text.Append("[" & f.Name & ": " & f.Text)
+                For Each c As Control In f.Controls
+                    If TypeOf c Is TextBoxBase OrElse TypeOf c Is Label Then text.Append(" | " & c.Text)
+                Next
+                text.Append("] ")
+            Next
+            Return text.ToString()
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Form IsNot Nothing AndAlso Not Form.IsDisposed Then
+                Form.BeginInvoke(New Action(Sub()
+                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                    If f IsNot Form AndAlso f.Modal Then f.Close()
+                                                Next
+                                                MainMod.APIInterface.IsDirty = False
+                                                Form.Close()
+                                            End Sub))
+            End If
+            m_thread.Join(60000)
+        End Sub
+    End Class
+
+End Namespace
