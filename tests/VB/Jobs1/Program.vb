@@ -100,6 +100,24 @@ Namespace Jobs1
             Return text
         End Function
 
+        ''' <summary>Asks the unit's shell (port 6000) a query of its own and returns the reply line.</summary>
+        Public Shared Function Query(ByVal address As String, ByVal command As String) As String
+            Using client As New System.Net.Sockets.TcpClient(address, 6000)
+                client.ReceiveTimeout = 10000
+                Dim stream As System.Net.Sockets.NetworkStream = client.GetStream()
+                Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(command & vbCr)
+                stream.Write(bytes, 0, bytes.Length)
+                Dim received As String = ""
+                Dim buffer(4095) As Byte
+                ' The prompt, the echo, the reply and the prompt again.
+                While received.Split(New String() {"SR5500> "}, StringSplitOptions.None).Length < 3
+                    received &= System.Text.Encoding.ASCII.GetString(buffer, 0, stream.Read(buffer, 0, buffer.Length))
+                End While
+                Dim lines As String() = received.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                Return lines(lines.Length - 2).Trim()
+            End Using
+        End Function
+
         Public Function StatusPanel(ByVal i As Integer) As String
             Return Run(Function() Form.UltraStatusBar1.Panels(i).Text)
         End Function

@@ -76,18 +76,33 @@ Namespace Remote
         End Sub
 
         ''' <summary>
-        ''' The stand-in has no service agreement (ASA) password and the remote interface leaves
-        ''' ShouldConnectOnError off, so the driver does not stay connected; the levels that a client
-        ''' sets reach the driver.
+        ''' The stand-in has no service agreement (ASA) password: the driver reports it on connect
+        ''' and stays connected, so the levels that a client sets reach the unit.
         ''' </summary>
         <Fact>
-        Public Sub ChannelLevelsReachTheDriver()
-            Assert.False(m_remote.Form.myInstr.Comm.IsConnected)
+        Public Sub ChannelLevelsReachTheUnit()
+            Assert.True(m_remote.Form.myInstr.Comm.IsConnected)
+            Assert.False(m_remote.Form.myInstr.Identity.IsASAValid)
             m_remote.Send("CHAN1:POW -45")
             m_remote.Send("chan2:ipow -12.5")
             Assert.Equal("No error", m_remote.Send("ERR?"))
-            Assert.Equal(-45.0, m_remote.Form.myInstr.Channel(0).ChanOutputLevel)
-            Assert.Equal(-12.5, m_remote.Form.myInstr.Channel(1).ChanInputLevel)
+            Assert.Equal(-45.0, Double.Parse(m_remote.StandIn.Query("chan1:pow?"), Globalization.CultureInfo.InvariantCulture))
+            Assert.Equal(-12.5, Double.Parse(m_remote.StandIn.Query("chan2:ipow?"), Globalization.CultureInfo.InvariantCulture))
+        End Sub
+
+        ''' <summary>BAUT starts an autoset on the unit; AST? follows it until it completes.</summary>
+        <Fact>
+        Public Sub AutosetRunsUntilAstReportsComplete()
+            m_remote.Send("CHAN1:BAUT")
+            Dim status As String = m_remote.Send("AST?")
+            Dim waited As Integer = 0
+            Do While status = "InProgress" AndAlso waited < 300
+                Thread.Sleep(100)
+                waited += 1
+                status = m_remote.Send("AST?")
+            Loop
+            Assert.Equal("Complete", status)
+            Assert.Equal("No error", m_remote.Send("ERR?"))
         End Sub
 
         ''' <summary>FREC loads a configuration file (instrument handle "myFader") into the unit.</summary>
@@ -126,12 +141,10 @@ Namespace Remote
             m_remote.Send("CHAN1:POW low")
             m_remote.Send("CHAN3:POW -40")
             m_remote.Send("FREC " & Path.Combine(Path.GetTempPath(), "NoSuchRemoteFile.xml"))
-            m_remote.Send("CHAN1:BAUT")
             Assert.Equal("Data out of range", m_remote.Send("ERR?"))
             Assert.Equal("Parameter error", m_remote.Send("ERR?"))
             Assert.Equal("Command error", m_remote.Send("ERR?"))
             Assert.Equal("File name not found", m_remote.Send("ERR?"))
-            Assert.Equal("Execution error", m_remote.Send("ERR?"))
             Assert.Equal("No error", m_remote.Send("ERR?"))
         End Sub
     End Class

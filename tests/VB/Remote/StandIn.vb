@@ -35,6 +35,30 @@ Namespace Remote
             Throw New InvalidOperationException("The stand-in did not start on " & address)
         End Sub
 
+        ''' <summary>Asks the unit one query on its own shell and gives its reply.</summary>
+        Public Function Query(ByVal command As String) As String
+            Using client As New TcpClient(Address, 6000)
+                Dim stream As NetworkStream = client.GetStream()
+                stream.ReadTimeout = 10000
+                ReadToPrompt(stream)
+                Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(command & vbCrLf)
+                stream.Write(bytes, 0, bytes.Length)
+                Dim lines() As String = ReadToPrompt(stream).Split(New String() {vbCrLf}, StringSplitOptions.None)
+                Return If(lines.Length > 2, lines(1), "")
+            End Using
+        End Function
+
+        Private Shared Function ReadToPrompt(ByVal stream As NetworkStream) As String
+            Dim text As New System.Text.StringBuilder
+            Dim buffer(1023) As Byte
+            Do Until text.ToString().EndsWith("SR5500> ")
+                Dim n As Integer = stream.Read(buffer, 0, buffer.Length)
+                If n = 0 Then Exit Do
+                text.Append(System.Text.Encoding.ASCII.GetString(buffer, 0, n))
+            Loop
+            Return text.ToString()
+        End Function
+
         Public Sub Dispose() Implements IDisposable.Dispose
             If Not m_process.HasExited Then m_process.Kill()
             m_process.WaitForExit()
