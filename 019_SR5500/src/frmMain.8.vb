@@ -57,6 +57,9 @@ Partial Public Class frmMain
                     m_ChildView.Hide()
                 Else
                     m_ChildView.Close()
+                    ' Mono ignores Close while a modal dialog of another thread (the progress bar)
+                    ' keeps the window disabled; Dispose removes the view all the same.
+                    m_ChildView.Dispose()
                 End If
             End If
             ' Cleared before the Select so that a case that assigns no form leaves no child to

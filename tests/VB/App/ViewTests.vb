@@ -47,6 +47,26 @@ Namespace App
         End Sub
 
         <Fact>
+        Public Sub TheTableViewOpensTheBirthDeathBinsAndTheirWizard()
+            Using app As New MainApp()
+                app.ClickTool("MenuViewTable")
+                ' The bins dialog stays open until its wizard has been opened from it.
+                app.ModalHandler = Function(f)
+                                       Dim bins As frmBirthDeathBins = TryCast(f, frmBirthDeathBins)
+                                       If bins Is Nothing Then Return False
+                                       bins.BeginInvoke(New Action(Sub()
+                                                                       bins.cmdBDWizard.PerformClick()
+                                                                       bins.Close()
+                                                                   End Sub))
+                                       Return True
+                                   End Function
+                app.Ui(Sub() CType(app.Form.ActiveMdiChild, frmViewTable).cmdBirthDeathCh1.PerformClick())
+                Dim opened As String = String.Join(", ", app.TakeClosedModals().Select(Function(c) c.Substring(0, c.IndexOf(":"))))
+                Assert.Equal("frmBirthDeathBins, frmBirthDeathWizard", opened)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub TraceAndMonitorWindowsOpenAndShowWhatIsTraced()
             Using app As New MainApp()
                 For Each key As String In {"MenuDebugDriverTraceUnit1", "MenuDebugCommLogUnit1", "MenuDebugDriverTraceAllUnits", "MenuDebugCommLogAllUnits", "MenuDebugRTTread", "MenuDebugCorrCoef2Unit4Ch"}
@@ -84,6 +104,15 @@ Namespace App
             Next
             Return Nothing
         End Function
+
+        <Fact>
+        Public Sub ANewFileRebuildsTheViewBehindItsProgressBarOnce()
+            Using app As New MainApp()
+                app.ClickTool("MenuFileNew")
+                Assert.Equal(1, app.Ui(Function() Application.OpenForms.OfType(Of frmViewTable)().Count()))
+                Assert.Empty(app.TakeClosedModals())
+            End Using
+        End Sub
 
         <Fact>
         Public Sub TheToolbarsEntriesShowAndHideTheirBarAndPanels()

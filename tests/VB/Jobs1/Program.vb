@@ -118,6 +118,16 @@ Namespace Jobs1
             End Using
         End Function
 
+        ''' <summary>Types a value into a validating text box and presses Enter; returns at once.</summary>
+        Public Sub Type(ByVal box As TextBox, ByVal value As String)
+            Dim keyPress As MethodInfo = GetType(Control).GetMethod("OnKeyPress", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Form.BeginInvoke(New Action(Sub()
+                                            box.Focus()
+                                            box.Text = value
+                                            keyPress.Invoke(box, New Object() {New KeyPressEventArgs(ChrW(13))})
+                                        End Sub))
+        End Sub
+
         Public Function StatusPanel(ByVal i As Integer) As String
             Return Run(Function() Form.UltraStatusBar1.Panels(i).Text)
         End Function

@@ -29,7 +29,7 @@ Namespace Jobs2
             Using root As RegistryKey = Settings()
                 root.CreateSubKey("Number of Units").SetValue("Number Of Available Units", CStr(unitIPs.Length))
                 root.CreateSubKey("Software Configuration").SetValue("Debug Password", debugPassword)
-                root.CreateSubKey("My IP").SetValue("IP of this PC", unitIPs(0).Substring(0, unitIPs(0).LastIndexOf("."c)) & ".1")
+                root.CreateSubKey("My IP").SetValue("IP of this PC", IPUtilities.getListOfIPs()(0))
                 For i As Integer = 0 To unitIPs.Length - 1
                     Dim unitKey As RegistryKey = If(i = 0, root, root.CreateSubKey("Unit " & (i + 1) & " Info"))
                     unitKey.CreateSubKey("Communication").SetValue("IP Address", unitIPs(i))
@@ -65,6 +65,24 @@ Namespace Jobs2
         Public Sub Click(ByVal key As String)
             Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
             Form.BeginInvoke(New Action(Sub() handler.Invoke(Form, New Object() {Form.UltraToolbarsManager1, New ToolClickEventArgs(Form.UltraToolbarsManager1.Tools(key))})))
+        End Sub
+
+        ''' <summary>Presses a button as its user does; returns at once.</summary>
+        Public Sub Press(ByVal button As IButtonControl)
+            Form.BeginInvoke(New Action(Sub() button.PerformClick()))
+        End Sub
+
+        ''' <summary>Picks a file in the open-file dialog that the program shows.</summary>
+        Public Sub ChooseFile(ByVal file As String)
+            Dim dialog As Form = Nothing
+            WaitFor(Function()
+                        dialog = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().FullName.Contains("DialogForm")))
+                        Return dialog IsNot Nothing
+                    End Function, 30)
+            Run(Sub()
+                    dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir")).Text = file
+                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                End Sub)
         End Sub
 
         ''' <summary>The open window of that type, once it is there.</summary>
@@ -122,6 +140,14 @@ Namespace Jobs2
                                             End Sub))
             End If
             m_thread.Join(60000)
+            ' The program runs once a process: on exit it drops its trace writers. A new process
+            ' would have them again, so the next program started in this test process gets them back.
+            For Each kind As String In New String() {"m_objTraceWriter", "m_objCommLogWriter"}
+                Dim slots As Array = CType(GetType(Utilities).GetField(kind, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Array)
+                For i As Integer = 0 To slots.Length - 1
+                    slots.SetValue(GetType(Utilities).GetField(kind & "Unit" & (i + 1), BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), i)
+                Next
+            Next
         End Sub
     End Class
 

@@ -1,0 +1,39 @@
+Imports SR5500
+Imports SR5500.Tests.VB.Remote
+
+Namespace Jobs1
+    <Collection("UltraLicense")>
+    Public Class ChannelTests
+        <Fact>
+        Public Sub SetsLevelsAndBypassAndRefusesAnOutOfRangeLevel()
+            Using unit As New StandIn("127.0.1.12"), program As New Program("127.0.1.12")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+
+                program.Type(program.Form.txtCh1SetOutput, "-30")
+                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:pow?") = "-30", 10)
+                program.Type(program.Form.txtCh1SetInput, "-12")
+                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:ipow?") = "-12", 10)
+                Assert.Equal("-12.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
+
+                program.Type(program.Form.txtCh1SetOutput, "99")
+                Assert.Contains("Value 99 is not in range", program.CloseMessage())
+                Assert.Equal("-30", Program.Query("127.0.1.12", "chan1:pow?"))
+
+                program.Run(Sub() program.Form.cmdCh1Bypass.PerformClick())
+                Assert.Equal("True", MainMod.APIInterface.ChannelParameter("ChanBypassed", 0, 0))
+                program.Run(Sub() program.Form.cmdCh1Bypass.PerformClick())
+
+                program.ClickAndWait("MenuViewInstrumentMode")
+                Dim view As frmViewSystemMode = program.WaitForForm(Of frmViewSystemMode)()
+                program.Run(Sub() view.rbnChPra1.Checked = True)
+                program.Type(view.txtbChPra1_1, "-40")
+                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:pow?") = "-40", 10)
+                program.Type(view.txtbChPra1_1, "10")
+                Assert.Contains("range", program.CloseMessage())
+                Assert.Equal("-40", Program.Query("127.0.1.12", "chan1:pow?"))
+            End Using
+        End Sub
+    End Class
+End Namespace
