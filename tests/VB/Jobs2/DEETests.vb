@@ -57,6 +57,8 @@ Namespace Jobs2
                 program.Click("MenuExecuteStop")
                 program.Press(dee.cmdDisarm)
                 MainProgram.WaitFor(Function() program.Run(Function() dee.lblStatusDisp.Text) = "Disabled", 30)
+                File.Delete(ssx)
+                File.Delete(Path.Combine(Directory.GetCurrentDirectory(), "Ins0_Unit1_default_SR5500API_NoWCEFile.smc"))
             End Using
         End Sub
 

@@ -36,6 +36,7 @@ Namespace Jobs2
                 Next
             End Using
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            Console.SetOut(New IO.StreamWriter("/tmp/j2console.log", True) With {.AutoFlush = True}) 'DIAG
             m_thread = New Thread(Sub()
                                       Try
                                           MainMod.Main(New String() {"-ami", RegistryName})
@@ -83,6 +84,32 @@ Namespace Jobs2
                     dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir")).Text = file
                     dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
                 End Sub)
+        End Sub
+
+        ''' <summary>Waits for the program's next message (a message box or its own message window), closes it and gives its text.</summary>
+        Public Function CloseMessage(Optional ByVal seconds As Integer = 30) As String
+            Dim message As Form = Nothing
+            WaitFor(Function()
+                        message = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso (TypeOf f Is frmMessage OrElse f.GetType().Name = "MessageBoxForm")))
+                        Return message IsNot Nothing
+                    End Function, seconds)
+            Return Run(Function()
+                           Dim text As String = If(TypeOf message Is frmMessage, String.Join(" | ", message.Controls.OfType(Of TextBoxBase)().Select(Function(c) c.Text)),
+                                                   CStr(message.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(message)))
+                           message.Close()
+                           Return text
+                       End Function)
+        End Function
+
+        ''' <summary>Raises a control's event as its user's action does (its On... method).</summary>
+        Public Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
+            target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
+        End Sub
+
+        ''' <summary>Picks an entry of a list as its user does.</summary>
+        Public Shared Sub Choose(ByVal combo As ComboBox, ByVal item As String)
+            combo.SelectedIndex = combo.FindStringExact(item)
+            Raise(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
         End Sub
 
         ''' <summary>The open window of that type, once it is there.</summary>
@@ -139,13 +166,16 @@ Namespace Jobs2
                                                 Form.Close()
                                             End Sub))
             End If
-            m_thread.Join(60000)
-            ' The program runs once a process: on exit it drops its trace writers. A new process
-            ' would have them again, so the next program started in this test process gets them back.
+            If Not m_thread.Join(60000) Then Throw New TimeoutException("The program did not end; open: " & OpenWindows())
+            ' The program runs once a process: on exit it drops its trace writers and leaves their
+            ' files to the end of the process. A new process would have them again, so the next
+            ' program started in this test process gets them back, closed.
             For Each kind As String In New String() {"m_objTraceWriter", "m_objCommLogWriter"}
                 Dim slots As Array = CType(GetType(Utilities).GetField(kind, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Array)
                 For i As Integer = 0 To slots.Length - 1
-                    slots.SetValue(GetType(Utilities).GetField(kind & "Unit" & (i + 1), BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), i)
+                    Dim writer As clsMyTextWriter = CType(GetType(Utilities).GetField(kind & "Unit" & (i + 1), BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), clsMyTextWriter)
+                    writer.StopTraceToFile()
+                    slots.SetValue(writer, i)
                 Next
             Next
         End Sub

@@ -1,30 +1,20 @@
-Imports System.Reflection
 Imports SR5500
 Imports SR5500.Tests.VB.Remote
+Imports SR5500.Tests.VB.Jobs2.MainProgram
 
 Namespace Jobs2
 
     <Collection("UltraLicense")>
     Public Class TestAssistantTests
 
-        Private Shared Sub Raise(ByVal target As Control, ByVal method As String, ByVal e As EventArgs)
-            target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
-        End Sub
-
-        ''' <summary>Picks an entry as its user does.</summary>
-        Private Shared Sub Choose(ByVal combo As ComboBox, ByVal item As String)
-            combo.SelectedIndex = combo.FindStringExact(item)
-            Raise(combo, "OnSelectionChangeCommitted", EventArgs.Empty)
-        End Sub
-
         ''' <summary>Job 10: technology, equipment, band and channel chosen in the test assistant set the unit's carrier frequencies and, with a fading profile, its channel.</summary>
         <Theory>
-        <InlineData("127.0.1.32", "GSM", "Mobile", "P-GSM900", "1", 935.2)>
-        <InlineData("127.0.1.33", "CDMA2000", "Mobile", "BC0 Cellular", "1", 870.03)>
-        <InlineData("127.0.1.34", "UMTS", "Mobile", "Op. Band 1 (2100 MHz)", "10700", 2140.0)>
-        <InlineData("127.0.1.35", "Wireless LAN", "Access Terminal", "802.11b/.11g", "6", 2437.0)>
-        <InlineData("127.0.1.36", "WiMAX (802.16)", "Mobile (802.16e)", "", "", 2500.0)>
-        Public Sub TestAssistantSetsTheCarrierAndTheChannel(ByVal address As String, ByVal technology As String, ByVal equipment As String, ByVal band As String, ByVal channel As String, ByVal frequency As Double)
+        <InlineData("127.0.1.32", "GSM", "Mobile", "P-GSM900", "1", 935.2, 6)>
+        <InlineData("127.0.1.33", "CDMA2000", "Mobile", "BC0 Cellular", "1", 870.03, 2)>
+        <InlineData("127.0.1.34", "UMTS", "Mobile", "Op. Band 1 (2100 MHz)", "10700", 2140.0, 2)>
+        <InlineData("127.0.1.35", "Wireless LAN", "Access Terminal", "802.11b/.11g", "6", 2437.0, 3)>
+        <InlineData("127.0.1.36", "WiMAX (802.16)", "Mobile (802.16e)", "", "", 2500.0, 4)>
+        Public Sub TestAssistantSetsTheCarrierAndTheChannel(ByVal address As String, ByVal technology As String, ByVal equipment As String, ByVal band As String, ByVal channel As String, ByVal frequency As Double, ByVal paths As Integer)
             Using unit As New StandIn(address), program As New MainProgram(New String() {address})
                 program.Connect()
                 program.Click("MenuToolsTestAssistant")
@@ -49,11 +39,13 @@ Namespace Jobs2
                                 If profiles.Nodes(0).Tag Is Nothing Then profiles = profiles.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = equipment)
                                 assistant.TreeViewU1.SelectedNode = profiles.Nodes(0)
                             End Sub)
-                Dim text As String = program.Run(Function() assistant.txtCarrierFreqU1.Text & " / " & assistant.TreeViewU1.SelectedNode.Text)
                 program.Press(assistant.cmdOK)
                 MainProgram.WaitFor(Function() program.Run(Function() assistant.IsDisposed OrElse Not assistant.Visible), 60)
                 Dim api As APIInterface = MainMod.APIInterface
-                Assert.Fail(text & " | " & api.ChannelParameter("ChanCarrierFreq", 0, 0) & " | " & api.ChannelParameter("ChanCarrierFreq", 1, 0) & " | " & String.Join(",", Enumerable.Range(0, 12).Select(Function(p) api.PathParameter("PathEnabled", p, 0, 0) & "/" & api.PathParameter("PathStatus", p, 0, 0))) & " | " & api.Parameter("FaderChanConfig", 0) & " | " & MainProgram.OpenWindows())
+                Assert.Equal(frequency, CDbl(api.ChannelParameter("ChanCarrierFreq", 0, 0)))
+                Assert.Equal(frequency, CDbl(api.ChannelParameter("ChanCarrierFreq", 1, 0)))
+                ' The first standard profile of the technology sets the channel's paths.
+                Assert.Equal(paths, Enumerable.Range(0, 12).Count(Function(p) CBool(api.PathParameter("PathEnabled", p, 0, 0))))
             End Using
         End Sub
 

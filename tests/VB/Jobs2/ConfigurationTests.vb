@@ -1,0 +1,140 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports Microsoft.Win32
+Imports SR5500
+Imports SR5500.Tests.VB.Remote
+Imports SR5500.Tests.VB.Jobs2.MainProgram
+
+Namespace Jobs2
+
+    ''' <summary>Job 11: the Configuration dialogs, against stand-ins on 127.0.1.37-127.0.1.44.</summary>
+    <Collection("UltraLicense")>
+    Public Class ConfigurationTests
+
+        ''' <summary>The reply of the unit's shell (port 6000) to one command.</summary>
+        Friend Shared Function Query(ByVal address As String, ByVal command As String) As String
+            Using client As New TcpClient(address, 6000), reader As New StreamReader(client.GetStream())
+                Dim shell As String = ""
+                Dim buffer(4095) As Char
+                For Each line As String In New String() {"", command & vbCrLf}
+                    Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes(line)
+                    client.GetStream().Write(bytes, 0, bytes.Length)
+                    shell = ""
+                    Do
+                        shell &= New String(buffer, 0, reader.Read(buffer, 0, buffer.Length))
+                    Loop Until shell.EndsWith("SR5500> ")
+                Next
+                Return shell.Substring(command.Length, shell.Length - command.Length - 8).Trim()
+            End Using
+        End Function
+
+        <Fact>
+        Public Sub SystemConfigurationSetsTheUnitsTheirAddressesSyncAndCorrelation()
+            Using unit1 As New StandIn("127.0.1.37"), unit2 As New StandIn("127.0.1.38"), program As New MainProgram(New String() {"127.0.1.37"})
+                program.Click("MenuConfigSystem")
+                Dim config As frmSystemConfig = program.WaitForForm(Of frmSystemConfig)()
+                program.Run(Sub()
+                                config.cmbNumOfUnits.SelectedIndex = config.cmbNumOfUnits.FindStringExact("2")
+                                config.cntIPU2.IPAddress = "127.0.1.38"
+                                config.cmbSyncMode.SelectedIndex = 0
+                                config.rbtnCorrCoefSysBase.Checked = True
+                            End Sub)
+                program.Press(config.cmdOK)
+                WaitFor(Function() Not program.Run(Function() config.Visible), 30)
+                Assert.Equal(2, MainMod.NumberOfUnits)
+                Assert.Equal("127.0.1.38", MainMod.APIInterface.CommParameter("IPAddress", 1))
+                Assert.True(MainMod.SyncAfterConnection)
+                Assert.Equal(APIConv.SuiteCorrelationTypeToString(Miroria.WirelessChEmulator.SuiteCorrelType.BaseBand), MainMod.APIInterface.SuiteParamete("SuiteCorrType"))
+                program.Connect()
+                Assert.True(MainMod.APIInterface.HardwareManager.IsConnected(1))
+            End Using
+            Using settings As RegistryKey = MainProgram.Settings()
+                Assert.Equal("2", settings.OpenSubKey("Number of Units").GetValue("Number Of Available Units"))
+                Assert.Equal("127.0.1.38", settings.OpenSubKey("Unit 2 Info\Communication").GetValue("IP Address"))
+            End Using
+        End Sub
+
+        ''' <summary>The unit's LAN settings are read and written over the serial line (COM1, mapped to the unit's shell).</summary>
+        <Fact>
+        Public Sub CommunicationSettingsSetTheUnitsAddressOverSerial()
+            Environment.SetEnvironmentVariable("TAS_COM1", "127.0.1.39:6000")
+            Using unit As New StandIn("127.0.1.39"), program As New MainProgram(New String() {"127.0.1.39"})
+                program.Click("MenuConfigCommOpts")
+                Dim comm As frmCommunicationSettings = program.WaitForForm(Of frmCommunicationSettings)()
+                program.Press(comm.cmdTcpIpSetting)
+                Dim ipConfig As frmIPConfig = program.WaitForForm(Of frmIPConfig)()
+                Assert.Equal("127.0.1.39", program.Run(Function() ipConfig.ipAddress.IPAddress))
+                program.Run(Sub() ipConfig.ipAddress.IPAddress = "127.0.1.42")
+                program.Press(ipConfig.cmdOK)
+                Assert.Equal("The TCP/IP settings of the SR5500 have been configured successfully.", program.CloseMessage(60))
+                Assert.Equal("""127.0.1.42""", Query("127.0.1.39", "comm:lan:ipad?").Replace("""", "").Insert(0, """") & """")
+                program.Press(comm.cmdCancel)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub PasswordUtilitySaysTheUnitRefusedThePassword()
+            Using unit As New StandIn("127.0.1.40"), program As New MainProgram(New String() {"127.0.1.40"})
+                program.Connect()
+                program.Click("MenuToolsPassword")
+                Dim utility As frmPasswordUtility = program.WaitForForm(Of frmPasswordUtility)()
+                program.Run(Sub()
+                                utility.rbtEthernetConn.Checked = True
+                                utility.rbnPassword.Checked = True
+                                utility.txtbPassword.Text = "0123456789abcdef"
+                            End Sub)
+                program.Press(utility.cmdSend)
+                Assert.StartsWith("You have entered an invalied ""Annual Service Agreement(ASA) Password""", program.CloseMessage())
+                program.Press(utility.cmdCancel)
+            End Using
+        End Sub
+
+        ''' <summary>The unit dialogs of the Configuration and Debug menus write and show the unit's settings.</summary>
+        <Fact>
+        Public Sub UnitDialogsWriteAndShowTheUnitsSettings()
+            Using unit As New StandIn("127.0.1.41"), program As New MainProgram(New String() {"127.0.1.41"}, "DEBUG")
+                Dim api As APIInterface = MainMod.APIInterface
+                program.Connect()
+
+                program.Click("MenuToolsPowerMeterParams")
+                Dim powerMeter As frmPowerMeterParms = program.WaitForForm(Of frmPowerMeterParms)()
+                program.Run(Sub() powerMeter.txtCh1TrigThreshU1.Text = "-25")
+                program.Press(powerMeter.cmdOK)
+                WaitFor(Function() Not program.Run(Function() powerMeter.Visible), 30)
+                Assert.Equal(-25.0, CDbl(api.ChannelParameter("ChanMeasTrigThresh", 0, 0)))
+
+                program.Press(program.Form.cmdCh1Adjust)
+                Dim carrier As frmAdjustCarrier = program.WaitForForm(Of frmAdjustCarrier)()
+                program.Run(Sub()
+                                carrier.optFreq.Checked = True
+                                Raise(carrier.txtFreq, "OnEnter", EventArgs.Empty)
+                                carrier.txtFreq.Text = "1850"
+                            End Sub)
+                program.Press(carrier.cmdOK)
+                WaitFor(Function() Not program.Run(Function() carrier.Visible), 30)
+                Assert.Equal(1850.0, CDbl(api.ChannelParameter("ChanCarrierFreq", 0, 0)))
+
+                program.Click("MenuDebugIF_RFSetup")
+                Dim ifRf As frmIF_RFSetup = program.WaitForForm(Of frmIF_RFSetup)()
+                program.Run(Sub() ifRf.txtbRFFrqCh1U1.Text = "1900")
+                program.Press(ifRf.btnOK)
+                WaitFor(Function() Not program.Run(Function() ifRf.Visible), 30)
+                Assert.Equal(1900.0, CDbl(api.ChannelParameter("ChanCarrierFreq", 0, 0)))
+
+                program.Click("btnHardwareInfo")
+                Dim options As frmInstrumentOptions = program.WaitForForm(Of frmInstrumentOptions)()
+                WaitFor(Function() program.Run(Function() options.gridInstrOpts.CellText(1, 1)) = "127.0.1.41", 30)
+                Assert.Equal("Not Available", program.Run(Function() options.gridInstrOpts.CellText(3, 1)))
+                program.Press(options.btnClose)
+
+                program.Click("DebugMenuMultiMeasurement")
+                Dim measurement As frmMultiMeasurement = program.WaitForForm(Of frmMultiMeasurement)()
+                program.Press(measurement.btnManualRefresh)
+                WaitFor(Function() IsNumeric(program.Run(Function() measurement.lblCh1MeasOutputU1.Text)), 30)
+                program.Run(Sub() measurement.Close())
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
