@@ -390,6 +390,8 @@ Public Class frmAdjustCarrier
             If (APIInterface.Parameter("FaderChanConfig", -1) = APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.RxDiversityChannel) Or APIInterface.Parameter("FaderChanConfig", -1) = APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.TxDiversityChannel)) Then
                 MainForm.refreshCh2CarrierFrame()
             End If
+			' Mono ignores Close on a disabled form, so the form takes input again first.
+			Me.Enabled = True
 			Me.Close()
 			
 		End If

@@ -15,8 +15,9 @@ Partial Public Class frmCommunicationSettings
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        ' Hide keeps the form instance, so the caller can still read IPAddConfig.
-        Me.Hide()
+        ' Closing a modal form keeps the instance, so the caller can still read IPAddConfig. (Hiding
+        ' it instead leaves Mono's Application.Run unable to return when the program exits.)
+        Me.Close()
     End Sub
 
     Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdHelp.Click

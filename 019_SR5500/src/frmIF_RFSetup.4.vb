@@ -485,6 +485,8 @@ Partial Public Class frmIF_RFSetup
             End Try
 
             'Quit The Array
+            ' Mono ignores Close on a disabled form, so the form takes input again first.
+            Enabled = True
             Close()
         End Try
     End Sub

@@ -334,7 +334,9 @@ Public Class frmPasswordUtility
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Dispose()
+        ' Closing ends ShowDialog, and the caller disposes the form. Disposing it here, inside its
+        ' own modal loop, leaves Mono's Application.Run unable to return when the program exits.
+        Me.Close()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -68,7 +68,8 @@ Partial Public Class frmTestAssistant
 
 #Region "cmdCancel"
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        MyBase.Dispose()
+        ' Closed, not disposed, for the reason given in frmPasswordUtility.cmdCancel_Click.
+        MyBase.Close()
     End Sub
 #End Region
 

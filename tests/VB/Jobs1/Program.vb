@@ -57,6 +57,11 @@ Namespace Jobs1
             Form.Invoke(a)
         End Sub
 
+        ''' <summary>Runs a on the program's window thread without waiting (a may open a modal dialog).</summary>
+        Public Sub Post(ByVal a As Action)
+            Form.BeginInvoke(a)
+        End Sub
+
         ''' <summary>Clicks a menu tool as the toolbar does; returns at once, as the tool may open a modal dialog.</summary>
         Public Sub Click(ByVal key As String)
             Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -78,11 +83,16 @@ Namespace Jobs1
             Return found
         End Function
 
-        ''' <summary>Waits for the program's message box, closes it and returns its texts.</summary>
+        ''' <summary>Waits for the program's message (its frmMessage or a message box), closes it and returns its texts.</summary>
         Public Function CloseMessage(Optional ByVal seconds As Integer = 30) As String
-            Dim message As frmMessage = WaitForForm(Of frmMessage)(seconds)
+            Dim message As Form = Nothing
+            WaitFor(Function()
+                        message = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(
+                            Function(f) f.Visible AndAlso (TypeOf f Is frmMessage OrElse f.GetType().Name = "MessageBoxForm")))
+                        Return message IsNot Nothing
+                    End Function, seconds)
             Return Run(Function()
-                           Dim text As String = Texts(message)
+                           Dim text As String = message.Text & Texts(message)
                            message.Close()
                            Return text
                        End Function)
@@ -126,6 +136,12 @@ Namespace Jobs1
                                             box.Text = value
                                             keyPress.Invoke(box, New Object() {New KeyPressEventArgs(ChrW(13))})
                                         End Sub))
+        End Sub
+
+        ''' <summary>Fails with the message's text if the program shows one within the given time.</summary>
+        Public Sub AssertNoMessage(Optional ByVal seconds As Integer = 3)
+            Dim text As String = CloseMessages(seconds)
+            Assert.True(text = "", text)
         End Sub
 
         Public Function StatusPanel(ByVal i As Integer) As String

@@ -36,15 +36,17 @@ Namespace Jobs2
                 program.Run(Sub()
                                 config.cmbNumOfUnits.SelectedIndex = config.cmbNumOfUnits.FindStringExact("2")
                                 config.cntIPU2.IPAddress = "127.0.1.38"
-                                config.cmbSyncMode.SelectedIndex = 0
-                                config.rbtnCorrCoefSysBase.Checked = True
+                                config.cmbSyncMode.SelectedIndex = 1
+                                config.rbtnPPSAll.Checked = False
                             End Sub)
                 program.Press(config.cmdOK)
                 WaitFor(Function() Not program.Run(Function() config.Visible), 30)
                 Assert.Equal(2, MainMod.NumberOfUnits)
                 Assert.Equal("127.0.1.38", MainMod.APIInterface.CommParameter("IPAddress", 1))
-                Assert.True(MainMod.SyncAfterConnection)
-                Assert.Equal(APIConv.SuiteCorrelationTypeToString(Miroria.WirelessChEmulator.SuiteCorrelType.BaseBand), MainMod.APIInterface.SuiteParamete("SuiteCorrType"))
+                Assert.False(MainMod.SyncAfterConnection)
+                Assert.False(MainMod.PlayPauseStopAll)
+                ' Units that run unsynchronized are uncorrelated: each unit's own correlation applies.
+                Assert.Equal(APIConv.SuiteCorrelationTypeToString(Miroria.WirelessChEmulator.SuiteCorrelType.OTAPfo), MainMod.APIInterface.SuiteParamete("SuiteCorrType"))
                 program.Connect()
                 Assert.True(MainMod.APIInterface.HardwareManager.IsConnected(1))
             End Using
@@ -69,6 +71,7 @@ Namespace Jobs2
                 Assert.Equal("The TCP/IP settings of the SR5500 have been configured successfully.", program.CloseMessage(60))
                 Assert.Equal("""127.0.1.42""", Query("127.0.1.39", "comm:lan:ipad?").Replace("""", "").Insert(0, """") & """")
                 program.Press(comm.cmdCancel)
+                WaitFor(Function() Not program.Run(Function() comm.Visible), 30)
             End Using
         End Sub
 
@@ -86,6 +89,7 @@ Namespace Jobs2
                 program.Press(utility.cmdSend)
                 Assert.StartsWith("You have entered an invalied ""Annual Service Agreement(ASA) Password""", program.CloseMessage())
                 program.Press(utility.cmdCancel)
+                WaitFor(Function() Not program.Run(Function() utility.Visible), 30)
             End Using
         End Sub
 

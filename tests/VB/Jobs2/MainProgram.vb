@@ -36,7 +36,6 @@ Namespace Jobs2
                 Next
             End Using
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
-            Console.SetOut(New IO.StreamWriter("/tmp/j2console.log", True) With {.AutoFlush = True}) 'DIAG
             m_thread = New Thread(Sub()
                                       Try
                                           MainMod.Main(New String() {"-ami", RegistryName})
@@ -70,6 +69,7 @@ Namespace Jobs2
 
         ''' <summary>Presses a button as its user does; returns at once.</summary>
         Public Sub Press(ByVal button As IButtonControl)
+            WaitFor(Function() Run(Function() CType(button, Control).Enabled), 30)
             Form.BeginInvoke(New Action(Sub() button.PerformClick()))
         End Sub
 
@@ -147,7 +147,7 @@ Namespace Jobs2
         Public Shared Function OpenWindows() As String
             Dim text As New System.Text.StringBuilder
             For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                text.Append("[" & f.Name & ": " & f.Text)
+                text.Append("[" & f.Name & ": " & f.Text & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(f)))
                 For Each c As Control In f.Controls
                     If TypeOf c Is TextBoxBase OrElse TypeOf c Is Label Then text.Append(" | " & c.Text)
                 Next
@@ -158,15 +158,29 @@ Namespace Jobs2
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If Form IsNot Nothing AndAlso Not Form.IsDisposed Then
+                ' Dialogs first, each out of its own modal loop, then the main window.
+                For i As Integer = 1 To 10
+                    If Not Run(Function()
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
+                                   If dialog IsNot Nothing Then Form.BeginInvoke(New Action(AddressOf dialog.Close))
+                                   Return dialog IsNot Nothing
+                               End Function) Then Exit For
+                    Thread.Sleep(500)
+                Next
                 Form.BeginInvoke(New Action(Sub()
-                                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                                    If f IsNot Form AndAlso f.Modal Then f.Close()
-                                                Next
                                                 MainMod.APIInterface.IsDirty = False
                                                 Form.Close()
                                             End Sub))
             End If
-            If Not m_thread.Join(60000) Then Throw New TimeoutException("The program did not end; open: " & OpenWindows())
+            ' Messages that the program shows while it shuts down are closed as its user would.
+            Dim ended As Boolean = False
+            For i As Integer = 1 To 120
+                ended = m_thread.Join(500)
+                If ended Then Exit For
+                For Each message As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If message.GetType().Name = "MessageBoxForm" OrElse TypeOf message Is frmMessage Then message.BeginInvoke(New Action(AddressOf message.Close))
+                Next
+            Next
             ' The program runs once a process: on exit it drops its trace writers and leaves their
             ' files to the end of the process. A new process would have them again, so the next
             ' program started in this test process gets them back, closed.
@@ -178,6 +192,7 @@ Namespace Jobs2
                     slots.SetValue(writer, i)
                 Next
             Next
+            If Not ended Then Throw New TimeoutException("The program did not end; open: " & OpenWindows())
         End Sub
     End Class
 

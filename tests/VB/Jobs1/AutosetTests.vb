@@ -1,0 +1,28 @@
+Imports SR5500
+Imports SR5500.Tests.VB.Remote
+
+Namespace Jobs1
+    <Collection("UltraLicense")>
+    Public Class AutosetTests
+        <Fact>
+        Public Sub AutosetShowsItsProgressAndTheMeasuredLevels()
+            Using unit As New StandIn("127.0.1.18"), program As New Program("127.0.1.18")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                ' The signal that the test bench feeds to channel 1.
+                Program.Query("127.0.1.18", "sim:chan1:sig -17")
+
+                program.Post(Sub() program.Form.cmdCh1Autoset.PerformClick())
+                Dim progress As frmProgress = program.WaitForForm(Of frmProgress)()
+                Assert.Equal("Channel 1 Autoset Status", program.Run(Function() progress.Text))
+                Program.WaitFor(Function() Not program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(progress)), 30)
+                program.AssertNoMessage()
+                Assert.Equal(-17.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanSetInputLevel", 0, 0)))
+                Assert.Equal("-17.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
+                Threading.Thread.Sleep(8000)
+                Assert.True(False, program.Run(Function() program.Form.lblCh1MeasInput.Text & "|" & program.Form.lblCh1MeasOutput.Text & "|" & program.Form.lblCh1SetInput.Text))
+            End Using
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,48 @@
+Imports SR5500
+Imports SR5500.Tests.VB.Remote
+
+Namespace Jobs1
+    <Collection("UltraLicense")>
+    Public Class PlayerTests
+
+        Private Shared Function States(ByVal ParamArray units As String()) As String
+            Return String.Join(",", units.Select(Function(u) Program.Query(u, "emul:stat?")))
+        End Function
+
+        <Fact>
+        Public Sub PlaysPausesAndStopsAllUnitsAndShowsAStopByTheProgram()
+            Using unit1 As New StandIn("127.0.1.16"), unit2 As New StandIn("127.0.1.17"), program As New Program("127.0.1.16", "127.0.1.17")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+
+                program.ClickAndWait("MenuExecutePlay")
+                program.AssertNoMessage()
+                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PLAY,PLAY", 10)
+                Assert.Equal("Playing", program.Run(Function() program.Form.txtPlayerStatus.Text))
+                program.ClickAndWait("MenuExecutePause")
+                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PAUSE,PAUSE", 10)
+                Assert.Equal("Paused", program.Run(Function() program.Form.txtPlayerStatus.Text))
+                program.ClickAndWait("MenuExecuteStop")
+                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "STOP,STOP", 10)
+                Assert.Equal("Stopped", program.Run(Function() program.Form.txtPlayerStatus.Text))
+
+                ' A new carrier frequency stops the emulation (EmulationStopped).
+                program.ClickAndWait("MenuExecutePlay")
+                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PLAY,PLAY", 10)
+                program.Post(Sub() program.Form.cmdCh1Adjust.PerformClick())
+                Dim carrier As frmAdjustCarrier = program.WaitForForm(Of frmAdjustCarrier)()
+                program.Post(Sub()
+                                 carrier.optFreq.Checked = True
+                                 carrier.txtFreq.Text = "1000"
+                                 carrier.cmdOK.PerformClick()
+                             End Sub)
+                program.AssertNoMessage()
+                Program.WaitFor(Function() Not program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(carrier)), 10)
+                Assert.Equal("Stopped", program.Run(Function() program.Form.txtPlayerStatus.Text))
+                Assert.Equal("STOP,STOP", States("127.0.1.16", "127.0.1.17"))
+                Assert.Equal(1000.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanCarrierFreq", 0, -1)))
+            End Using
+        End Sub
+    End Class
+End Namespace
