@@ -20,8 +20,8 @@ Namespace Jobs1
                 program.AssertNoMessage()
                 Assert.Equal(-17.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanSetInputLevel", 0, 0)))
                 Assert.Equal("-17.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
-                Threading.Thread.Sleep(8000)
-                Assert.True(False, program.Run(Function() program.Form.lblCh1MeasInput.Text & "|" & program.Form.lblCh1MeasOutput.Text & "|" & program.Form.lblCh1SetInput.Text))
+                Program.WaitFor(Function() program.Run(Function() program.Form.lblCh1MeasInput.Text).EndsWith("-17.00"), 20)
+                Assert.Equal("-60.00", program.Run(Function() program.Form.lblCh1MeasOutput.Text))
             End Using
         End Sub
     End Class

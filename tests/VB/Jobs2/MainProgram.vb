@@ -36,6 +36,10 @@ Namespace Jobs2
                 Next
             End Using
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            ' A new process starts with the main window counted as open; an earlier program in this
+            ' test process left it closed.
+            MainMod.IsMainFormOpen = True
+            MainMod.MainForm = Nothing
             m_thread = New Thread(Sub()
                                       Try
                                           MainMod.Main(New String() {"-ami", RegistryName})
@@ -167,6 +171,12 @@ Namespace Jobs2
                                End Function) Then Exit For
                     Thread.Sleep(500)
                 Next
+                ' Then the units are disconnected (Execute > Connect again), as before leaving the program.
+                If MainMod.APIInterface.HardwareManager.IsConnected Then
+                    Click("MenuExecuteConnect")
+                    WaitFor(Function() Not MainMod.APIInterface.HardwareManager.IsConnected, 30)
+                    Thread.Sleep(500)
+                End If
                 Form.BeginInvoke(New Action(Sub()
                                                 MainMod.APIInterface.IsDirty = False
                                                 Form.Close()

@@ -1,0 +1,68 @@
+Imports System.IO
+Imports System.Reflection
+Imports SR5500
+Imports SR5500.Tests.VB.Remote
+
+Namespace Jobs1
+    <Collection("UltraLicense")>
+    Public Class FileTests
+
+        ''' <summary>Types a path into the program's open or save dialog and confirms it.</summary>
+        Private Shared Sub Answer(ByVal program As Program, ByVal dialog As FileDialog, ByVal path As String)
+            Dim field As FieldInfo = GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
+            program.Run(Sub()
+                            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
+                            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                        End Sub)
+        End Sub
+
+        Private Shared Function OutputLevel() As Double
+            Return CDbl(MainMod.APIInterface.ChannelParameter("ChanSetOutputLevel", 0, -1))
+        End Function
+
+        <Fact>
+        Public Sub SavedSettingsComeBackFromTheFileAndTheRecentList()
+            Dim folder As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(folder)
+            Dim file As String = Path.Combine(folder, "setup.wce")
+            Try
+                Using unit As New StandIn("127.0.1.19"), program As New Program("127.0.1.19")
+                    program.Click("MenuExecuteConnect")
+                    program.CloseMessages()
+                    Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                    program.Type(program.Form.txtCh1SetOutput, "-45")
+                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") = "-45", 10)
+
+                    program.Click("MenuFileSaveAs")
+                    Answer(program, program.Form.fdlgSaveSettings, file)
+                    program.AssertNoMessage()
+                    Assert.True(System.IO.File.Exists(file))
+                    Assert.Equal(file, program.Run(Function() program.Form.UltraToolbarsManager1.Tools("menuRecentFile1").SharedProps.Caption))
+
+                    program.Click("MenuFileNew")
+                    program.AssertNoMessage()
+                    Program.WaitFor(Function() OutputLevel() <> -45, 30)
+                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") <> "-45", 10)
+
+                    program.Click("menuRecentFile1")
+                    program.AssertNoMessage()
+                    Program.WaitFor(Function() OutputLevel() = -45, 30)
+                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") = "-45", 10)
+
+                    program.Type(program.Form.txtCh1SetOutput, "-50")
+                    program.ClickAndWait("MenuFileSave")
+                    program.Click("MenuFileNew")
+                    program.AssertNoMessage()
+                    Program.WaitFor(Function() OutputLevel() <> -50, 30)
+                    program.Click("MenuFileOpen")
+                    Answer(program, program.Form.fdlgOpenSettings, file)
+                    program.AssertNoMessage()
+                    Program.WaitFor(Function() OutputLevel() = -50, 30)
+                End Using
+            Finally
+                Directory.Delete(folder, True)
+            End Try
+        End Sub
+    End Class
+End Namespace
