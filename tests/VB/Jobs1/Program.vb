@@ -16,6 +16,7 @@ Namespace Jobs1
 
         Private Const KEY As String = "SOFTWARE\Miroria Communications\SR5500_Jobs1"
         Private ReadOnly m_thread As Thread
+        Private m_failure As Exception
         Public ReadOnly Form As frmMain
 
         Public Sub New(ByVal ParamArray unitIPs As String())
@@ -29,14 +30,33 @@ Namespace Jobs1
                 Next
             End Using
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
-            m_thread = New Thread(Sub() MainMod.Main(New String() {"-ami", "Jobs1"}))
+            ' A new process starts with the main window counted as open and the units' trace writers
+            ' in place and
+            ' their files closed; an earlier program in this test process left them otherwise.
+            MainMod.IsMainFormOpen = True
+            MainMod.MainForm = Nothing
+            For Each writers As String In {"m_objTraceWriter", "m_objCommLogWriter"}
+                Dim slots As Array = CType(GetType(Utilities).GetField(writers, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Array)
+                For i As Integer = 0 To slots.Length - 1
+                    Dim writer As clsMyTextWriter = CType(GetType(Utilities).GetField(writers & "Unit" & (i + 1), BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), clsMyTextWriter)
+                    writer.StopTraceToFile()
+                    slots.SetValue(writer, i)
+                Next
+            Next
+            m_thread = New Thread(Sub()
+                                      Try
+                                          MainMod.Main(New String() {"-ami", "Jobs1"})
+                                      Catch ex As Exception
+                                          m_failure = ex
+                                      End Try
+                                  End Sub)
             m_thread.SetApartmentState(ApartmentState.STA)
             m_thread.IsBackground = True
             m_thread.Start()
             Try
                 WaitFor(Function() MainMod.MainForm IsNot Nothing AndAlso MainMod.MainForm.IsHandleCreated AndAlso Run(Function() MainMod.MainForm.Visible), 60)
             Catch ex As TimeoutException
-                Throw New TimeoutException("Open forms: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "' " & f.Visible & Texts(f))), ex)
+                Throw New TimeoutException(m_failure?.ToString() & " Open forms: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "' " & f.Visible & Texts(f))), ex)
             End Try
             Form = MainMod.MainForm
         End Sub

@@ -24,6 +24,9 @@ Namespace Jobs2
                 state.SetAttribute("InstrumentHandle", CStr(k))
                 For Each channel As XmlElement In state.GetElementsByTagName("WChEChannel")
                     channel.SetAttribute("ChanOutputLevel", CStr(outputLevels(k)))
+                    ' The compiler starts from a new unit (900 MHz); another carrier would move the
+                    ' fading paths' Doppler frequency, a coupled change that ends the compile.
+                    channel.SetAttribute("CarrierFrequency", "900000000")
                 Next
                 If k > 0 Then first.ParentNode.InsertAfter(state, first)
             Next

@@ -187,6 +187,7 @@ Namespace Jobs2
             For i As Integer = 1 To 120
                 ended = m_thread.Join(500)
                 If ended Then Exit For
+                If i Mod 10 = 0 AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(AddressOf Form.Close))
                 For Each message As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                     If message.GetType().Name = "MessageBoxForm" OrElse TypeOf message Is frmMessage Then message.BeginInvoke(New Action(AddressOf message.Close))
                 Next
