@@ -77,21 +77,19 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		/// <summary>
-		/// Synchronises the active units, which must all be connected. With runTest the units'
+		/// Synchronises the active units; as UnSync does, only connected units are told at once,
+		/// the others when SuiteConnect connects them. With runTest the connected units'
 		/// references are checked first: only one may run on its internal 10 MHz reference.
 		/// </summary>
 		public override bool Sync(bool runTest)
 		{
 			if (_suiteInSync) return true;
 			ArrayList units = ActiveUnits();
-			foreach (SR5500 unit in units)
-				if (!unit.Comm.IsConnected)
-					throw new MiroriaException("Synchronization failed: unit " + (unit.UnitNum + 1) + " is not connected; every active unit must be connected.");
 			if (runTest)
 			{
 				int internalRefs = 0;
 				foreach (SR5500 unit in units)
-					if (unit.RefStatus == RefStatusType.Internal) internalRefs++;
+					if (unit.Comm.IsConnected && unit.RefStatus == RefStatusType.Internal) internalRefs++;
 				if (internalRefs > 1)
 					throw new MiroriaException("Synchronization failed: more than one internal 10MHz reference signals were detected.");
 			}
