@@ -22,6 +22,8 @@ Namespace Jobs1
         Public Sub New(ByVal ParamArray unitIPs As String())
             Registry.LocalMachine.DeleteSubKeyTree(KEY, False)
             Using root As RegistryKey = Registry.LocalMachine.CreateSubKey(KEY)
+                ' Units run unsynchronized: with "Synchronize All" the start asks the driver to sync
+                ' units that are not connected yet, which it refuses with a message.
                 root.CreateSubKey("Sync All Units").SetValue("Synchronize All", "False")
                 root.CreateSubKey("Number of Units").SetValue("Number Of Available Units", CStr(unitIPs.Length))
                 For i As Integer = 0 To unitIPs.Length - 1
@@ -186,8 +188,27 @@ Namespace Jobs1
                                                 Form.Close()
                                             End Sub))
             End If
-            m_thread.Join(60000)
+            ' Closing may still ask something (a message box): it is answered Yes/OK, and noted.
+            Dim until As Date = Date.Now.AddSeconds(60)
+            While Not m_thread.Join(500) AndAlso Date.Now < until
+                Try
+                    Form.Invoke(New Action(Sub()
+                                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                   If f IsNot Form AndAlso f.Visible Then
+                                                       IO.File.AppendAllText("/tmp/j1close.log", f.GetType().Name & ": " & f.Text & Texts(f) & vbLf)
+                                                       Dim answer As Button = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
+                                                       If answer IsNot Nothing Then answer.PerformClick() Else f.Close()
+                                                   End If
+                                               Next
+                                           End Sub))
+                Catch ex As Exception
+                End Try
+            End While
         End Sub
+
+        Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+            Return c.Controls.Cast(Of Control)().SelectMany(Function(child) {child}.Concat(AllControls(child)))
+        End Function
     End Class
 
 End Namespace
