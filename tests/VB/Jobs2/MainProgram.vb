@@ -40,6 +40,7 @@ Namespace Jobs2
             ' test process left it closed.
             MainMod.IsMainFormOpen = True
             MainMod.MainForm = Nothing
+            ResetTraceWriters()
             m_thread = New Thread(Sub()
                                       Try
                                           MainMod.Main(New String() {"-ami", RegistryName})
@@ -160,6 +161,20 @@ Namespace Jobs2
             Return text.ToString()
         End Function
 
+        ' The program runs once a process: on exit it drops its trace writers and leaves their
+        ' files to the end of the process. A new process would have them again, so the next
+        ' program started in this test process gets them back, closed.
+        Private Shared Sub ResetTraceWriters()
+            For Each kind As String In New String() {"m_objTraceWriter", "m_objCommLogWriter"}
+                Dim slots As Array = CType(GetType(Utilities).GetField(kind, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Array)
+                For i As Integer = 0 To slots.Length - 1
+                    Dim writer As clsMyTextWriter = CType(GetType(Utilities).GetField(kind & "Unit" & (i + 1), BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), clsMyTextWriter)
+                    writer.StopTraceToFile()
+                    slots.SetValue(writer, i)
+                Next
+            Next
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             If Form IsNot Nothing AndAlso Not Form.IsDisposed Then
                 ' Dialogs first, each out of its own modal loop, then the main window.
@@ -192,17 +207,7 @@ Namespace Jobs2
                     If message.GetType().Name = "MessageBoxForm" OrElse TypeOf message Is frmMessage Then message.BeginInvoke(New Action(AddressOf message.Close))
                 Next
             Next
-            ' The program runs once a process: on exit it drops its trace writers and leaves their
-            ' files to the end of the process. A new process would have them again, so the next
-            ' program started in this test process gets them back, closed.
-            For Each kind As String In New String() {"m_objTraceWriter", "m_objCommLogWriter"}
-                Dim slots As Array = CType(GetType(Utilities).GetField(kind, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Array)
-                For i As Integer = 0 To slots.Length - 1
-                    Dim writer As clsMyTextWriter = CType(GetType(Utilities).GetField(kind & "Unit" & (i + 1), BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), clsMyTextWriter)
-                    writer.StopTraceToFile()
-                    slots.SetValue(writer, i)
-                Next
-            Next
+            ResetTraceWriters()
             If Not ended Then Throw New TimeoutException("The program did not end; open: " & OpenWindows())
         End Sub
     End Class

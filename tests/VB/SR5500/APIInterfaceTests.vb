@@ -4,6 +4,7 @@ Imports SR5500
 ''' The main program's objects, built as MainMod.Main builds them: the API over the driver's suite
 ''' (four units, none connected) and the file manager over its hardware manager.
 ''' </summary>
+<Collection("UltraLicense")>
 Public Class APIInterfaceTests
 
     <Fact>
