@@ -8,7 +8,7 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 Namespace Jobs2
 
     ''' <summary>Job 11: the Configuration dialogs, against stand-ins on 127.0.1.37-127.0.1.44.</summary>
-    <Collection("UltraLicense")>
+    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
     Public Class ConfigurationTests
 
         ''' <summary>The reply of the unit's shell (port 6000) to one command.</summary>

@@ -4,7 +4,7 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 
 Namespace Jobs2
 
-    <Collection("UltraLicense")>
+    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
     Public Class DebugAndHelpTests
 
         ''' <summary>Job 12: with the debug password in the registry the Debug menu's windows show the unit's traffic and answer a raw command.</summary>
