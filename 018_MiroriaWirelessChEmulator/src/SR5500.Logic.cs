@@ -29,6 +29,7 @@ namespace Miroria.WirelessChEmulator
 			}
 			if (numPaths > 0) _rangechecker.RangeCheck(RangeCheckType.SR5500_PathIndex, numPaths - 1);
 			_isConfigured = _channels.Count > 0;
+			if (_upPtr is SR5500Suite suite) suite.resizeCorrMatrixKludge();
 			ExposeAllParams();
 			ExposeAndSendDirtyParams();
 		}

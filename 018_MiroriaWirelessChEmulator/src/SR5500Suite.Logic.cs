@@ -95,6 +95,7 @@ namespace Miroria.WirelessChEmulator
 			}
 			SyncUnits();
 			_suiteInSync = true;
+			resizeCorrMatrixKludge();
 			unsyncToSync();
 			return true;
 		}

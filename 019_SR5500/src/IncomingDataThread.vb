@@ -217,7 +217,7 @@ Friend Class IncomingDataThread
                             If bFlagSetOutputPower Then
                                 .SetOutputPower.Add(Packet.SetOutputPower(iChan))
                             End If
-                        Catch ex As Exception
+                        Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
                             ' Missing channel data ends the thread. The exception reaches the
                             ' general handler in ThreadBody, which reports it and raises
                             ' ThreadIsDead.
@@ -301,7 +301,7 @@ Friend Class IncomingDataThread
                                     End If
                                 Next
 
-                            Catch ex As Exception
+                            Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
                                 Throw New ApplicationException(MyBase.GetType().ToString() _
                                                             & ".ProcessPacket: Unable to extract PDP data for Channel " & CStr(iChan + 1) _
                                                             & " from current packet.")

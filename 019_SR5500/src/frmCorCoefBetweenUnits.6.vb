@@ -53,6 +53,8 @@ Partial Public Class frmCorCoefBetweenUnits
         If objCheckRange.bRangeValid = True Then
             m_APIInterface.SuiteParamete("SuiteCorrCoefMatrix") = _
                         APIConv.SuiteCorrCoefMatrixToString(dArrCorrCoef)
+            ' Mono ignores Close on a disabled form, so the form takes input again first.
+            Me.Enabled = True
             Me.Close()
         Else
             Me.Enabled = True

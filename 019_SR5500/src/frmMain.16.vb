@@ -393,6 +393,9 @@ Partial Public Class frmMain
                                           ByVal SequenceTimeDisplay As String, ByVal DEELoopNum As String, ByVal DEEStateNum As String, _
                                           ByVal Ch1SetInput As String, ByVal Ch2SetInput As String, ByVal Ch1SetOutput As String, ByVal Ch2SetOutput As String, ByVal iUnitNum As Integer) As RealTimeManager.ResponseToMeasVal
         Dim ResponseToReal As RealTimeManager.ResponseToMeasVal
+        ' A call queued before the window began to close still runs under Mono (.NET drops it);
+        ' by then the hardware manager has let the units go.
+        If Not IsMainFormOpen Then Return m_ResponseToMeasVal
         If m_HardwareManager.Debug_IgnorAbortRestartRT Then
             ' With this debug flag set, the last cached response is returned and no label or field
             ' is touched.

@@ -1,10 +1,12 @@
 // Stand-in for the SR5500 instrument (a device, not rebuilt): a console program that answers the
 // driver (018) and the program (019) the way the unit's shell does, so that they can run without
-// the hardware. `mono SR5500Instrument.exe 127.0.0.1 [options [INT|EXT]]` listens on that address;
+// the hardware. `mono SR5500Instrument.exe 127.0.0.1 [options [INT|EXT [device]]]` listens on that address;
 // several units are several stand-ins on 127.0.0.1, 127.0.0.2, ... `options` is the unit's option
 // flag string (default 11111: '1' at index 1 extended frequency range, 2 mid range, 4 AWGN); INT
 // or EXT says whether its 10 MHz reference is its own or comes in by cable from another unit
-// (default INT).
+// (default INT). `device` is a serial device (e.g. one end of a pseudo-terminal pair made by
+// socat, the other end standing for the program's COM port) on which the shell runs as well; a
+// serial line has no connect, so there the prompt follows each line only.
 //
 // Port 6000, commands: a shell. On connect it sends the prompt "SR5500> ". It echoes each line
 // it receives (ended by CR, LF or CRLF), then answers "\r\n" [reply "\r\n"] "SR5500> ". Headers
@@ -38,7 +40,7 @@
 //   sim:chan<n>:sig <dBm>       the level of the signal fed to channel n's input (the test bench)
 //   stat:cconf <hex>            binary channel configuration, 3 bytes a channel: number of paths,
 //                               input source code, output sink code; stored as chan<n>:npat,
-//                               chan<n>:inp, chan<n>:outp
+//                               chan<n>:inp, chan<n>:outp; channels it leaves out are forgotten
 //   stat:path <n>,<m>,<hex>     binary path state: the 3 header bytes PHB then the parameter
 //                               bytes in the order of PHB[1]'s bits (0x01 fade shape 1 byte,
 //                               0x02 Doppler 3, 0x04 LOS shift 3, 0x08 Rician K 2, 0x10
@@ -86,10 +88,15 @@ namespace SR5500Instrument
 		{
 			if (args.Length < 1)
 			{
-				Console.Error.WriteLine("usage: SR5500Instrument <address> [options [INT|EXT]]");
+				Console.Error.WriteLine("usage: SR5500Instrument <address> [options [INT|EXT [device]]]");
 				return 2;
 			}
 			Program unit = new Program(IPAddress.Parse(args[0]), args.Length > 1 ? args[1] : "11111", args.Length > 2 ? args[2].ToUpperInvariant() : "INT");
+			if (args.Length > 3)
+			{
+				FileStream serial = new FileStream(args[3], FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
+				new Thread(() => unit.Serve(serial, false)) { IsBackground = true }.Start();
+			}
 			unit.Run();
 			return 0;
 		}
@@ -119,7 +126,7 @@ namespace SR5500Instrument
 			while (true)
 			{
 				TcpClient client = commands.AcceptTcpClient();
-				new Thread(() => Serve(client)) { IsBackground = true }.Start();
+				new Thread(() => { using (client) Serve(client.GetStream(), true); }) { IsBackground = true }.Start();
 			}
 		}
 
@@ -132,36 +139,32 @@ namespace SR5500Instrument
 			}
 		}
 
-		void Serve(TcpClient client)
+		void Serve(Stream stream, bool greet)
 		{
-			using (client)
+			StringBuilder line = new StringBuilder();
+			int last = 0, c;
+			try
 			{
-				NetworkStream stream = client.GetStream();
-				StringBuilder line = new StringBuilder();
-				int last = 0, c;
-				try
+				if (greet) Write(stream, Prompt);
+				while ((c = stream.ReadByte()) >= 0)
 				{
-					Write(stream, Prompt);
-					while ((c = stream.ReadByte()) >= 0)
+					if (c == '\n' && last == '\r') { last = c; continue; }
+					last = c;
+					if (c != '\r' && c != '\n')
 					{
-						if (c == '\n' && last == '\r') { last = c; continue; }
-						last = c;
-						if (c != '\r' && c != '\n')
-						{
-							line.Append((char)c);
-							continue;
-						}
-						string command = line.ToString();
-						line.Length = 0;
-						Log("< " + command);
-						string reply = Execute(command.Trim());
-						if (reply != null) Log("> " + reply);
-						Write(stream, command + "\r\n" + (reply == null ? "" : reply + "\r\n") + Prompt);
+						line.Append((char)c);
+						continue;
 					}
+					string command = line.ToString();
+					line.Length = 0;
+					Log("< " + command);
+					string reply = Execute(command.Trim());
+					if (reply != null) Log("> " + reply);
+					Write(stream, command + "\r\n" + (reply == null ? "" : reply + "\r\n") + Prompt);
 				}
-				catch (IOException) { }
-				catch (ObjectDisposedException) { }
 			}
+			catch (IOException) { }
+			catch (ObjectDisposedException) { }
 		}
 
 		/// <summary>Shows a line on standard output; a closed output does not stop the unit.</summary>
@@ -175,6 +178,7 @@ namespace SR5500Instrument
 		{
 			byte[] bytes = Encoding.GetEncoding(28591).GetBytes(text);
 			stream.Write(bytes, 0, bytes.Length);
+			stream.Flush();
 		}
 
 		/// <summary>Carries out one command line; returns the reply of a query, else null.</summary>
@@ -283,6 +287,11 @@ namespace SR5500Instrument
 				case "emul:stop": _emulation = "STOP"; return null;
 				case "stat:cconf":
 					byte[] conf = Hex(argument);
+					for (int n = conf.Length / 3 + 1; _params.Remove("chan" + n + ":npat"); n++)
+					{
+						_params.Remove("chan" + n + ":inp");
+						_params.Remove("chan" + n + ":outp");
+					}
 					for (int i = 0; i + 2 < conf.Length; i += 3)
 					{
 						_params["chan" + (i / 3 + 1) + ":npat"] = conf[i].ToString();

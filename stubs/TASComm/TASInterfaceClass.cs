@@ -3,8 +3,8 @@
 // port (tasCommModeCRLFDirect, through System.IO.Ports); GPIB and the server's debug monitor are
 // not to be had. The serial device for COMn is named by the environment variable TAS_COMn
 // (e.g. TAS_COM1=/dev/ttyUSB0); without it COMn is "COMn" on Windows and /dev/ttyS(n-1) elsewhere.
-// A value host:port reaches the serial line through a TCP serial server (or the instrument
-// stand-in's shell), since Mono's SerialPort cannot open a pseudo-terminal.
+// A pseudo-terminal (e.g. one end of a socat pair standing for the cable) refuses the modem-line
+// ioctls of Mono's SerialPort: it is opened as a plain device.
 using System;
 using System.IO;
 using System.IO.Ports;
@@ -75,19 +75,26 @@ namespace Miroria.TASCommunications
 				int n = (int)CommPort;
 				device = Environment.GetEnvironmentVariable("TAS_COM" + n) ?? (Path.DirectorySeparatorChar == '\\' ? "COM" + n : "/dev/ttyS" + (n - 1));
 			}
-			if (commMode == CommModes.tasCommModeEther || device != null && device.Contains(":"))
+			if (commMode == CommModes.tasCommModeEther)
 			{
-				string[] address = device == null ? new[] { RemoteHostIpAddress, RemotePortNumber } : device.Split(':');
 				_tcp = new TcpClient();
-				_tcp.Connect(address[0], address[1] == "" ? (int)tasWnskPortNumers.tasWnskRemotePortNumber1 : int.Parse(address[1]));
+				_tcp.Connect(RemoteHostIpAddress, RemotePortNumber == "" ? (int)tasWnskPortNumers.tasWnskRemotePortNumber1 : int.Parse(RemotePortNumber));
 				_stream = _tcp.GetStream();
 			}
 			else if (device != null)
 			{
 				_serial = new SerialPort(device, (int)BitRate, (System.IO.Ports.Parity)((int)Parity - 1), (int)DataBits, (System.IO.Ports.StopBits)(int)StopBits);
 				_serial.ReadTimeout = 250;
-				_serial.Open();
-				_stream = _serial.BaseStream;
+				try
+				{
+					_serial.Open();
+					_stream = _serial.BaseStream;
+				}
+				catch (IOException) when (device.StartsWith("/"))
+				{
+					_serial = null;
+					_stream = new FileStream(device, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
+				}
 			}
 			else throw GPIBNotAvailable();
 			lock (_rx)
@@ -103,9 +110,11 @@ namespace Miroria.TASCommunications
 		public void closePort()
 		{
 			IsPortOpen = false;
+			Stream stream = _stream;
 			_stream = null;
 			if (_tcp != null) _tcp.Close();
 			if (_serial != null) _serial.Close();
+			else if (stream is FileStream) stream.Close();
 			_tcp = null;
 			_serial = null;
 			lock (_rx) Monitor.PulseAll(_rx);

@@ -2,7 +2,7 @@ Imports SR5500
 Imports SR5500.Tests.VB.Remote
 
 Namespace Jobs1
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class ChannelTests
         <Fact>
         Public Sub SetsLevelsAndBypassAndRefusesAnOutOfRangeLevel()
@@ -33,6 +33,31 @@ Namespace Jobs1
                 program.Type(view.txtbChPra1_1, "10")
                 Assert.Contains("range", program.CloseMessage())
                 Assert.Equal("-40", Program.Query("127.0.1.12", "chan1:pow?"))
+            End Using
+        End Sub
+
+        ''' <summary>The channel mode and crest factor set in the system configuration reach the unit.</summary>
+        <Fact>
+        Public Sub SystemConfigurationSetsTheChannelModeAndTheCrestFactor()
+            Using unit As New StandIn("127.0.1.20"), program As New Program("127.0.1.20")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                Assert.Equal("12", Program.Query("127.0.1.20", "chan2:npat?"))
+
+                program.Click("MenuConfigSystem")
+                Dim config As frmSystemConfig = program.WaitForForm(Of frmSystemConfig)()
+                program.Run(Sub()
+                                config.cmbChanConfigU1.SelectedIndex = config.cmbChanConfigU1.FindStringExact("Single")
+                                config.txtbcCh1CrestFacU1.Text = "18"
+                            End Sub)
+                program.Post(Sub() config.cmdOK.PerformClick())
+                Assert.Contains("The Channel Configuration was changed", program.Answer("OK"))
+                Program.WaitFor(Function() Not program.Run(Function() config.Visible), 30)
+                Assert.Equal("Single", MainMod.APIInterface.Parameter("FaderChanConfig", 0))
+                Program.WaitFor(Function() Program.Query("127.0.1.20", "chan1:cres?") = "18", 10)
+                ' The unit has forgotten its second channel: the query has no reply.
+                Assert.False(IsNumeric(Program.Query("127.0.1.20", "chan2:npat?")))
             End Using
         End Sub
     End Class

@@ -2,7 +2,7 @@ Imports SR5500
 Imports SR5500.Tests.VB.Remote
 
 Namespace Jobs1
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class ConnectTests
         <Fact>
         Public Sub ConnectsAndDisconnectsTwoUnits()

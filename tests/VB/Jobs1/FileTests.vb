@@ -4,7 +4,7 @@ Imports SR5500
 Imports SR5500.Tests.VB.Remote
 
 Namespace Jobs1
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class FileTests
 
         ''' <summary>Types a path into the program's open or save dialog and confirms it.</summary>

@@ -3,7 +3,7 @@ Imports SR5500.Tests.VB.Remote
 Imports SR5500.Tests.VB.GridControlTests.GridInput
 
 Namespace Jobs1
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class InterfererTests
 
         ''' <summary>Picks an entry of a validating list box as the user does.</summary>

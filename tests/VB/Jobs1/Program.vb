@@ -120,6 +120,20 @@ Namespace Jobs1
                        End Function)
         End Function
 
+        ''' <summary>Waits for the program's message box and presses its button with that text; returns the message.</summary>
+        Public Function Answer(ByVal button As String, Optional ByVal seconds As Integer = 30) As String
+            Dim message As Form = Nothing
+            WaitFor(Function()
+                        message = Run(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+                        Return message IsNot Nothing
+                    End Function, seconds)
+            Return Run(Function()
+                           Dim text As String = CStr(message.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(message))
+                           AllControls(message).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                           Return text
+                       End Function)
+        End Function
+
         ''' <summary>Closes the messages that come until none comes for the given time; returns their texts.</summary>
         Public Function CloseMessages(Optional ByVal seconds As Integer = 5) As String
             Dim text As String = ""
@@ -188,22 +202,21 @@ Namespace Jobs1
                                                 Form.Close()
                                             End Sub))
             End If
-            ' Closing may still ask something (a message box): it is answered Yes/OK, and noted.
-            Dim until As Date = Date.Now.AddSeconds(60)
-            While Not m_thread.Join(500) AndAlso Date.Now < until
-                Try
-                    Form.Invoke(New Action(Sub()
-                                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                                   If f IsNot Form AndAlso f.Visible Then
-                                                       IO.File.AppendAllText("/tmp/j1close.log", f.GetType().Name & ": " & f.Text & Texts(f) & vbLf)
-                                                       Dim answer As Button = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
-                                                       If answer IsNot Nothing Then answer.PerformClick() Else f.Close()
-                                                   End If
-                                               Next
-                                           End Sub))
-                Catch ex As Exception
-                End Try
-            End While
+            ' Closing may still ask something (a message box): it is answered Yes/OK on its own
+            ' thread, as the main window may be gone by then.
+            For i As Integer = 1 To 120
+                If m_thread.Join(500) Then Return
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If f IsNot Form AndAlso f.Visible AndAlso f.IsHandleCreated Then
+                        f.BeginInvoke(New Action(Sub()
+                                                     If Not f.Visible Then Return
+                                                     Dim answer As Button = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
+                                                     If answer IsNot Nothing Then answer.PerformClick() Else f.Close()
+                                                 End Sub))
+                    End If
+                Next
+            Next
+            Throw New TimeoutException("The program did not end; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'" & Texts(f))))
         End Sub
 
         Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)

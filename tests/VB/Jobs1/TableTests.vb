@@ -3,7 +3,7 @@ Imports SR5500.Tests.VB.Remote
 Imports SR5500.Tests.VB.GridControlTests.GridInput
 
 Namespace Jobs1
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class TableTests
 
         ''' <summary>Moves the grid's cursor to the cell with the arrow keys and activates it with a click.</summary>

@@ -8,7 +8,7 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 Namespace Jobs2
 
     ''' <summary>Job 11: the Configuration dialogs, against stand-ins on 127.0.1.37-127.0.1.44.</summary>
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class ConfigurationTests
 
         ''' <summary>The reply of the unit's shell (port 6000) to one command.</summary>
@@ -56,11 +56,39 @@ Namespace Jobs2
             End Using
         End Sub
 
-        ''' <summary>The unit's LAN settings are read and written over the serial line (COM1, mapped to the unit's shell).</summary>
+        ''' <summary>The correlation entered between the units' channels becomes the suite's matrix.</summary>
+        <Fact>
+        Public Sub CorrelationBetweenUnitsSetsTheSuitesMatrix()
+            Using unit1 As New StandIn("127.0.1.45"), unit2 As New StandIn("127.0.1.46"), program As New MainProgram(New String() {"127.0.1.45", "127.0.1.46"})
+                program.Click("MenuConfigCorrCoefUnits")
+                Dim correlation As frmCorCoefBetweenUnits = program.WaitForForm(Of frmCorCoefBetweenUnits)()
+                program.Run(Sub() correlation.txtbcCorCoefCh02Ch01.Text = "0.3")
+                program.Press(correlation.btnOK)
+                WaitFor(Function() Not program.Run(Function() correlation.Visible), 30)
+                Assert.Equal(New Double() {0.3, 0, 0, 0, 0, 0}, APIConv.StringToSuiteCorrCoefMatrix(MainMod.APIInterface.SuiteParamete("SuiteCorrCoefMatrix")).Take(6))
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' The unit's LAN settings are read and written over the serial line: a pseudo-terminal pair
+        ''' made by socat stands for the cable, one end the unit's serial device, the other COM1.
+        ''' </summary>
         <Fact>
         Public Sub CommunicationSettingsSetTheUnitsAddressOverSerial()
-            Environment.SetEnvironmentVariable("TAS_COM1", "127.0.1.39:6000")
-            Using unit As New StandIn("127.0.1.39"), program As New MainProgram(New String() {"127.0.1.39"})
+            Dim cable As String = Path.Combine(Path.GetTempPath(), "sr5500-cable-")
+            Using socat As Process = Process.Start("socat", "PTY,link=" & cable & "unit,raw,echo=0,ignoreeof PTY,link=" & cable & "com1,raw,echo=0,ignoreeof")
+                WaitFor(Function() File.Exists(cable & "unit") AndAlso File.Exists(cable & "com1"), 10)
+                Environment.SetEnvironmentVariable("TAS_COM1", cable & "com1")
+                Try
+                    SetAddressOverSerial(cable & "unit")
+                Finally
+                    socat.Kill()
+                End Try
+            End Using
+        End Sub
+
+        Private Shared Sub SetAddressOverSerial(ByVal unitDevice As String)
+            Using unit As New StandIn("127.0.1.39", "11111 INT " & unitDevice), program As New MainProgram(New String() {"127.0.1.39"})
                 program.Click("MenuConfigCommOpts")
                 Dim comm As frmCommunicationSettings = program.WaitForForm(Of frmCommunicationSettings)()
                 program.Press(comm.cmdTcpIpSetting)
@@ -69,7 +97,7 @@ Namespace Jobs2
                 program.Run(Sub() ipConfig.ipAddress.IPAddress = "127.0.1.42")
                 program.Press(ipConfig.cmdOK)
                 Assert.Equal("The TCP/IP settings of the SR5500 have been configured successfully.", program.CloseMessage(60))
-                Assert.Equal("""127.0.1.42""", Query("127.0.1.39", "comm:lan:ipad?").Replace("""", "").Insert(0, """") & """")
+                Assert.Equal("127.0.1.42", Query("127.0.1.39", "comm:lan:ipad?").Replace("""", ""))
                 program.Press(comm.cmdCancel)
                 WaitFor(Function() Not program.Run(Function() comm.Visible), 30)
             End Using

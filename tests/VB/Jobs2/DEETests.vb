@@ -8,7 +8,7 @@ Imports SR5500.Tests.VB.Remote
 
 Namespace Jobs2
 
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class DEETests
 
         ''' <summary>A state file (.ssx) of the unit's own settings with these output levels, one state each.</summary>

@@ -4,7 +4,7 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 
 Namespace Jobs2
 
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class DebugAndHelpTests
 
         ''' <summary>Job 12: with the debug password in the registry the Debug menu's windows show the unit's traffic and answer a raw command.</summary>
@@ -30,6 +30,8 @@ Namespace Jobs2
                 program.WaitForForm(Of frmTraceAllUnits)()
                 program.Click("MenuDebugRTTread")
                 program.WaitForForm(Of frmRTTread)()
+                program.Click("MenuDebugAPIFrontPanelUnit1")
+                WaitFor(Function() program.Run(Function() Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Visible AndAlso f.Text = "APIFrontPanel Unit1")), 30)
 
                 ' The stored ASA warning choices of the unit are cleared.
                 Dim mac As String = MainMod.APIInterface.Parameter("MACAddress", 0)

@@ -3,7 +3,7 @@ Imports SR5500.Tests.VB.Remote
 
 Namespace Jobs2
 
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class PlayerTests
 
         ''' <summary>Job 8: while the unit plays, its real-time data reaches the player's charts and the power displays.</summary>

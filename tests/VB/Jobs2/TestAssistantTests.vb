@@ -4,7 +4,7 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 
 Namespace Jobs2
 
-    <Collection("UltraLicense"), Trait("Category", "EndToEnd")>
+    <Collection("UltraLicense")>
     Public Class TestAssistantTests
 
         ''' <summary>Job 10: technology, equipment, band and channel chosen in the test assistant set the unit's carrier frequencies and, with a fading profile, its channel.</summary>

@@ -12,10 +12,11 @@ Namespace Remote
         Private ReadOnly m_process As Process
         Public ReadOnly Address As String
 
-        Public Sub New(ByVal address As String)
+        ''' <param name="arguments">The stand-in's further arguments (options, reference, serial device).</param>
+        Public Sub New(ByVal address As String, Optional ByVal arguments As String = "")
             Me.Address = address
             Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SR5500Instrument.exe")
-            Dim info As New ProcessStartInfo("mono", """" & exe & """ " & address)
+            Dim info As New ProcessStartInfo("mono", """" & exe & """ " & address & " " & arguments)
             info.UseShellExecute = False
             info.RedirectStandardOutput = True
             m_process = Process.Start(info)
