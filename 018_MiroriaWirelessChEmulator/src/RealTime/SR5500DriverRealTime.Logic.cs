@@ -130,7 +130,12 @@ namespace Miroria.WirelessChEmulator.RealTime
 					int length = r.ReadUInt16();
 					byte[] body = r.ReadBytes(length);
 					if (body.Length < length) throw new EndOfStreamException();
-					_reportingQueue.Enqueue(Parse(body));
+					int[] layout;
+					SR5500PeriodicReportingArgs packet = Parse(body, out layout);
+					// The program reads each channel's paths by the driver's layout: a packet that
+					// the unit sent before it had that layout is dropped.
+					if (!HasLayout(unit, layout)) continue;
+					_reportingQueue.Enqueue(packet);
 					_reportingSignal.Set();
 					if (hasGUIRespondedOnce) _gUISignal.WaitOne(packetTimeout);
 					else hasGUIRespondedOnce = _gUISignal.WaitOne(0);
@@ -146,13 +151,34 @@ namespace Miroria.WirelessChEmulator.RealTime
 			}
 		}
 
-		/// <summary>One packet (without its length) as the reporting arguments.</summary>
-		internal static SR5500PeriodicReportingArgs Parse(byte[] body)
+		/// <summary>True when the unit's channels have these numbers of paths.</summary>
+		static bool HasLayout(SR5500 unit, int[] layout)
+		{
+			try
+			{
+				if (unit._channels.Count != layout.Length) return false;
+				for (int c = 0; c < layout.Length; c++)
+					if (layout[c] >= 0 && unit._channels[c].NumPaths != layout[c]) return false;
+				return true;
+			}
+			catch (ArgumentOutOfRangeException)
+			{
+				return false; // the layout changed meanwhile
+			}
+		}
+
+		/// <summary>
+		/// One packet (without its length) as the reporting arguments; layout gets each channel's
+		/// number of paths (-1 when the packet has no samples).
+		/// </summary>
+		internal static SR5500PeriodicReportingArgs Parse(byte[] body, out int[] layout)
 		{
 			BinaryReader r = new BinaryReader(new MemoryStream(body));
 			ushort header = r.ReadUInt16();
 			int deeState = r.ReadInt32(), deeLoop = r.ReadInt32();
 			int channels = r.ReadByte(), numSamples = r.ReadByte();
+			layout = new int[channels];
+			for (int c = 0; c < channels; c++) layout[c] = -1;
 			ArrayList overload = new ArrayList(), input = new ArrayList(), output = new ArrayList();
 			ArrayList setInput = new ArrayList(), setOutput = new ArrayList(), intMode = new ArrayList(), intBW = new ArrayList(), cToI = new ArrayList();
 			ArrayList samples = new ArrayList();
@@ -179,7 +205,8 @@ namespace Miroria.WirelessChEmulator.RealTime
 				for (int c = 0, k = 0; c < channels; c++)
 				{
 					ArrayList paths = new ArrayList();
-					for (int p = r.ReadByte(); p > 0; p--, k++)
+					layout[c] = r.ReadByte();
+					for (int p = layout[c]; p > 0; p--, k++)
 					{
 						sample.Delays[k] = r.ReadInt32();
 						sample.Powers[k] = r.ReadUInt16();

@@ -216,7 +216,10 @@ Namespace Jobs1
                     End If
                 Next
             Next
-            Throw New TimeoutException("The program did not end; open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'" & Texts(f))))
+            Dim open As String = String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & " '" & f.Text & "'" & Texts(f)))
+            ' A program's thread left running takes the X events of the next program's windows.
+            m_thread.Abort()
+            Throw New TimeoutException("The program did not end; open: " & open)
         End Sub
 
         Private Shared Function AllControls(ByVal c As Control) As IEnumerable(Of Control)

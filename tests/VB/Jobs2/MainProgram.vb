@@ -208,7 +208,11 @@ Namespace Jobs2
                 Next
             Next
             ResetTraceWriters()
-            If Not ended Then Throw New TimeoutException("The program did not end; open: " & OpenWindows())
+            If ended Then Return
+            Dim open As String = OpenWindows()
+            ' A program's thread left running takes the X events of the next program's windows.
+            m_thread.Abort()
+            Throw New TimeoutException("The program did not end; open: " & open)
         End Sub
     End Class
 
