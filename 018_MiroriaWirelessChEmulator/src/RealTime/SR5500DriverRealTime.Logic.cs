@@ -88,10 +88,14 @@ namespace Miroria.WirelessChEmulator.RealTime
 			set { Store(RangeCheckType.SR5500_RTIsPDPReportingEnabled, value); }
 		}
 
-		/// <summary>Opens the connection to the unit's real-time port and starts reading packets.</summary>
+		/// <summary>
+		/// Opens the connection to the unit's real-time port and starts reading packets; packets
+		/// left from before (perhaps of another channel layout) are dropped.
+		/// </summary>
 		internal void Start()
 		{
 			Stop();
+			_reportingQueue.Clear();
 			repClient = new TcpClient();
 			repClient.Connect(Unit.Comm.IPAddress, RealTimePort);
 			packetTimeout = (int)(BaseSamplingPeriod * 1000 * NumSamplesPerPacket) + 500;

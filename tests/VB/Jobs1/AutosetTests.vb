@@ -11,7 +11,7 @@ Namespace Jobs1
                 program.CloseMessages()
                 Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
                 ' The signal that the test bench feeds to channel 1.
-                Program.Query("127.0.1.18", "sim:chan1:sig -17")
+                unit.Query("sim:chan1:sig -17")
 
                 program.Post(Sub() program.Form.cmdCh1Autoset.PerformClick())
                 Dim progress As frmProgress = program.WaitForForm(Of frmProgress)()

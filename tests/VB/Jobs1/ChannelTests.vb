@@ -12,14 +12,14 @@ Namespace Jobs1
                 Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
 
                 program.Type(program.Form.txtCh1SetOutput, "-30")
-                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:pow?") = "-30", 10)
+                Program.WaitFor(Function() unit.Query("chan1:pow?") = "-30", 10)
                 program.Type(program.Form.txtCh1SetInput, "-12")
-                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:ipow?") = "-12", 10)
+                Program.WaitFor(Function() unit.Query("chan1:ipow?") = "-12", 10)
                 Assert.Equal("-12.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
 
                 program.Type(program.Form.txtCh1SetOutput, "99")
                 Assert.Contains("Value 99 is not in range", program.CloseMessage())
-                Assert.Equal("-30", Program.Query("127.0.1.12", "chan1:pow?"))
+                Assert.Equal("-30", unit.Query("chan1:pow?"))
 
                 program.Run(Sub() program.Form.cmdCh1Bypass.PerformClick())
                 Assert.Equal("True", MainMod.APIInterface.ChannelParameter("ChanBypassed", 0, 0))
@@ -29,10 +29,10 @@ Namespace Jobs1
                 Dim view As frmViewSystemMode = program.WaitForForm(Of frmViewSystemMode)()
                 program.Run(Sub() view.rbnChPra1.Checked = True)
                 program.Type(view.txtbChPra1_1, "-40")
-                Program.WaitFor(Function() Program.Query("127.0.1.12", "chan1:pow?") = "-40", 10)
+                Program.WaitFor(Function() unit.Query("chan1:pow?") = "-40", 10)
                 program.Type(view.txtbChPra1_1, "10")
                 Assert.Contains("range", program.CloseMessage())
-                Assert.Equal("-40", Program.Query("127.0.1.12", "chan1:pow?"))
+                Assert.Equal("-40", unit.Query("chan1:pow?"))
             End Using
         End Sub
 
@@ -43,7 +43,7 @@ Namespace Jobs1
                 program.Click("MenuExecuteConnect")
                 program.CloseMessages()
                 Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
-                Assert.Equal("12", Program.Query("127.0.1.20", "chan2:npat?"))
+                Assert.Equal("12", unit.Query("chan2:npat?"))
 
                 program.Click("MenuConfigSystem")
                 Dim config As frmSystemConfig = program.WaitForForm(Of frmSystemConfig)()
@@ -55,9 +55,9 @@ Namespace Jobs1
                 Assert.Contains("The Channel Configuration was changed", program.Answer("OK"))
                 Program.WaitFor(Function() Not program.Run(Function() config.Visible), 30)
                 Assert.Equal("Single", MainMod.APIInterface.Parameter("FaderChanConfig", 0))
-                Program.WaitFor(Function() Program.Query("127.0.1.20", "chan1:cres?") = "18", 10)
+                Program.WaitFor(Function() unit.Query("chan1:cres?") = "18", 10)
                 ' The unit has forgotten its second channel: the query has no reply.
-                Assert.False(IsNumeric(Program.Query("127.0.1.20", "chan2:npat?")))
+                Assert.False(IsNumeric(unit.Query("chan2:npat?")))
             End Using
         End Sub
     End Class

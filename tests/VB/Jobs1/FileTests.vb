@@ -32,7 +32,7 @@ Namespace Jobs1
                     program.CloseMessages()
                     Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
                     program.Type(program.Form.txtCh1SetOutput, "-45")
-                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") = "-45", 10)
+                    Program.WaitFor(Function() unit.Query("chan1:pow?") = "-45", 10)
 
                     program.Click("MenuFileSaveAs")
                     Answer(program, program.Form.fdlgSaveSettings, file)
@@ -43,12 +43,12 @@ Namespace Jobs1
                     program.Click("MenuFileNew")
                     program.AssertNoMessage()
                     Program.WaitFor(Function() OutputLevel() <> -45, 30)
-                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") <> "-45", 10)
+                    Program.WaitFor(Function() unit.Query("chan1:pow?") <> "-45", 10)
 
                     program.Click("menuRecentFile1")
                     program.AssertNoMessage()
                     Program.WaitFor(Function() OutputLevel() = -45, 30)
-                    Program.WaitFor(Function() Program.Query("127.0.1.19", "chan1:pow?") = "-45", 10)
+                    Program.WaitFor(Function() unit.Query("chan1:pow?") = "-45", 10)
 
                     program.Type(program.Form.txtCh1SetOutput, "-50")
                     program.ClickAndWait("MenuFileSave")

@@ -25,10 +25,10 @@ Namespace Jobs1
 
                 Pick(program, view.cmbInterferer, "AWGN")
                 program.AssertNoMessage()
-                Program.WaitFor(Function() Program.Query("127.0.1.15", "chan1:int:mode?") <> "0", 10)
+                Program.WaitFor(Function() unit.Query("chan1:int:mode?") <> "0", 10)
                 program.Type(view.txtRatio, "12")
                 program.AssertNoMessage()
-                Program.WaitFor(Function() Program.Query("127.0.1.15", "chan1:int:ctoi?") = "12", 10)
+                Program.WaitFor(Function() unit.Query("chan1:int:ctoi?") = "12", 10)
                 Dim bandwidth As String = program.Run(Function() CStr(view.cmbAWGNBW.Items(view.cmbAWGNBW.Items.Count - 1)))
                 Pick(program, view.cmbAWGNBW, bandwidth)
                 program.AssertNoMessage()

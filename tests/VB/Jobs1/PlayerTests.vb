@@ -5,8 +5,8 @@ Namespace Jobs1
     <Collection("UltraLicense")>
     Public Class PlayerTests
 
-        Private Shared Function States(ByVal ParamArray units As String()) As String
-            Return String.Join(",", units.Select(Function(u) Program.Query(u, "emul:stat?")))
+        Private Shared Function States(ByVal ParamArray units As StandIn()) As String
+            Return String.Join(",", units.Select(Function(u) u.Query("emul:stat?")))
         End Function
 
         <Fact>
@@ -18,18 +18,18 @@ Namespace Jobs1
 
                 program.ClickAndWait("MenuExecutePlay")
                 program.AssertNoMessage()
-                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PLAY,PLAY", 10)
+                Program.WaitFor(Function() States(unit1, unit2) = "PLAY,PLAY", 10)
                 Assert.Equal("Playing", program.Run(Function() program.Form.txtPlayerStatus.Text))
                 program.ClickAndWait("MenuExecutePause")
-                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PAUSE,PAUSE", 10)
+                Program.WaitFor(Function() States(unit1, unit2) = "PAUSE,PAUSE", 10)
                 Assert.Equal("Paused", program.Run(Function() program.Form.txtPlayerStatus.Text))
                 program.ClickAndWait("MenuExecuteStop")
-                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "STOP,STOP", 10)
+                Program.WaitFor(Function() States(unit1, unit2) = "STOP,STOP", 10)
                 Assert.Equal("Stopped", program.Run(Function() program.Form.txtPlayerStatus.Text))
 
                 ' A new carrier frequency stops the emulation (EmulationStopped).
                 program.ClickAndWait("MenuExecutePlay")
-                Program.WaitFor(Function() States("127.0.1.16", "127.0.1.17") = "PLAY,PLAY", 10)
+                Program.WaitFor(Function() States(unit1, unit2) = "PLAY,PLAY", 10)
                 program.Post(Sub() program.Form.cmdCh1Adjust.PerformClick())
                 Dim carrier As frmAdjustCarrier = program.WaitForForm(Of frmAdjustCarrier)()
                 program.Post(Sub()
@@ -40,7 +40,7 @@ Namespace Jobs1
                 program.AssertNoMessage()
                 Program.WaitFor(Function() Not program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(carrier)), 10)
                 Assert.Equal("Stopped", program.Run(Function() program.Form.txtPlayerStatus.Text))
-                Assert.Equal("STOP,STOP", States("127.0.1.16", "127.0.1.17"))
+                Assert.Equal("STOP,STOP", States(unit1, unit2))
                 Assert.Equal(1000.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanCarrierFreq", 0, -1)))
             End Using
         End Sub

@@ -33,18 +33,11 @@ Namespace Jobs1
             End Using
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
             ' A new process starts with the main window counted as open and the units' trace writers
-            ' in place and
-            ' their files closed; an earlier program in this test process left them otherwise.
+            ' in place and their files closed; an earlier program in this test process left them
+            ' otherwise.
             MainMod.IsMainFormOpen = True
             MainMod.MainForm = Nothing
-            For Each writers As String In {"m_objTraceWriter", "m_objCommLogWriter"}
-                Dim slots As Array = CType(GetType(Utilities).GetField(writers, BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Array)
-                For i As Integer = 0 To slots.Length - 1
-                    Dim writer As clsMyTextWriter = CType(GetType(Utilities).GetField(writers & "Unit" & (i + 1), BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), clsMyTextWriter)
-                    writer.StopTraceToFile()
-                    slots.SetValue(writer, i)
-                Next
-            Next
+            Jobs2.MainProgram.ResetTraceWriters()
             m_thread = New Thread(Sub()
                                       Try
                                           MainMod.Main(New String() {"-ami", "Jobs1"})
@@ -144,24 +137,6 @@ Namespace Jobs1
             Catch ex As TimeoutException
             End Try
             Return text
-        End Function
-
-        ''' <summary>Asks the unit's shell (port 6000) a query of its own and returns the reply line.</summary>
-        Public Shared Function Query(ByVal address As String, ByVal command As String) As String
-            Using client As New System.Net.Sockets.TcpClient(address, 6000)
-                client.ReceiveTimeout = 10000
-                Dim stream As System.Net.Sockets.NetworkStream = client.GetStream()
-                Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(command & vbCr)
-                stream.Write(bytes, 0, bytes.Length)
-                Dim received As String = ""
-                Dim buffer(4095) As Byte
-                ' The prompt, the echo, the reply and the prompt again.
-                While received.Split(New String() {"SR5500> "}, StringSplitOptions.None).Length < 3
-                    received &= System.Text.Encoding.ASCII.GetString(buffer, 0, stream.Read(buffer, 0, buffer.Length))
-                End While
-                Dim lines As String() = received.Split(New String() {vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
-                Return lines(lines.Length - 2).Trim()
-            End Using
         End Function
 
         ''' <summary>Types a value into a validating text box and presses Enter; returns at once.</summary>

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net.Sockets
 Imports Microsoft.Win32
 Imports SR5500
 Imports SR5500.Tests.VB.Remote
@@ -7,26 +6,9 @@ Imports SR5500.Tests.VB.Jobs2.MainProgram
 
 Namespace Jobs2
 
-    ''' <summary>Job 11: the Configuration dialogs, against stand-ins on 127.0.1.37-127.0.1.44.</summary>
+    ''' <summary>Job 11: the Configuration dialogs, against stand-ins on 127.0.1.37-127.0.1.46.</summary>
     <Collection("UltraLicense")>
     Public Class ConfigurationTests
-
-        ''' <summary>The reply of the unit's shell (port 6000) to one command.</summary>
-        Friend Shared Function Query(ByVal address As String, ByVal command As String) As String
-            Using client As New TcpClient(address, 6000), reader As New StreamReader(client.GetStream())
-                Dim shell As String = ""
-                Dim buffer(4095) As Char
-                For Each line As String In New String() {"", command & vbCrLf}
-                    Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes(line)
-                    client.GetStream().Write(bytes, 0, bytes.Length)
-                    shell = ""
-                    Do
-                        shell &= New String(buffer, 0, reader.Read(buffer, 0, buffer.Length))
-                    Loop Until shell.EndsWith("SR5500> ")
-                Next
-                Return shell.Substring(command.Length, shell.Length - command.Length - 8).Trim()
-            End Using
-        End Function
 
         <Fact>
         Public Sub SystemConfigurationSetsTheUnitsTheirAddressesSyncAndCorrelation()
@@ -97,7 +79,7 @@ Namespace Jobs2
                 program.Run(Sub() ipConfig.ipAddress.IPAddress = "127.0.1.42")
                 program.Press(ipConfig.cmdOK)
                 Assert.Equal("The TCP/IP settings of the SR5500 have been configured successfully.", program.CloseMessage(60))
-                Assert.Equal("127.0.1.42", Query("127.0.1.39", "comm:lan:ipad?").Replace("""", ""))
+                Assert.Equal("127.0.1.42", unit.Query("comm:lan:ipad?").Replace("""", ""))
                 program.Press(comm.cmdCancel)
                 WaitFor(Function() Not program.Run(Function() comm.Visible), 30)
             End Using

@@ -164,7 +164,7 @@ Namespace Jobs2
         ' The program runs once a process: on exit it drops its trace writers and leaves their
         ' files to the end of the process. A new process would have them again, so the next
         ' program started in this test process gets them back, closed.
-        Private Shared Sub ResetTraceWriters()
+        Friend Shared Sub ResetTraceWriters()
             For Each kind As String In New String() {"m_objTraceWriter", "m_objCommLogWriter"}
                 Dim slots As Array = CType(GetType(Utilities).GetField(kind, BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), Array)
                 For i As Integer = 0 To slots.Length - 1
