@@ -71,25 +71,58 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		/// <summary>
-		/// A new matrix of NumCorrElements coefficients that CorrRange accepts. Each unit's own element (C12, C34, ...) goes to that unit.
+		/// A new matrix of NumCorrElements coefficients that CorrRange accepts. In suite-based
+		/// correlation the units' channels then get the coefficients that realise it (sendTaps).
 		/// </summary>
 		public override double[] CorrMatrix
 		{
 			set
 			{
-				SR5500Suite suite = (SR5500Suite)_upPtr;
 				if (value.Length != NumCorrElements)
 					throw new MiroriaException("The correlation matrix needs " + NumCorrElements + " elements; " + value.Length + " were given.");
 				CorrRange(value);
 				_corrMatrix = (double[])value.Clone();
 				_suiteCorrValid = true;
-				if (_suiteVsInstrType != SuiteCorrelType.SuiteBased) return;
-				int[] own = { 0, 5, 14, 27 };
-				for (int u = 0; u < suite._units.Count && u < own.Length; u++)
+				sendTaps();
+			}
+		}
+
+		/// <summary>
+		/// In suite-based correlation, realises a valid matrix (p as CorrRange left it). The branches
+		/// are the counted units' channels in suite order. The first two share sources 1 and 2
+		/// symmetrically (a); branch j of the later ones mixes the branches before it by the weights
+		/// calc_vector gives and its own source j+1 by the share violation leaves (groups b to k).
+		/// Each branch's taps become its channel's coefficients on the eight sources (chanN:ccof1..8).
+		/// </summary>
+		internal void sendTaps()
+		{
+			if (!_suiteCorrValid || _suiteVsInstrType != SuiteCorrelType.SuiteBased) return;
+			SR5500Suite suite = (SR5500Suite)_upPtr;
+			double[][] groups = { b, c, f, g, h, k };
+			numBranches = Branches(_corrMatrix.Length);
+			a[0] = (Math.Sqrt(1 + p[0, 1]) + Math.Sqrt(1 - p[0, 1])) / 2;
+			a[1] = (Math.Sqrt(1 + p[0, 1]) - Math.Sqrt(1 - p[0, 1])) / 2;
+			for (int j = 2; j < numBranches; j++)
+			{
+				double entered = p[j - 1, j];
+				solve_rv(j - 1, j);
+				p[j - 1, j] = entered;
+				calc_vector(j, groups[j - 2]);
+				groups[j - 2][j] = Math.Sqrt(Math.Max(0, violation(groups[j - 2], p)));
+			}
+			build_single_layer_coefficients();
+			int branch = 0;
+			for (int u = 0; u < suite._units.Count; u++)
+			{
+				SR5500 unit = (SR5500)suite._units[u];
+				if (u > 0 && !unit.IsActiveInSuite) continue;
+				for (int ch = 0; ch < unit._channels.Count && ch < 2 && branch < numBranches; ch++, branch++)
 				{
-					SR5500 unit = (SR5500)suite._units[u];
-					if (unit.IsActiveInSuite && unit.NumChannels == 2 && own[u] < value.Length)
-						((DriverFunction.SR5500DriverCorrelation)unit._correlation).CorrelationVec = new double[] { value[own[u]] };
+					// Group m (branch m, or branches 0 and 1 for m = 1) starts at tap m(m+1)/2 - 1.
+					int m = Math.Max(branch, 1);
+					double[] row = new double[8];
+					for (int s = 0; s <= m; s++) row[s] = taps[m * (m + 1) / 2 - 1 + (branch == 1 ? 1 - s : s)];
+					unit._channels[ch].CorrCoeff = row;
 				}
 			}
 		}

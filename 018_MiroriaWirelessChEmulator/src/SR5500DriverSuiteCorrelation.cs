@@ -887,11 +887,12 @@ namespace Miroria.WirelessChEmulator
 
         /// <summary>
         /// The matrix is valid when the suite is in sync and its coefficients can be realised
-        /// together (see IsRealizable).
+        /// together (see IsRealizable); the units then get the coefficients that realise it.
         /// </summary>
         internal void calcIsSuiteCorrValid()
         {
             _suiteCorrValid = NumCorrElements > 0 && _corrMatrix != null && _corrMatrix.Length == NumCorrElements && IsRealizable(_corrMatrix);
+            sendTaps();
         }
 	}
 }
