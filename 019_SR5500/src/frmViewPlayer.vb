@@ -204,6 +204,11 @@ Public Class frmViewPlayer
 
     End Sub
 
+    ' Mono raises Activated, but never Enter, when frmMain.SwitchView shows this MDI child.
+    Private Sub PlayerForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then PlayerForm_Enter(sender, e)
+    End Sub
+
     'This function is called by other functions on this file in order to set the left/right tabs according to the ChannelConfigMode
     Private Sub setTabs()
         Dim objConfigMode As clsHardwareManager.ChannelConfigModes
