@@ -25,7 +25,7 @@ Public Class ParamTableCell
         ' The names the table view uses for the same editors.
         StaticText = DisplayOnly
         EditText = TextBox
-        DialogBox = DisplayButton
+        DialogBox = ComboBoxButton
         CurrentValueText = DisplayButton
     End Enum
 

@@ -75,6 +75,24 @@ Namespace Jobs1
         End Sub
 
         <Fact>
+        Public Sub ThePathModulationTypeIsChosenInTheTable()
+            Using unit As New StandIn("127.0.1.55"), program As New Program("127.0.1.55")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.ClickAndWait("MenuViewTable")
+                Dim view As frmViewTable = program.WaitForForm(Of frmViewTable)()
+
+                Assert.True(program.Run(Function() view.GridCh1.CellHidden(2, 8)))
+                PickCell(program, view.GridCh1, 2, 1, "Rician")
+                program.AssertNoMessage()
+                Assert.Equal("Rician", MainMod.APIInterface.PathParameter("PathStatus", 1, 0, 0))
+                Assert.False(program.Run(Function() view.GridCh1.CellHidden(2, 8)))
+                Program.WaitFor(Function() unit.Query("chan1:path2:mod?") = "3", 10)
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub TableDialogsAndTheSummaryViewSetTheChannel()
             Using unit As New StandIn("127.0.1.14"), program As New Program("127.0.1.14")
                 program.Click("MenuExecuteConnect")
