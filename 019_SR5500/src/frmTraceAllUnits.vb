@@ -74,7 +74,7 @@ Public Class frmTraceAllUnits
         Top = Screen.PrimaryScreen.Bounds.Height - 24 - Height - 112
     End Sub
 
-    Private Sub cboTraceLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboTraceLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboTraceLevel.SelectedIndexChanged
         ' The indexes follow the order the items are added in Load: 0 is Low, 1 is Medium, 2 is
         ' High.
         Select Case cboTraceLevel.SelectedIndex
@@ -90,7 +90,7 @@ Public Class frmTraceAllUnits
         End Select
     End Sub
 
-    Private Sub chkTopMost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkTopMost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkTopMost.Click
         If (chkTopMost.CheckState = CheckState.Checked) Then
             Me.TopMost = True
 
@@ -122,7 +122,7 @@ Public Class frmTraceAllUnits
 
     End Sub
 
-    Private Sub chkErr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkErr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkErr.Click
         If m_bDisableEvents Then
             Exit Sub
         End If

@@ -73,7 +73,17 @@ Public Class frmUpgrade
                 Exit Sub
             End If
             Directory.CreateDirectory(FTP_ROOT_PATH)
-            File.Copy(txtFile.Text, Path.Combine(FTP_ROOT_PATH, Path.GetFileName(txtFile.Text)), True)
+            If Path.DirectorySeparatorChar = "\"c Then
+                File.Copy(txtFile.Text, Path.Combine(FTP_ROOT_PATH, Path.GetFileName(txtFile.Text)), True)
+            Else
+                ' Under Mono FTP_ROOT_PATH is one folder of that name in the working folder, the one
+                ' FwBackup fills. MONO_IOMAP makes folders of the backslashes in a file to be created,
+                ' but not in File.Move's target: the file is copied beside that folder and moved in.
+                Dim sTarget As String = FTP_ROOT_PATH & "/" & Path.GetFileName(txtFile.Text)
+                File.Copy(txtFile.Text, Path.GetFileName(sTarget) & ".part", True)
+                File.Delete(sTarget)
+                File.Move(Path.GetFileName(sTarget) & ".part", sTarget)
+            End If
             For iUnit As Integer = 0 To NumberOfUnits - 1
                 If m_HardwareManager.IsConnected(iUnit) Then
                     m_HardwareManager.APIInterface.EnqueueAndSendCmd("res:ftp:host """ & IPOfThisMachine & """,""anonymous"",""anonymous""", iUnit)

@@ -1,3 +1,4 @@
+Imports System.IO
 Imports SR5500
 Imports SR5500.Tests.VB.Remote
 Imports SR5500.Tests.VB.Jobs2.MainProgram
@@ -64,6 +65,53 @@ Namespace Jobs2
                 Assert.Contains("could not be found", program.CloseMessage())
                 program.Run(Sub() upgrade.Close())
             End Using
+        End Sub
+
+        ''' <summary>Driver Trace All Units: the trace level chosen in its box is the program's trace level, and "On Top" is taken off.</summary>
+        <Fact>
+        Public Sub DriverTraceAllUnitsSetsTheTraceLevel()
+            Using unit As New StandIn("127.0.1.65"), program As New MainProgram(New String() {"127.0.1.65"}, "DEBUG")
+                program.Click("MenuDebugDriverTraceAllUnits")
+                Dim trace As frmTraceAllUnits = program.WaitForForm(Of frmTraceAllUnits)()
+                program.Run(Sub() Choose(trace.cboTraceLevel, "High"))
+                Assert.Equal(Utilities.TraceLevels.High, Utilities.TraceLevel)
+                program.Run(Sub() Choose(trace.cboTraceLevel, "Low"))
+                Assert.Equal(Utilities.TraceLevels.Low, Utilities.TraceLevel)
+                program.Run(Sub() Raise(trace.chkTopMost, "OnClick", EventArgs.Empty))
+                Assert.False(program.Run(Function() trace.TopMost))
+            End Using
+        End Sub
+
+        ''' <summary>The firmware upgrade puts the user's file in the firmware folder that FwBackup fills (in the working folder here) and points the unit at this PC.</summary>
+        <Fact>
+        Public Sub FirmwareUpgradePlacesTheFileAndPointsTheUnitAtThisPC()
+            Dim work As String = Path.Combine(Path.GetTempPath(), "upgrade_" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(work)
+            Dim before As String = Environment.CurrentDirectory
+            Environment.CurrentDirectory = work
+            Try
+                File.WriteAllText(Path.Combine(work, "PM5500_9_99.bin"), "firmware 9.99")
+                Using unit As New StandIn("127.0.1.66"), program As New MainProgram(New String() {"127.0.1.66"})
+                    program.Connect()
+                    program.Click("MenuFileUpgrade")
+                    Dim upgrade As frmUpgrade = program.WaitForForm(Of frmUpgrade)()
+                    program.Run(Sub() upgrade.Controls.OfType(Of TextBox)().Single().Text = Path.Combine(work, "PM5500_9_99.bin"))
+                    program.Press(program.Run(Function() upgrade.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Upgrade")))
+                    Assert.Contains("placed on this PC's FTP server", program.CloseMessage())
+                    Assert.Equal(IPUtilities.getListOfIPs()(0), unit.Query("res:ftp:host?"))
+                End Using
+                ' The folder's name holds backslashes here, which MONO_IOMAP would map: the shell reads it.
+                Dim psi As New ProcessStartInfo("sh", "-c ""cat C*/PM5500_9_99.bin""")
+                psi.WorkingDirectory = work
+                psi.UseShellExecute = False
+                psi.RedirectStandardOutput = True
+                Using p = Process.Start(psi)
+                    Assert.Equal("firmware 9.99", p.StandardOutput.ReadToEnd())
+                End Using
+            Finally
+                Environment.CurrentDirectory = before
+                Process.Start("rm", "-rf """ & work & """").WaitForExit()
+            End Try
         End Sub
 
     End Class
