@@ -17,7 +17,7 @@
 //   err?                        oldest error "<code>,"<text>"", or 0,"No error"
 //   syst:opt?                   option flag string
 //   syst:vers? / syst:date?     firmware version / its release date ("Mon YYYY")
-//   syst:mod?                   module versions
+//   syst:mod?                   module versions, "<module>-<version> " each (a space ends each)
 //   syst:mac?                   MAC address
 //   syst:ref?                   10 MHz reference in use: INT or EXT, as started
 //   supp:pass "<pw>"            no password is ever accepted: error -221,"Invalid ASA password"
@@ -221,7 +221,7 @@ namespace SR5500Instrument
 				case "syst:opt": return _options;
 				case "syst:vers": return "1.30.02";
 				case "syst:date": return "Mar 2006";
-				case "syst:mod": return "DSP 1.04,FPGA 2.11,RF 1.02";
+				case "syst:mod": return "DSP-1.04 FPGA-2.11 RF-1.02 ";
 				case "syst:ref": return _reference;
 				case "syst:mac":
 					byte[] b = _address.GetAddressBytes();

@@ -87,6 +87,9 @@ namespace Miroria.TASCommunications
 				_serial.ReadTimeout = 250;
 				try
 				{
+					// Mono's SerialPort keeps a device that it refuses open: a pseudo-terminal, whose
+					// modem lines it can't set, is not given to it.
+					if (PseudoTerminal(device)) throw new IOException(device + " is a pseudo-terminal.");
 					_serial.Open();
 					_stream = _serial.BaseStream;
 				}
@@ -105,6 +108,15 @@ namespace Miroria.TASCommunications
 			IsPortOpen = true;
 			Stream stream = _stream;
 			new Thread(() => Receive(stream)) { IsBackground = true, Name = "TAS receive" }.Start();
+		}
+
+		[DllImport("libc")]
+		private static extern IntPtr realpath(string path, StringBuilder resolved);
+
+		private static bool PseudoTerminal(string device)
+		{
+			StringBuilder target = new StringBuilder(4096);
+			return device.StartsWith("/") && realpath(device, target) != IntPtr.Zero && target.ToString().StartsWith("/dev/pts/");
 		}
 
 		public void closePort()
@@ -181,13 +193,28 @@ namespace Miroria.TASCommunications
 			return at + RespTerm.Length;
 		}
 
+		[StructLayout(LayoutKind.Sequential)]
+		private struct PollFd { public int fd; public short events, revents; }
+
+		[DllImport("libc")]
+		private static extern int poll(ref PollFd fd, uint count, int timeout);
+
 		private void Receive(Stream stream)
 		{
 			byte[] buffer = new byte[4096];
 			int count = buffer.Length;
+			// Under Mono closing a device opened as a FileStream neither ends a Read waiting on it nor
+			// closes the device until that Read returns: the reader waits for data (POLLIN) at most
+			// 250 ms at a time, and reads only while its stream is the open port's.
+			PollFd device = new PollFd { fd = stream is FileStream ? (int)((FileStream)stream).SafeFileHandle.DangerousGetHandle() : -1, events = 1 };
 			while (count > 0)
 			{
-				try { count = stream.Read(buffer, 0, buffer.Length); }
+				try
+				{
+					if (stream != _stream) count = 0;
+					else if (device.fd < 0 || poll(ref device, 1, 250) != 0) count = stream.Read(buffer, 0, buffer.Length);
+					else continue;
+				}
 				catch (TimeoutException) { continue; }
 				catch (Exception) { count = 0; }
 				lock (_rx)

@@ -42,10 +42,15 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             get { return (double)Get(RangeCheckType.SR5500_IntBandwidth); }
             set
             {
-                if (value < (double)Channel.Param(RangeCheckType.SR5500_ChanReceiverBW).CurrValue)
+                double receiver = (double)Channel.Param(RangeCheckType.SR5500_ChanReceiverBW).CurrValue;
+                if (value < receiver)
                 {
-                    RangeListContainer range = _rangeChecker._ranges[RangeCheckType.SR5500_IntBandwidth] as RangeListContainer;
-                    throw new PropOutOfRangeException("The interferer bandwidth must not be below the receiver bandwidth", "Bandwidth", value.ToString(CultureInfo.InvariantCulture), range);
+                    // The parameter name, the value, and the interferer bandwidths that are not below
+                    // the receiver bandwidth, of which the message tells.
+                    RangeListContainer range = new RangeListContainer();
+                    foreach (RangeContainer r in (_rangeChecker._ranges[RangeCheckType.SR5500_IntBandwidth] as RangeListContainer).List)
+                        if (Convert.ToDouble(r.MaxVal) >= receiver) range.Add(r.MinVal, r.MaxVal);
+                    throw new PropOutOfRangeException("Bandwidth", value, value.ToString(CultureInfo.InvariantCulture), range);
                 }
                 SR5500.StoreParam(Param(RangeCheckType.SR5500_IntBandwidth), value, _rangeChecker);
                 UpdateCtoIRange(true);
