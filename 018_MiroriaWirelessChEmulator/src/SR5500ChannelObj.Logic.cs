@@ -90,7 +90,7 @@ namespace Miroria.WirelessChEmulator
 				{
 					RangeListContainer r = new RangeListContainer();
 					r.Add(-32.0, max);
-					throw new PropOutOfRangeException("ChanInputLevel out of range for the crest factor", "ChanInputLevel", value.ToString(CultureInfo.InvariantCulture), r);
+					throw new PropOutOfRangeException("ChanInputLevel", value, value.ToString(CultureInfo.InvariantCulture), r);
 				}
 				Set(RangeCheckType.SR5500_ChanInputLvl, value);
 			}

@@ -105,7 +105,7 @@ namespace Miroria.WirelessChEmulator
 			if (ampl >= 0 && ampl <= max) return;
 			RangeListContainer range = new RangeListContainer();
 			range.Add(0.0, max);
-			throw new PropOutOfRangeException("Sliding delay amplitude out of range for the delay", "DelayOscAmpl", ampl.ToString(CultureInfo.InvariantCulture), range);
+			throw new PropOutOfRangeException("DelayOscAmpl", ampl, ampl.ToString(CultureInfo.InvariantCulture), range);
 		}
 
 		public override double DelayOscFreq
@@ -128,7 +128,7 @@ namespace Miroria.WirelessChEmulator
 				{
 					RangeListContainer range = new RangeListContainer();
 					range.Add(-max, max);
-					throw new PropOutOfRangeException("Velocity out of range for the carrier frequency", "FadingDoppVelocity", value.ToString(CultureInfo.InvariantCulture), range);
+					throw new PropOutOfRangeException("FadingDoppVelocity", value, value.ToString(CultureInfo.InvariantCulture), range);
 				}
 				SR5500.StoreParam(Param(RangeCheckType.SR5500_PathFadDoppVelocity), value, _pathrangechecker);
 				UpdateDoppler(false);
@@ -189,7 +189,7 @@ namespace Miroria.WirelessChEmulator
 				{
 					RangeListContainer range = new RangeListContainer();
 					range.Add(-limit, limit);
-					throw new PropOutOfRangeException("Frequency shift out of range for the Doppler frequency", "FadingFreqShift", value.ToString(CultureInfo.InvariantCulture), range);
+					throw new PropOutOfRangeException("FadingFreqShift", value, value.ToString(CultureInfo.InvariantCulture), range);
 				}
 				Set(RangeCheckType.SR5500_PathFreqShift, value);
 			}

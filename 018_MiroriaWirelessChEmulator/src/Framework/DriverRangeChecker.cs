@@ -463,7 +463,7 @@ namespace Miroria.WirelessChEmulator.Framework
 			double v = Convert.ToDouble(obj);
 			foreach (RangeContainer rc in r.List)
 				if (v >= Convert.ToDouble(rc.MinVal) && v <= Convert.ToDouble(rc.MaxVal)) return;
-			throw new PropOutOfRangeException(type.ToString() + " out of range", type.ToString(), Convert.ToString(obj), r);
+			throw new PropOutOfRangeException(type.ToString(), obj, Convert.ToString(obj), r);
 		}
 }
 
