@@ -16,6 +16,13 @@ Partial Public Class frmMain
 
 #Region "Close Form"
 
+    ''' <summary>
+    ''' Mono's Close validates every control of the closing window, the views' included; Windows
+    ''' validates only the one with the focus.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
 
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 

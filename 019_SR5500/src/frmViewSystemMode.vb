@@ -336,4 +336,13 @@ Partial Public Class frmViewSystemMode
     Private m_Bugflag As Boolean
 #End Region
 
+    ''' <summary>
+    ''' Mono's Close validates every control of the closing form; Windows validates only the one
+    ''' with the focus, which Mono validates as the view leaves the main window. A box the user
+    ''' never touched (a channel 2 box after a change to single channel mode) is not validated.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
+
 End Class

@@ -76,6 +76,15 @@ Public Class frmViewTable
         Me.pnlCh1.Enabled = Not bLocked
         Me.pnlCh2.Enabled = Not bLocked
     End Sub
+
+    ''' <summary>
+    ''' Mono's Close validates every control of the closing form; Windows validates only the one
+    ''' with the focus, which Mono validates as the view leaves the main window. A box the user
+    ''' never touched (a channel 2 box after a change to single channel mode) is not validated.
+    ''' </summary>
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
 #End Region
 
 #Region "private methods"

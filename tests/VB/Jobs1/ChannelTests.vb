@@ -60,5 +60,29 @@ Namespace Jobs1
                 Assert.False(IsNumeric(unit.Query("chan2:npat?")))
             End Using
         End Sub
+
+        ''' <summary>After a change to single channel mode the views close without touching the channel 2 that is gone.</summary>
+        <Fact>
+        Public Sub ViewsSwitchInSingleChannelMode()
+            Using unit As New StandIn("127.0.1.60"), program As New Program("127.0.1.60")
+                program.Click("MenuExecuteConnect")
+                program.CloseMessages()
+                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.ClickAndWait("MenuViewInstrumentMode")
+                program.Click("MenuConfigSystem")
+                Dim config As frmSystemConfig = program.WaitForForm(Of frmSystemConfig)()
+                program.Run(Sub() config.cmbChanConfigU1.SelectedIndex = config.cmbChanConfigU1.FindStringExact("Single"))
+                program.Post(Sub() config.cmdOK.PerformClick())
+                program.Answer("OK")
+                program.AssertNoMessage()
+
+                For Each view As String In New String() {"MenuViewTable", "MenuViewInstrumentMode"}
+                    program.ClickAndWait(view)
+                    program.AssertNoMessage()
+                    Assert.Equal(view, program.Run(Function() program.Form.sCurrenView()))
+                    Assert.True(program.Run(Function() program.Form.CurrentChild.Visible))
+                Next
+            End Using
+        End Sub
     End Class
 End Namespace
