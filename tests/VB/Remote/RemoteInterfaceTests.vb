@@ -129,8 +129,10 @@ Namespace Remote
         <Fact>
         Public Sub ApiPanelButtonOpensTheFrontPanel()
             Dim button As Button = m_remote.Form.Controls.OfType(Of Button)().Single(Function(b) b.Name = "btnAPIPanel")
+            ' A panel that an earlier test's program opened without an owner may still be listed.
+            Dim before As Form() = Application.OpenForms.OfType(Of API_viewer.API_viewer_Form)().ToArray()
             m_remote.Form.Invoke(New MethodInvoker(AddressOf button.PerformClick))
-            Dim panel As Form = Application.OpenForms.OfType(Of API_viewer.API_viewer_Form)().Single()
+            Dim panel As Form = Application.OpenForms.OfType(Of API_viewer.API_viewer_Form)().Except(before).Single()
             panel.Invoke(New MethodInvoker(AddressOf panel.Close))
         End Sub
 
