@@ -81,23 +81,16 @@ namespace Miroria.TASCommunications
 				_tcp.Connect(RemoteHostIpAddress, RemotePortNumber == "" ? (int)tasWnskPortNumers.tasWnskRemotePortNumber1 : int.Parse(RemotePortNumber));
 				_stream = _tcp.GetStream();
 			}
+			else if (PseudoTerminal(device))
+				// Mono's SerialPort can't set a pseudo-terminal's modem lines and keeps the device it
+				// refuses open: a pseudo-terminal is opened as a plain device.
+				_stream = new FileStream(device, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
 			else if (device != null)
 			{
 				_serial = new SerialPort(device, (int)BitRate, (System.IO.Ports.Parity)((int)Parity - 1), (int)DataBits, (System.IO.Ports.StopBits)(int)StopBits);
 				_serial.ReadTimeout = 250;
-				try
-				{
-					// Mono's SerialPort keeps a device that it refuses open: a pseudo-terminal, whose
-					// modem lines it can't set, is not given to it.
-					if (PseudoTerminal(device)) throw new IOException(device + " is a pseudo-terminal.");
-					_serial.Open();
-					_stream = _serial.BaseStream;
-				}
-				catch (IOException) when (device.StartsWith("/"))
-				{
-					_serial = null;
-					_stream = new FileStream(device, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
-				}
+				_serial.Open();
+				_stream = _serial.BaseStream;
 			}
 			else throw GPIBNotAvailable();
 			lock (_rx)
@@ -116,7 +109,7 @@ namespace Miroria.TASCommunications
 		private static bool PseudoTerminal(string device)
 		{
 			StringBuilder target = new StringBuilder(4096);
-			return device.StartsWith("/") && realpath(device, target) != IntPtr.Zero && target.ToString().StartsWith("/dev/pts/");
+			return device != null && device.StartsWith("/") && realpath(device, target) != IntPtr.Zero && target.ToString().StartsWith("/dev/pts/");
 		}
 
 		public void closePort()

@@ -7,9 +7,7 @@ Namespace Jobs1
         <Fact>
         Public Sub AutosetShowsItsProgressAndTheMeasuredLevels()
             Using unit As New StandIn("127.0.1.18"), program As New Program("127.0.1.18")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 ' The signal that the test bench feeds to channel 1.
                 unit.Query("sim:chan1:sig -17")
 

@@ -7,9 +7,7 @@ Namespace Jobs1
         <Fact>
         Public Sub SetsLevelsAndBypassAndRefusesAnOutOfRangeLevel()
             Using unit As New StandIn("127.0.1.12"), program As New Program("127.0.1.12")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
 
                 program.Type(program.Form.txtCh1SetOutput, "-30")
                 Program.WaitFor(Function() unit.Query("chan1:pow?") = "-30", 10)
@@ -40,9 +38,7 @@ Namespace Jobs1
         <Fact>
         Public Sub SystemConfigurationSetsTheChannelModeAndTheCrestFactor()
             Using unit As New StandIn("127.0.1.20"), program As New Program("127.0.1.20")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 Assert.Equal("12", unit.Query("chan2:npat?"))
 
                 program.Click("MenuConfigSystem")
@@ -65,9 +61,7 @@ Namespace Jobs1
         <Fact>
         Public Sub ViewsSwitchInSingleChannelMode()
             Using unit As New StandIn("127.0.1.60"), program As New Program("127.0.1.60")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 program.ClickAndWait("MenuViewInstrumentMode")
                 program.Click("MenuConfigSystem")
                 Dim config As frmSystemConfig = program.WaitForForm(Of frmSystemConfig)()

@@ -28,9 +28,7 @@ Namespace Jobs1
             Dim file As String = Path.Combine(folder, "setup.wce")
             Try
                 Using unit As New StandIn("127.0.1.19"), program As New Program("127.0.1.19")
-                    program.Click("MenuExecuteConnect")
-                    program.CloseMessages()
-                    Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                    program.Connect()
                     program.Type(program.Form.txtCh1SetOutput, "-45")
                     Program.WaitFor(Function() unit.Query("chan1:pow?") = "-45", 10)
 

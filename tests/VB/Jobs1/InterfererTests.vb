@@ -17,9 +17,7 @@ Namespace Jobs1
         <Fact>
         Public Sub ModeRatioAndBandwidthReachTheUnit()
             Using unit As New StandIn("127.0.1.15"), program As New Program("127.0.1.15")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 program.ClickAndWait("MenuViewInterference")
                 Dim view As frmViewInterferer = program.WaitForForm(Of frmViewInterferer)()
 

@@ -12,9 +12,7 @@ Namespace Jobs1
         <Fact>
         Public Sub PlaysPausesAndStopsAllUnitsAndShowsAStopByTheProgram()
             Using unit1 As New StandIn("127.0.1.16"), unit2 As New StandIn("127.0.1.17"), program As New Program("127.0.1.16", "127.0.1.17")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
 
                 program.ClickAndWait("MenuExecutePlay")
                 program.AssertNoMessage()

@@ -77,6 +77,13 @@ Namespace Jobs1
             Form.BeginInvoke(a)
         End Sub
 
+        ''' <summary>Execute > Connect, its messages closed, until the status bar reads Connected.</summary>
+        Public Sub Connect()
+            Click("MenuExecuteConnect")
+            CloseMessages()
+            WaitFor(Function() StatusPanel(7) = "Status: Connected", 30)
+        End Sub
+
         ''' <summary>Clicks a menu tool as the toolbar does; returns at once, as the tool may open a modal dialog.</summary>
         Public Sub Click(ByVal key As String)
             Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)

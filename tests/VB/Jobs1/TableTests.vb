@@ -49,9 +49,7 @@ Namespace Jobs1
         <Fact>
         Public Sub PathEditsInTheTableReachTheUnit()
             Using unit As New StandIn("127.0.1.13"), program As New Program("127.0.1.13")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 program.ClickAndWait("MenuViewTable")
                 Dim view As frmViewTable = program.WaitForForm(Of frmViewTable)()
 
@@ -77,9 +75,7 @@ Namespace Jobs1
         <Fact>
         Public Sub ThePathModulationTypeIsChosenInTheTable()
             Using unit As New StandIn("127.0.1.55"), program As New Program("127.0.1.55")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 program.ClickAndWait("MenuViewTable")
                 Dim view As frmViewTable = program.WaitForForm(Of frmViewTable)()
 
@@ -95,9 +91,7 @@ Namespace Jobs1
         <Fact>
         Public Sub TableDialogsAndTheSummaryViewSetTheChannel()
             Using unit As New StandIn("127.0.1.14"), program As New Program("127.0.1.14")
-                program.Click("MenuExecuteConnect")
-                program.CloseMessages()
-                Program.WaitFor(Function() program.StatusPanel(7) = "Status: Connected", 30)
+                program.Connect()
                 program.ClickAndWait("MenuViewTable")
                 Dim view As frmViewTable = program.WaitForForm(Of frmViewTable)()
 
