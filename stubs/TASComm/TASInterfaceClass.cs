@@ -46,7 +46,7 @@ namespace Miroria.TASCommunications
 		public string CmdTerm { get; set; } = "\r\n";
 		/// <summary>Ends each response; the instrument's prompt.</summary>
 		public string RespTerm { get; set; } = "";
-		/// <summary>Strips the echoed command, the terminator and the line ends around the reply.</summary>
+		/// <summary>Strips the echoed command, the terminator and the line ends around the reply (and the rest of a prompt before it); spaces that end the reply stay.</summary>
 		public bool RemoveExtraChar { get; set; }
 		public bool IsPortOpen { get; private set; }
 		public bool Busy { get; private set; }
@@ -162,7 +162,7 @@ namespace Miroria.TASCommunications
 						reply = reply.Substring(0, reply.Length - RespTerm.Length).TrimStart();
 						string echo = TASTransactionClass.Latin1(request).Trim();
 						if (echo.Length > 0 && reply.StartsWith(echo, StringComparison.Ordinal)) reply = reply.Substring(echo.Length);
-						reply = reply.Trim();
+						reply = reply.TrimStart().TrimEnd('\r', '\n');
 					}
 					trans.SetResponse(reply);
 				}

@@ -139,6 +139,10 @@ Namespace Jobs2
                 Dim options As frmInstrumentOptions = program.WaitForForm(Of frmInstrumentOptions)()
                 WaitFor(Function() program.Run(Function() options.gridInstrOpts.CellText(1, 1)) = "127.0.1.41", 30)
                 Assert.Equal("Not Available", program.Run(Function() options.gridInstrOpts.CellText(3, 1)))
+                ' The module versions come as the unit sends them, a space after each: one " - " line each.
+                Assert.EndsWith("RF-1.02 ", CStr(api.Parameter("FaderModuleVersion", 0)))
+                program.Press(options.btnModuleVerU1)
+                Assert.Equal("SR5500 Module-Versions-Report :" & vbCr & " - DSP-1.04" & vbCr & " - FPGA-2.11" & vbCr & " - RF-1.02" & vbCr, program.CloseMessage())
                 program.Press(options.btnClose)
 
                 program.Click("DebugMenuMultiMeasurement")

@@ -333,7 +333,7 @@ namespace Miroria.Communication
 
 		/// <summary>
 		/// The reply without the echo of the command and without the prompt and line ends around
-		/// it.
+		/// it; spaces that end the reply are the unit's and stay.
 		/// </summary>
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
 		public virtual string ExtractResponse(string sendVal, string recvVal)
@@ -341,9 +341,9 @@ namespace Miroria.Communication
 			if (recvVal == null) return null;
 			string r = recvVal;
 			if (InstrumentPrompt != null && r.EndsWith(InstrumentPrompt)) r = r.Substring(0, r.Length - InstrumentPrompt.Length);
-			r = r.Trim(' ', '\r', '\n');
+			r = r.TrimStart(' ', '\r', '\n');
 			if (sendVal != null && r.StartsWith(sendVal.Trim())) r = r.Substring(sendVal.Trim().Length);
-			return r.Trim(' ', '\r', '\n');
+			return r.TrimStart(' ', '\r', '\n').TrimEnd('\r', '\n');
 		}
 
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
