@@ -265,6 +265,12 @@ Partial Public Class frmMain
         btnPause.Location = New Point(fraPlayback.Width - 136, statusY)
         btnStop.Location = New Point(fraPlayback.Width - 80, statusY)
 
+        ' Mono draws no line of a label's text that its client area can't hold whole (Windows clips it).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            txtPlayerStatus.Height = txtPlayerStatus.PreferredHeight
+            txtElapsedTime.Height = txtElapsedTime.PreferredHeight
+        End If
+
         statusY = rfraPlaybackW.Top + CInt(rfraPlaybackW.Height / 2) - CInt(txtPlayerStatus.Height / 2)
 
         txtPlayerStatus.Location = New Point(fraPlayback.Width - 192 - PLAYER_PANEL_HEIGHT - txtPlayerStatus.Width, statusY)

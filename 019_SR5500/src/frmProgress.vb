@@ -95,6 +95,11 @@ Public Class frmProgress
         Dim ErrorList As ArrayList
         Dim MiroriaEx As MiroriaException
         Dim Status2 As Miroria.WirelessChEmulator.DriverFunction.CommandStatusType
+        ' The driver reports from its timer thread; the form changes and closes on its own thread.
+        If InvokeRequired Then
+            BeginInvoke(New clsHardwareManager.AutoSetProgressUpdateEventHandler(AddressOf m_HardwareManager_AutoSetProgressUpdate), sender, args)
+            Exit Sub
+        End If
 		If m_bDisableEvents Then Exit Sub
 		'Display the appropriate message in the progress bar component
 		With args

@@ -15,6 +15,8 @@ Namespace Jobs1
                 Dim progress As frmProgress = program.WaitForForm(Of frmProgress)()
                 Assert.Equal("Channel 1 Autoset Status", program.Run(Function() progress.Text))
                 Program.WaitFor(Function() Not program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(progress)), 30)
+                ' The window closed on its own thread: its X window is gone too.
+                Assert.False(program.Run(Function() progress.IsHandleCreated))
                 program.AssertNoMessage()
                 Assert.Equal(-17.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanSetInputLevel", 0, 0)))
                 Assert.Equal("-17.00", program.Run(Function() program.Form.txtCh1SetInput.Text))

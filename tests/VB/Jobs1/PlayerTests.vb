@@ -18,6 +18,12 @@ Namespace Jobs1
                 program.AssertNoMessage()
                 Program.WaitFor(Function() States(unit1, unit2) = "PLAY,PLAY", 10)
                 Assert.Equal("Playing", program.Run(Function() program.Form.txtPlayerStatus.Text))
+                ' The box shows its text: drawn to a bitmap, it holds pixels of its text colour.
+                Dim box As Label = program.Form.txtPlayerStatus
+                Using drawn As New Bitmap(box.Width, box.Height)
+                    program.Run(Sub() box.DrawToBitmap(drawn, New Rectangle(Point.Empty, box.Size)))
+                    Assert.True(Enumerable.Range(0, drawn.Width * drawn.Height).Any(Function(i) drawn.GetPixel(i Mod drawn.Width, i \ drawn.Width).ToArgb() = box.ForeColor.ToArgb()))
+                End Using
                 program.ClickAndWait("MenuExecutePause")
                 Program.WaitFor(Function() States(unit1, unit2) = "PAUSE,PAUSE", 10)
                 Assert.Equal("Paused", program.Run(Function() program.Form.txtPlayerStatus.Text))
