@@ -95,8 +95,8 @@ namespace Miroria.WirelessChEmulator
         Envelope = 1,
         Component = 2,
         // The names the callers use for the members above.
-        MuTx = Envelope,
-        SigmaTx = Component,
+        MuTx = Component,
+        SigmaTx = Envelope,
         Use_Cor_Value_Chan_1_and_2 = Envelope,
     }
 
@@ -274,8 +274,8 @@ namespace Miroria.WirelessChEmulator
         Envelope = 0,
         Component = 1,
         // The names the callers use for the members above.
-        Transmit = Envelope,
-        Power = Component,
+        Transmit = Component,
+        Power = Envelope,
     }
 
     public enum SuiteCorrelType

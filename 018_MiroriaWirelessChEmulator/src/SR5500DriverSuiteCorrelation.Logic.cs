@@ -17,43 +17,32 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		/// <summary>
-		/// Checks the coefficients column by column: each must lie in the range that the ones
-		/// before it leave (solve_rv; the first of each column may take 0..1). The first one
-		/// outside gives ArrayElemOutOfRangeException with its range; else the last element's
-		/// range is returned.
+		/// Checks the leading coefficients of the matrix column by column: each must lie in the
+		/// range that the ones before it leave (solve_rv; the first of each column may take 0..1).
+		/// The first one outside gives ArrayElemOutOfRangeException with its range; else the range
+		/// that the next element may take given them is returned.
 		/// </summary>
 		public override RangeContainer CorrRange(double[] corrMatrix)
 		{
-			int branches = Branches(corrMatrix.Length);
-			for (int j = 1; j < branches; j++)
-				for (int i = 0; i < j; i++)
+			for (int idx = 0; ; idx++)
+			{
+				int j = Branches(idx + 1) - 1, i = idx - j * (j - 1) / 2;
+				double lo = 0.0, hi = 1.0;
+				if (i > 0)
 				{
-					double c = corrMatrix[j * (j - 1) / 2 + i];
-					p[i, j] = _compVsEnvMode == SuiteCorrelMode.Envelope ? Math.Sqrt(c) : c;
+					solve_rv(i, j);
+					lo = Math.Round(Math.Min(pij1, pij2), 3);
+					hi = Math.Round(Math.Max(pij1, pij2), 3);
 				}
-			RangeContainer last = null;
-			for (int j = 1; j < branches; j++)
-				for (int i = 0; i < j; i++)
+				if (idx == corrMatrix.Length) return new RangeContainer(lo, hi);
+				if (corrMatrix[idx] < lo || corrMatrix[idx] > hi)
 				{
-					int idx = j * (j - 1) / 2 + i;
-					double lo = 0.0, hi = 1.0;
-					if (i > 0)
-					{
-						double entered = p[i, j];
-						solve_rv(i, j);
-						p[i, j] = entered;
-						lo = Math.Round(Math.Min(pij1, pij2), 3);
-						hi = Math.Round(Math.Max(pij1, pij2), 3);
-					}
-					if (corrMatrix[idx] < lo || corrMatrix[idx] > hi)
-					{
-						RangeListContainer range = new RangeListContainer();
-						range.Add(lo, hi);
-						throw new ArrayElemOutOfRangeException("Correlation matrix element " + idx + " is out of the range the elements before it allow", idx, range);
-					}
-					last = new RangeContainer(lo, hi);
+					RangeListContainer range = new RangeListContainer();
+					range.Add(lo, hi);
+					throw new ArrayElemOutOfRangeException("Correlation matrix element " + idx + " is out of the range the elements before it allow", idx, range);
 				}
-			return last;
+				p[i, j] = _compVsEnvMode == SuiteCorrelMode.Envelope ? Math.Sqrt(corrMatrix[idx]) : corrMatrix[idx];
+			}
 		}
 
 		/// <summary>Whether the coefficients can be realised together (CorrRange finds none out of range).</summary>

@@ -7,6 +7,11 @@ Imports SR5500
 <Collection("UltraLicense")>
 Public Class APIInterfaceTests
 
+    ' Each test builds the program's objects anew: the trace logs that an earlier one opened are closed first.
+    Public Sub New()
+        Jobs2.MainProgram.ResetTraceWriters()
+    End Sub
+
     <Fact>
     Public Sub WritesAndReadsAChannelParameter()
         Dim api As New APIInterface
@@ -18,6 +23,37 @@ Public Class APIInterfaceTests
 
         Assert.True(api.WasValid)
         Assert.Equal(-45.0, CDbl(api.ChannelParameter("ChanSetOutputLevel", 0, 0)))
+    End Sub
+
+    ''' <summary>
+    ''' The correlation dialog asks, for the box after those typed, the range that the matrix's
+    ''' leading elements (packed column by column) leave it; a value outside is refused by index.
+    ''' </summary>
+    <Fact>
+    Public Sub SuiteCorrelationRangeIsTheNextElementsGivenTheOnesBefore()
+        Dim api As New APIInterface
+        MainMod.APIInterface = api
+        api.SuiteParamete("SuiteCorrMode") = "Component"
+        Dim minVals() As Double = Nothing, maxVals() As Double = Nothing
+        ' U1Ch2-U1Ch1 0.9 and U2Ch1-U1Ch1 0.8 leave U2Ch1-U1Ch2 0.72 ± √((1 - 0.81)(1 - 0.64)).
+        Assert.Null(api.GetSuiteParameterRanges("SuiteCorrCoefMatrix", minVals, maxVals, New Double() {0.9, 0.8}))
+        Assert.Equal(0.72 - Math.Sqrt(0.19 * 0.36), minVals(0), 3)
+        Assert.Equal(0.72 + Math.Sqrt(0.19 * 0.36), maxVals(0), 3)
+        ' The first of the next column may take 0 to 1.
+        Assert.Null(api.GetSuiteParameterRanges("SuiteCorrCoefMatrix", minVals, maxVals, New Double() {0.9, 0.8, 0.7}))
+        Assert.Equal(New Double() {0, 1}, New Double() {minVals(0), maxVals(0)})
+        Assert.StartsWith("Index=2EndIndex", api.GetSuiteParameterRanges("SuiteCorrCoefMatrix", minVals, maxVals, New Double() {0.9, 0.8, 0.3}))
+    End Sub
+
+    ''' <summary>The mode chosen by its label is the mode the driver runs, for the suite and for a unit.</summary>
+    <Fact>
+    Public Sub TheComponentChoiceRunsTheDriversComponentMode()
+        Dim api As New APIInterface
+        MainMod.APIInterface = api
+        api.SuiteParamete("SuiteCorrMode") = "Component"
+        Assert.Equal(Miroria.WirelessChEmulator.SuiteCorrelMode.Component, api.API.SuiteCorrelation.CorrMode)
+        api.CorrParameter("ChansCorrMode", -1, 0) = "Component"
+        Assert.Equal(Miroria.WirelessChEmulator.CorrModeType.Component, api.API.Unit(0).Correlation.RayleighCorrMode)
     End Sub
 
 End Class
