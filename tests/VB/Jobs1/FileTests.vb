@@ -11,10 +11,12 @@ Namespace Jobs1
         Private Shared Sub Answer(ByVal program As Program, ByVal dialog As FileDialog, ByVal path As String)
             Dim field As FieldInfo = GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic)
             Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
-            program.Run(Sub()
-                            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
-                            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
-                        End Sub)
+            ' The click doesn't wait: a message that it may bring would hold the call; the dialog's end is waited for.
+            program.Post(Sub()
+                             CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
+                             CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                         End Sub)
+            Program.WaitFor(Function() Not program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
         End Sub
 
         Private Shared Function OutputLevel() As Double
@@ -23,9 +25,9 @@ Namespace Jobs1
 
         <Fact>
         Public Sub SavedSettingsComeBackFromTheFileAndTheRecentList()
-            Dim folder As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N"))
-            Directory.CreateDirectory(folder)
-            Dim file As String = Path.Combine(folder, "setup.wce")
+            ' In the temporary folder itself: Mono's file dialogs start in the folder of the last file,
+            ' and one that is gone makes them refuse every name.
+            Dim file As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N") & ".wce")
             Try
                 Using unit As New StandIn("127.0.1.19"), program As New Program("127.0.1.19")
                     program.Connect()
@@ -59,7 +61,7 @@ Namespace Jobs1
                     Program.WaitFor(Function() OutputLevel() = -50, 30)
                 End Using
             Finally
-                Directory.Delete(folder, True)
+                System.IO.File.Delete(file)
             End Try
         End Sub
     End Class

@@ -20,7 +20,7 @@ Namespace Jobs1
         Public ReadOnly Form As frmMain
 
         Public Sub New(ByVal ParamArray unitIPs As String())
-            Registry.LocalMachine.DeleteSubKeyTree(KEY, False)
+            Jobs2.MainProgram.DeleteSettings(KEY)
             Using root As RegistryKey = Registry.LocalMachine.CreateSubKey(KEY)
                 ' Units run unsynchronized: with "Synchronize All" the start asks the driver to sync
                 ' units that are not connected yet, which it refuses with a message.
@@ -65,11 +65,11 @@ Namespace Jobs1
         End Function
 
         Public Function Run(Of T)(ByVal f As Func(Of T)) As T
-            Return CType(MainMod.MainForm.Invoke(f), T)
+            Return CType(Jobs2.MainProgram.Await(MainMod.MainForm, f), T)
         End Function
 
         Public Sub Run(ByVal a As Action)
-            Form.Invoke(a)
+            Jobs2.MainProgram.Await(Form, a)
         End Sub
 
         ''' <summary>Runs a on the program's window thread without waiting (a may open a modal dialog).</summary>

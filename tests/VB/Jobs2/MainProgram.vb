@@ -25,7 +25,7 @@ Namespace Jobs2
 
         ''' <summary>Starts the program with these unit addresses (unit 1 first) and debug password.</summary>
         Public Sub New(ByVal unitIPs As String(), Optional ByVal debugPassword As String = "")
-            Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Miroria Communications\SR5500_" & RegistryName, False)
+            DeleteSettings("SOFTWARE\Miroria Communications\SR5500_" & RegistryName)
             Using root As RegistryKey = Settings()
                 root.CreateSubKey("Number of Units").SetValue("Number Of Available Units", CStr(unitIPs.Length))
                 root.CreateSubKey("Software Configuration").SetValue("Debug Password", debugPassword)
@@ -57,14 +57,36 @@ Namespace Jobs2
             Form = MainMod.MainForm
         End Sub
 
+        ''' <summary>
+        ''' Deletes a program's registry key. Mono writes a key's values to disk a few seconds after an
+        ''' earlier program set them, which may bring back a subkey while the tree is deleted: it is tried again.
+        ''' </summary>
+        Friend Shared Sub DeleteSettings(ByVal key As String)
+            For attempt As Integer = 1 To 10
+                Try
+                    Registry.LocalMachine.DeleteSubKeyTree(key, False)
+                    Return
+                Catch ex As InvalidOperationException When attempt < 10
+                    Thread.Sleep(1000)
+                End Try
+            Next
+        End Sub
+
         ''' <summary>Runs f on the program's window thread.</summary>
         Public Function Run(Of T)(ByVal f As Func(Of T)) As T
-            Return CType(MainMod.MainForm.Invoke(f), T)
+            Return CType(Await(MainMod.MainForm, f), T)
         End Function
 
         Public Sub Run(ByVal a As Action)
-            Form.Invoke(a)
+            Await(Form, a)
         End Sub
+
+        ''' <summary>Runs d on the window's thread and waits a minute at most: a message that d brings up holds it.</summary>
+        Friend Shared Function Await(ByVal window As Control, ByVal d As [Delegate]) As Object
+            Dim done As IAsyncResult = window.BeginInvoke(d)
+            If Not done.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("The window's thread did not answer in a minute; open: " & OpenWindows())
+            Return window.EndInvoke(done)
+        End Function
 
         ''' <summary>Clicks a menu tool, as the toolbar does; returns at once (the tool may open a modal dialog).</summary>
         Public Sub Click(ByVal key As String)
@@ -86,8 +108,15 @@ Namespace Jobs2
                         Return dialog IsNot Nothing
                     End Function, 30)
             Run(Sub()
-                    dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir")).Text = file
-                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                    Dim name As ComboBox = dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir"))
+                    Dim open As Button = dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open")
+                    ' Mono's dialog refuses every name while the folder it remembers is gone: it goes
+                    ' to the file's folder first. The click that picks the file doesn't wait, as a
+                    ' message it may bring would hold this call.
+                    name.Text = System.IO.Path.GetDirectoryName(file)
+                    open.PerformClick()
+                    name.Text = file
+                    dialog.BeginInvoke(New Action(AddressOf open.PerformClick))
                 End Sub)
         End Sub
 
