@@ -336,7 +336,19 @@ Public Class Utilities
     ''' starts a fresh thread.
     ''' </summary>
     Private Shared Sub startCoupledParamMessageThread()
-        m_frmCoupledParamMessage.ShowDialog(MainForm)
+        Try
+            m_frmCoupledParamMessage.ShowDialog(MainForm)
+        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono's X11 driver lets each thread's loop take the X events of any window, and one of
+            ' the main window's taken while it repaints can end this modal loop. The log stays up:
+            ' a loop of this thread runs it until it is closed.
+            Do While m_frmCoupledParamMessage IsNot Nothing AndAlso m_frmCoupledParamMessage.Visible
+                Try
+                    Application.Run(m_frmCoupledParamMessage)
+                Catch exAgain As Exception
+                End Try
+            Loop
+        End Try
         Try
             m_frmCoupledParamMessage = Nothing
             CoupledParamMessageThread.Abort()
