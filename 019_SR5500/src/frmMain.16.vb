@@ -291,7 +291,15 @@ Partial Public Class frmMain
         ' The second argument is 5 minus the unit count, so 4 units pass 1 and 1 unit passes 4.
         m_ProgressBar = New frmProgressBar_Friend(iDuration, 5 - NumberOfUnits)
         ' ShowDialog blocks the calling thread until the dialog closes.
-        m_ProgressBar.ShowDialog() ' supports a thread "Start()" - that will get  "Suspend()" and resume ... works good (and has an informer)
+        Try
+            m_ProgressBar.ShowDialog() ' supports a thread "Start()" - that will get  "Suspend()" and resume ... works good (and has an informer)
+        Catch ex As Exception
+            ' Under Mono this window thread shares the X connection with the main window's thread,
+            ' and its message loop can fail in the driver (a changed or missing invalid-area list)
+            ' while the main window repaints, leaving the main window disabled. The dialog then
+            ' ends as on completion, which enables the main window again.
+            m_ProgressBar.DialogResult = DialogResult.OK
+        End Try
         If m_ProgressBar.DialogResult = DialogResult.OK Then
             m_ProgressBar.Dispose()
             ' The value is reset only after an OK close, so the next run's increasing-only check

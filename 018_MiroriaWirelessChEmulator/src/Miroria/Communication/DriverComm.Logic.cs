@@ -1,13 +1,14 @@
 namespace Miroria.Communication
 {
 	using System;
+	using System.Threading;
 	using Miroria.WirelessChEmulator.Errors;
 
 	public partial class DriverComm
 	{
 		/// <summary>
 		/// One transaction with the unit; a unit that does not answer in time or has gone gives
-		/// CommFailedException.
+		/// CommFailedException; an abort of the calling thread passes as it is.
 		/// </summary>
 		private T Transact<T>(Func<T> transaction, string cmd)
 		{
@@ -16,8 +17,11 @@ namespace Miroria.Communication
 			{
 				return transaction();
 			}
-			catch (Exception e)
+			catch (Exception e) when (!(e is ThreadAbortException))
 			{
+				// Under Mono an abort that breaks off the socket call comes as that call's error, with
+				// the abort left pending: the abort is raised here.
+				if ((Thread.CurrentThread.ThreadState & ThreadState.AbortRequested) != 0) Thread.CurrentThread.Abort();
 				Trace("Failed: " + e.Message);
 				throw new CommFailedException(Module.GetCommFailureName(10) + " (" + _ipAddr + ", " + cmd + "): " + e.Message, e);
 			}
