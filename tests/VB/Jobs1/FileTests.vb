@@ -11,10 +11,12 @@ Namespace Jobs1
         Private Shared Sub Answer(ByVal program As Program, ByVal dialog As FileDialog, ByVal path As String)
             Dim field As FieldInfo = GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic)
             Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
-            program.Run(Sub()
-                            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
-                            CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
-                        End Sub)
+            ' The click doesn't wait: a message that it may bring would hold the call; the dialog's end is waited for.
+            program.Post(Sub()
+                             CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
+                             CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                         End Sub)
+            Program.WaitFor(Function() Not program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
         End Sub
 
         Private Shared Function OutputLevel() As Double

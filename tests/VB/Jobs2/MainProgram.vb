@@ -108,8 +108,15 @@ Namespace Jobs2
                         Return dialog IsNot Nothing
                     End Function, 30)
             Run(Sub()
-                    dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir")).Text = file
-                    dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                    Dim name As ComboBox = dialog.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso Not c.GetType().Name.StartsWith("Dir"))
+                    Dim open As Button = dialog.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open")
+                    ' Mono's dialog refuses every name while the folder it remembers is gone: it goes
+                    ' to the file's folder first. The click that picks the file doesn't wait, as a
+                    ' message it may bring would hold this call.
+                    name.Text = System.IO.Path.GetDirectoryName(file)
+                    open.PerformClick()
+                    name.Text = file
+                    dialog.BeginInvoke(New Action(AddressOf open.PerformClick))
                 End Sub)
         End Sub
 
