@@ -11,10 +11,18 @@ Namespace Jobs1
         Private Shared Sub Answer(ByVal program As Program, ByVal dialog As FileDialog, ByVal path As String)
             Dim field As FieldInfo = GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic)
             Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
-            ' The click doesn't wait: a message that it may bring would hold the call; the dialog's end is waited for.
+            Dim name As ComboBox = program.Run(Function() CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox))
+            Dim open As Button = program.Run(Function() CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button))
+            ' Mono's dialog refuses every name while the folder it remembers is gone: it goes to the
+            ' file's folder first. The click that picks the file doesn't wait: a message that it may
+            ' bring would hold the call; the dialog's end is waited for.
+            program.Run(Sub()
+                            name.Text = System.IO.Path.GetDirectoryName(path)
+                            open.PerformClick()
+                        End Sub)
             program.Post(Sub()
-                             CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox).Text = path
-                             CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button).PerformClick()
+                             name.Text = path
+                             open.PerformClick()
                          End Sub)
             Program.WaitFor(Function() Not program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
         End Sub
@@ -25,8 +33,6 @@ Namespace Jobs1
 
         <Fact>
         Public Sub SavedSettingsComeBackFromTheFileAndTheRecentList()
-            ' In the temporary folder itself: Mono's file dialogs start in the folder of the last file,
-            ' and one that is gone makes them refuse every name.
             Dim file As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N") & ".wce")
             Try
                 Using unit As New StandIn("127.0.1.19"), program As New Program("127.0.1.19")
