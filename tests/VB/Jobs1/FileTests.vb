@@ -13,13 +13,11 @@ Namespace Jobs1
             Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
             Dim name As ComboBox = program.Run(Function() CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ComboBox))
             Dim open As Button = program.Run(Function() CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), Button))
-            ' Mono's dialog refuses every name while the folder it remembers is gone: it goes to the
-            ' file's folder first. The click that picks the file doesn't wait: a message that it may
-            ' bring would hold the call; the dialog's end is waited for.
-            program.Run(Sub()
-                            name.Text = System.IO.Path.GetDirectoryName(path)
-                            open.PerformClick()
-                        End Sub)
+            ' Mono's dialog refuses every name while the folder it remembers is gone: it is put in the
+            ' file's folder first, as its Look-in list does. The click that picks the file doesn't
+            ' wait: a message that it may bring would hold the call; the dialog's end is waited for.
+            Dim view As Object = GetType(FileDialog).GetField("mwfFileView", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+            program.Run(Sub() view.GetType().GetMethod("ChangeDirectory", New Type() {GetType(Object), GetType(String)}).Invoke(view, New Object() {Nothing, System.IO.Path.GetDirectoryName(path)}))
             program.Post(Sub()
                              name.Text = path
                              open.PerformClick()
