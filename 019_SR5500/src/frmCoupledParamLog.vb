@@ -58,7 +58,12 @@ Public Class frmCoupledParamLog
             ListView1.Items.Add(vLine)
         Next
         ' Scrolls so the newest row is visible.
-        ListView1.EnsureVisible(ListView1.Items.Count - 1)
+        Try
+            ListView1.EnsureVisible(ListView1.Items.Count - 1)
+        Catch ex As ArgumentOutOfRangeException When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono's list view, while the log's thread is still laying it out, can work out a scroll
+            ' position below its range; the next line scrolls again.
+        End Try
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

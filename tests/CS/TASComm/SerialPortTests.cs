@@ -19,6 +19,9 @@ namespace SR5500.Tests.CS.TASComm
 		public void ANewPortOnTheSameDeviceGetsTheReplyToItsOwnQuery()
 		{
 			string cable = Path.Combine(Path.GetTempPath(), "sr5500-tas-cable-");
+			// A killed socat leaves its links, which may name another pseudo-terminal by now.
+			File.Delete(cable + "unit");
+			File.Delete(cable + "com1");
 			using (Process socat = Process.Start("socat", "PTY,link=" + cable + "unit,raw,echo=0,ignoreeof PTY,link=" + cable + "com1,raw,echo=0,ignoreeof"))
 			{
 				try

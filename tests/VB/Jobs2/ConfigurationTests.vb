@@ -58,6 +58,9 @@ Namespace Jobs2
         <Fact>
         Public Sub CommunicationSettingsSetTheUnitsAddressOverSerial()
             Dim cable As String = Path.Combine(Path.GetTempPath(), "sr5500-cable-")
+            ' A killed socat leaves its links, which may name another pseudo-terminal by now.
+            File.Delete(cable & "unit")
+            File.Delete(cable & "com1")
             Using socat As Process = Process.Start("socat", "PTY,link=" & cable & "unit,raw,echo=0,ignoreeof PTY,link=" & cable & "com1,raw,echo=0,ignoreeof")
                 WaitFor(Function() File.Exists(cable & "unit") AndAlso File.Exists(cable & "com1"), 10)
                 Environment.SetEnvironmentVariable("TAS_COM1", cable & "com1")
