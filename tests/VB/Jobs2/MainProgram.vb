@@ -88,6 +88,16 @@ Namespace Jobs2
             Return window.EndInvoke(done)
         End Function
 
+        ''' <summary>
+        ''' Closes the main window from the program's own message loop, as its user can: a handler whose
+        ''' dialog has just ended still runs on in that dialog's loop, and is not cut short.
+        ''' </summary>
+        Friend Shared Sub CloseOutsideDialogs(ByVal window As Form)
+            If window.IsDisposed OrElse New StackTrace().GetFrames().Count(Function(f) f.GetMethod().Name = "RunLoop") > 1 Then Return
+            MainMod.APIInterface.IsDirty = False
+            window.Close()
+        End Sub
+
         ''' <summary>Clicks a menu tool, as the toolbar does; returns at once (the tool may open a modal dialog).</summary>
         Public Sub Click(ByVal key As String)
             Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -221,17 +231,14 @@ Namespace Jobs2
                     WaitFor(Function() Not MainMod.APIInterface.HardwareManager.IsConnected, 30)
                     Thread.Sleep(500)
                 End If
-                Form.BeginInvoke(New Action(Sub()
-                                                MainMod.APIInterface.IsDirty = False
-                                                Form.Close()
-                                            End Sub))
+                Form.BeginInvoke(New Action(Sub() CloseOutsideDialogs(Form)))
             End If
             ' Messages that the program shows while it shuts down are closed as its user would.
             Dim ended As Boolean = False
             For i As Integer = 1 To 120
                 ended = m_thread.Join(500)
                 If ended Then Exit For
-                If i Mod 10 = 0 AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(AddressOf Form.Close))
+                If i Mod 10 = 0 AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(Sub() CloseOutsideDialogs(Form)))
                 For Each message As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                     If message.GetType().Name = "MessageBoxForm" OrElse TypeOf message Is frmMessage Then message.BeginInvoke(New Action(AddressOf message.Close))
                 Next
