@@ -181,14 +181,14 @@ Namespace Jobs1
                                                     If f IsNot Form AndAlso f.Modal Then f.Close()
                                                 Next
                                             End Sub))
-                Form.BeginInvoke(New Action(Sub() Jobs2.MainProgram.CloseOutsideDialogs(Form)))
+                Jobs2.MainProgram.PostClose(Form)
             End If
             ' Closing may still ask something (a message box): it is answered Yes/OK on its own
             ' thread, as the main window may be gone by then.
             For i As Integer = 1 To 120
                 If m_thread.Join(500) Then Return
-                If i Mod 10 = 0 AndAlso Form IsNot Nothing AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(Sub() Jobs2.MainProgram.CloseOutsideDialogs(Form)))
-                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                If Form IsNot Nothing Then Jobs2.MainProgram.PostClose(Form)
+                For Each f As Form In Jobs2.MainProgram.OpenForms()
                     If f IsNot Form AndAlso f.Visible AndAlso f.IsHandleCreated Then
                         f.BeginInvoke(New Action(Sub()
                                                      If Not f.Visible Then Return

@@ -98,6 +98,23 @@ Namespace Jobs2
             window.Close()
         End Sub
 
+        ''' <summary>Asks the main window to close (see CloseOutsideDialogs) from another thread, while it is there.</summary>
+        Friend Shared Sub PostClose(ByVal window As Form)
+            Try
+                If Not window.IsDisposed Then window.BeginInvoke(New Action(Sub() CloseOutsideDialogs(window)))
+            Catch ex As InvalidOperationException
+            End Try
+        End Sub
+
+        ''' <summary>The open windows, read from another thread: while one opens or closes the list is empty this time.</summary>
+        Friend Shared Function OpenForms() As Form()
+            Try
+                Return Application.OpenForms.Cast(Of Form)().ToArray()
+            Catch ex As InvalidOperationException
+                Return New Form() {}
+            End Try
+        End Function
+
         ''' <summary>Clicks a menu tool, as the toolbar does; returns at once (the tool may open a modal dialog).</summary>
         Public Sub Click(ByVal key As String)
             Dim handler As MethodInfo = GetType(frmMain).GetMethod("MainMenu_ToolClick", BindingFlags.Instance Or BindingFlags.NonPublic)
@@ -231,15 +248,15 @@ Namespace Jobs2
                     WaitFor(Function() Not MainMod.APIInterface.HardwareManager.IsConnected, 30)
                     Thread.Sleep(500)
                 End If
-                Form.BeginInvoke(New Action(Sub() CloseOutsideDialogs(Form)))
+                PostClose(Form)
             End If
             ' Messages that the program shows while it shuts down are closed as its user would.
             Dim ended As Boolean = False
             For i As Integer = 1 To 120
                 ended = m_thread.Join(500)
                 If ended Then Exit For
-                If i Mod 10 = 0 AndAlso Not Form.IsDisposed Then Form.BeginInvoke(New Action(Sub() CloseOutsideDialogs(Form)))
-                For Each message As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                PostClose(Form)
+                For Each message As Form In OpenForms()
                     If message.GetType().Name = "MessageBoxForm" OrElse TypeOf message Is frmMessage Then message.BeginInvoke(New Action(AddressOf message.Close))
                 Next
             Next
