@@ -469,6 +469,12 @@ Public Class frmRemoteInterface
     ' In: sFileName - Filename to be loaded.
     '*************************************************************************
     Sub RemoteFileOpen(ByVal sFileName As String)
+        If InvokeRequired AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+            ' Under Mono the loops of two threads take each other's X events, and the splash's loop on
+            ' the server thread could stall the window's: the recall runs on the window's thread.
+            Invoke(New Action(Of String)(AddressOf RemoteFileOpen), sFileName)
+            Return
+        End If
         splashScreen = New Splash()
         splashScreen.LabelSpashText.Text = "Recalling file...."
         splashScreen.Show()
