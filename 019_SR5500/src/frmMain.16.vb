@@ -293,7 +293,7 @@ Partial Public Class frmMain
         ' ShowDialog blocks the calling thread until the dialog closes.
         Try
             m_ProgressBar.ShowDialog() ' supports a thread "Start()" - that will get  "Suspend()" and resume ... works good (and has an informer)
-        Catch ex As Exception
+        Catch ex As Exception When Type.GetType("Mono.Runtime") IsNot Nothing
             ' Under Mono this window thread shares the X connection with the main window's thread,
             ' and its message loop can fail in the driver (a changed or missing invalid-area list)
             ' while the main window repaints, leaving the main window disabled. The dialog then
