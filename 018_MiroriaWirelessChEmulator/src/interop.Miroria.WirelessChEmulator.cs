@@ -931,9 +931,9 @@ namespace Miroria.WirelessChEmulator.DriverFunction {
         InProgress = 2,
         
         Aborted = 4,
-        // The names the callers use for the members above.
+        // The names the callers use for the members above; csNotExecuted, a command not run, has a value of its own.
         csExecuted = Complete,
-        csNotExecuted = InProgress,
+        csNotExecuted = 0,
         csAborted = Aborted,
         csAppError = Errored,
         CommandError = Errored,

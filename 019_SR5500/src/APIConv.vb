@@ -370,6 +370,8 @@ Public Class APIConv
                 Return "InProgress"
             Case Miroria.WirelessChEmulator.DriverFunction.CommandStatusType.TimedOut
                 Return "TimedOut"
+            Case Miroria.WirelessChEmulator.DriverFunction.CommandStatusType.csNotExecuted
+                Return "NotExecuted"
             Case Else
                 ' MessageBox.Show is modal, so the caller is blocked until the box is closed. The
                 ' text is still returned afterwards.

@@ -24,5 +24,28 @@ Namespace Jobs1
                 Assert.Equal("-60.00", program.Run(Function() program.Form.lblCh1MeasOutput.Text))
             End Using
         End Sub
+
+        <Fact>
+        Public Sub AbortInTheStatusWindowCancelsARunningAutoset()
+            Using unit As New StandIn("127.0.1.21"), program As New Program("127.0.1.21")
+                program.Connect()
+                unit.Query("sim:chan1:sig -12")
+                ' A measurement every half second, so that the click comes while the unit averages.
+                MainMod.APIInterface.Fader.Unit(0).AsyncCmdTimeInterval = 500
+
+                program.Post(Sub() program.Form.cmdCh1Autoset.PerformClick())
+                Dim progress As frmProgress = program.WaitForForm(Of frmProgress)()
+                Program.WaitFor(Function() program.Run(Function() progress.lblAutosetStatus.Text) = "Averaging", 30)
+                Assert.Equal("Aborting ...", program.Run(Function()
+                                                            progress.cmdCancelAutoset.PerformClick()
+                                                            Return progress.lblAutosetStatus.Text
+                                                        End Function))
+                Program.WaitFor(Function() program.Run(Function() progress.cmdCancelAutoset.Enabled), 30)
+                Assert.Equal({"Autoset was aborted", "Exit"}, program.Run(Function() {progress.lblAutosetStatus.Text, progress.cmdCancelAutoset.Text.Replace("&", "")}))
+                program.Run(Sub() progress.cmdCancelAutoset.PerformClick())
+                Assert.False(program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(progress)))
+                program.AssertNoMessage()
+            End Using
+        End Sub
     End Class
 End Namespace
