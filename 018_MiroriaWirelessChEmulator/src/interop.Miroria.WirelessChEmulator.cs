@@ -932,8 +932,10 @@ namespace Miroria.WirelessChEmulator.DriverFunction {
         
         Aborted = 4,
         // The names the callers use for the members above; csNotExecuted, a command not run, has a value of its own.
+        // ToString names a shared value by a binary search over the sorted values: -1 sorts last
+        // (unsigned) and so leaves the members above named as before (the remote's AST? reply).
         csExecuted = Complete,
-        csNotExecuted = 0,
+        csNotExecuted = -1,
         csAborted = Aborted,
         csAppError = Errored,
         CommandError = Errored,
