@@ -13,11 +13,13 @@ Namespace Jobs2
         Public Sub DebugWindowsShowTheUnitsTraceAndCommunication()
             Using unit As New StandIn("127.0.1.43"), program As New MainProgram(New String() {"127.0.1.43"}, "DEBUG")
                 Assert.True(program.Run(Function() program.Form.UltraToolbarsManager1.Tools("MenuDebug").SharedProps.Visible))
-                program.Click("MenuDebugCommLogUnit1")
-                Dim commLog As frmCommMonitor = program.WaitForForm(Of frmCommMonitor)()
                 program.Click("MenuDebugDriverTraceUnit1")
                 Dim trace As frmTrace = program.WaitForForm(Of frmTrace)()
+                ' The communication log is opened once connected: Mono's text box takes a minute
+                ' to show the traffic of the connect's refresh, and the window would not answer.
                 program.Connect()
+                program.Click("MenuDebugCommLogUnit1")
+                Dim commLog As frmCommMonitor = program.WaitForForm(Of frmCommMonitor)()
                 program.Run(Sub()
                                 commLog.txtCommand.Text = "*idn?"
                                 Raise(commLog.txtCommand, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
