@@ -40,11 +40,17 @@ Namespace Jobs1
                                                             progress.cmdCancelAutoset.PerformClick()
                                                             Return progress.lblAutosetStatus.Text
                                                         End Function))
+                ' A new signal after the cancel: an autoset that went on would average it into the input level.
+                unit.Query("sim:chan1:sig -15")
                 Program.WaitFor(Function() program.Run(Function() progress.cmdCancelAutoset.Enabled), 30)
                 Assert.Equal({"Autoset was aborted", "Exit"}, program.Run(Function() {progress.lblAutosetStatus.Text, progress.cmdCancelAutoset.Text.Replace("&", "")}))
                 program.Run(Sub() progress.cmdCancelAutoset.PerformClick())
                 Assert.False(program.Run(Function() Application.OpenForms.Cast(Of Form)().Contains(progress)))
                 program.AssertNoMessage()
+                ' The real-time display goes on, and the input level stays where the autoset stopped.
+                Program.WaitFor(Function() program.Run(Function() program.Form.lblCh1MeasInput.Text).EndsWith("-15.00"), 20)
+                Assert.Equal("-12.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
+                Assert.Equal(-12.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanSetInputLevel", 0, 0)))
             End Using
         End Sub
     End Class
