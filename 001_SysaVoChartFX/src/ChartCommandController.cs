@@ -531,7 +531,7 @@ internal partial class ChartCommandController
 		{
 			// The stream must be rewound because the export left it positioned at its end.
 			this.pageStream.Position = 0L;
-			this.chart.Import(FileFormat.Binary, this.pageStream);
+			this.chart.Import(FileFormat.BinaryTemplate, this.pageStream);
 			// Clearing the flag and the stream allows the next user change to take a new snapshot.
 			this.chart.rz &= ~ElementFlags.True;
 			this.pageStream.Close();
