@@ -1137,7 +1137,7 @@ namespace SysaVo.ChartFX
 				{
 					Owner.tj.Invalidate();
 				}
-				if( (Owner.ss.m_dwTypeMask & VisualAndStyleMask.Border3D) == 0
+				if( (Owner.ss.m_dwTypeMask & VisualAndStyleMask.Border3D) != 0
 					|| Owner.Chart3D || Plot.m_bUseXData ) // do not scroll using the gdi in 3D
 				{
 					Invalidate();
