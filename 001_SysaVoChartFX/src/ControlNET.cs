@@ -142,7 +142,7 @@ namespace SysaVo.ChartFX
 				ConfigureBarClient(Client);
 			}
 
-			if(! loading)
+			if(loading)
 			{
 				// The counter is raised so that setting size and Visible below does not trigger a
 				// frame layout pass for each change.
@@ -1170,13 +1170,13 @@ namespace SysaVo.ChartFX
 					return false;
 				// Only the mouse-down position counts here; m_from tracks the band during the
 				// move. Dragging from x=200 to x=230 adds 30 to the bar width.
-				m_bar.State.BarBounds.Width += x - m_mouseDown;
+				m_bar.State.BarBounds.Width += m_docked == Docked.Left ? x - m_mouseDown : m_mouseDown - x;
 			}
 			else
 			{
 				if(y == m_mouseDown)
 					return false;
-				m_bar.State.BarBounds.Height += y - m_mouseDown;
+				m_bar.State.BarBounds.Height += m_docked == Docked.Top ? y - m_mouseDown : m_mouseDown - y;
 			}
 
 			// redraw the stuff
