@@ -186,10 +186,10 @@ namespace SysaVo.ChartFX {
 			DrawHelpers.GetBevelColors(e, out f, out g, out i, out j);
 			switch (c) {
 				case BorderEffect.Dark:
-					return i;
 				case BorderEffect.Raised:
-				case BorderEffect.Light:
 					return g;
+				case BorderEffect.Light:
+					return i;
 				case BorderEffect.Opposite:
 					// For Opposite, colours with brightness of 0.5 or more use the first light
 					// shade and darker ones use the second dark shade.
@@ -241,8 +241,8 @@ namespace SysaVo.ChartFX {
 					break;
 				case ImageMode.Center:
 					n = f.Size;
-					// The centring offset is relative to the origin and ignores e.X and e.Y.
-					c.DrawImage(f, (e.Width - n.Width) / 2, (e.Height - n.Height) / 2);
+					// The centring offset is relative to the top-left corner of e.
+					c.DrawImage(f, e.X + (e.Width - n.Width) / 2, e.Y + (e.Height - n.Height) / 2);
 					break;
 				case ImageMode.Watermark:
 					o = new ImageAttributes();
