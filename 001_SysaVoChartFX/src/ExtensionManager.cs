@@ -173,6 +173,24 @@ namespace SysaVo.ChartFX
 							GalleryEntry Entry = (GalleryEntry)galleryMap[nGallery + j];
 							Entry.Gallery = pGallery;
 						}
+						if ( pExtension != null && o != obj )
+						{
+							Remove( o );
+							ChartToolHelper.InitCommandUI();
+							for ( int k = 1; k < mapToType.Length; k++ )
+							{
+								if ( mapToType[k].IsInstanceOfType( pExtension ) )
+								{
+									if ( hash[k] == null )
+										hash[k] = new ArrayList();
+									hash[k].Add( pExtension );
+								}
+							}
+							if ( container != null )
+								pExtension.Attach( container );
+						}
+						if ( ownerChart != null )
+							DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.sm );
 						return nGallery;
 					}
 				}
