@@ -379,7 +379,10 @@ namespace SysaVo.ChartFX.GalleryObj
 			else
 			{
 				if (x1 > x2)
+				{
 					DrawHelpers.SwapInts(ref x1, ref x2);
+					DrawHelpers.SwapInts(ref y1, ref y2);
+				}
 				x1 = Math.Max(df.m_scaleInfo.m_xyXMin, x1);
 				x2 = Math.Min(df.m_scaleInfo.m_xyXMax, x2);
 				bool wasClipped, clipped;
