@@ -473,14 +473,14 @@ namespace SysaVo.ChartFX
 			else if (t == typeof(Color))
 			{
 				Color v = (Color) (saving ? objValue : Color.Black);
-				dirty = pers.Serialize(strAttribute, ref v, Color.Empty);
+				dirty = pers.Serialize(strAttribute, ref v, (saving && v == Color.Empty) ? Color.Black : Color.Empty);
 				if (dirty)
 					objValue = v;
 			}
 			else if (t == typeof(string))
 			{
 				string v = (string) (saving ? objValue : null);
-				dirty = pers.Serialize(strAttribute, ref v, string.Empty);
+				dirty = pers.Serialize(strAttribute, ref v, (saving && v == string.Empty) ? null : string.Empty);
 				if (dirty)
 					objValue = v;
 			}
@@ -518,7 +518,7 @@ namespace SysaVo.ChartFX
 				// Types without a branch of their own (the object Tag) are written as their
 				// ToString text and come back as a string, not as the original object.
 				string v = saving ? objValue.ToString() : null;
-				dirty = pers.Serialize(strAttribute, ref v, string.Empty);
+				dirty = pers.Serialize(strAttribute, ref v, (saving && v == string.Empty) ? null : string.Empty);
 				if (dirty)
 					objValue = v;
 			}
