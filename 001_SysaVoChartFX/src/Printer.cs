@@ -34,6 +34,7 @@ namespace SysaVo.ChartFX
     private ChartTypeEx m_nChartType;
     private ChartStyle m_nStyle;
     private int[] m_rgnScrollState;
+    private int m_nScrollStateY;
     private int m_nFromPage;
     private int m_nToPage;
 
@@ -328,6 +329,8 @@ namespace SysaVo.ChartFX
                 m_rgnScrollState[k++] = axis.FirstTickIndex;
         }
 
+        m_nScrollStateY = m_rChart.m_rgAxisY.FirstTickIndex;
+
         if(m_fCompress)
         {
             m_rChart.m_nStyle &= ~ChartStyle.Enhanced;
@@ -371,6 +374,8 @@ namespace SysaVo.ChartFX
                 axis.UpdateScaleBounds();
             }
         }  
+        m_rChart.m_rgAxisY.FirstTickIndex = m_nScrollStateY;
+        m_rChart.m_rgAxisY.UpdateScaleBounds();
         m_rChart.OnSetProp(SetPropFlag.FlushLayout);
     }
 
