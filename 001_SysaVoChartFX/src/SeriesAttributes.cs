@@ -201,10 +201,11 @@ namespace SysaVo.ChartFX {
                     if (o != null)
                     {
                         Axis axis = Globals.ChartReference.Axes.Find((short)o);
-                        axis.Index--;
+                        if (axis != null)
+                            axis.Index--;
                     }
                     Axis theAxis = Globals.ChartReference.Axes.Find((short)value);
-                    if (theAxis != null)
+                    if (theAxis != null && value != YAxis.Left)
                         theAxis.Index++;
                 }
                 // Left is the default, so it is stored as null; the getter then falls back to the
@@ -217,8 +218,10 @@ namespace SysaVo.ChartFX {
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public string Legend {
             get {
-                // The legend text lives in the chart's per-series legend list, not in this
-                // object's attribute store.
+                // The legend text lives in the chart's per-series legend list; while detached it
+                // is held in this object's attribute store.
+                if (Globals == null)
+                    return (string)GetAttribute(AttributeCode.SeriesLegend);
                 return Globals.ChartReference.SerLeg[SeriesIndex];
             }
             set {
