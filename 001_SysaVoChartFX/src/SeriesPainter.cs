@@ -54,8 +54,7 @@ namespace SysaVo.ChartFX
 			PerSeriesAttributes = BaseAttributes;
 			m_attributesThis = BaseAttributes;
 			// Marker size is converted from screen to printer units once, here;
-			// LoadSeriesAttributes repeats the conversion on each fresh clone when series
-			// overrides exist.
+			// LoadSeriesAttributes converts only a size that a series override sets.
 			m_attributesThis.m_nMarkerSize = (short)XScrToPrn(m_attributesThis.m_nMarkerSize);
 
 			// typed data to be used in the MarkPaintCode
@@ -1366,10 +1365,12 @@ namespace SysaVo.ChartFX
 				PerSeriesAttributes = BaseAttributes.GetClone();
 				if (!IsType(ChartType.MultipleColors))
 					ApplySeriesColor(nSeries);
+				short nBaseMarkerSize = PerSeriesAttributes.m_nMarkerSize;
 				OwnerChart.seriesOverrides.Apply(nSeries, PerSeriesAttributes);
-				// A fresh clone carries the screen-unit marker size again, so it is converted to
-				// printer units here as well.
-				PerSeriesAttributes.m_nMarkerSize = (short)XScrToPrn(PerSeriesAttributes.m_nMarkerSize);
+				// A fresh clone already holds the printer-unit marker size, so only a size set
+				// by an override is converted to printer units here.
+				if (PerSeriesAttributes.m_nMarkerSize != nBaseMarkerSize)
+					PerSeriesAttributes.m_nMarkerSize = (short)XScrToPrn(PerSeriesAttributes.m_nMarkerSize);
 				if ((PerSeriesAttributes.m_dwTypeProp & GalleryProp.Stackable) == 0)
 					PerSeriesAttributes.m_nStacked = Stacked.None;
 			}
