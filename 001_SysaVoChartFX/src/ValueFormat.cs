@@ -195,7 +195,7 @@ namespace SysaVo.ChartFX
 			{
 				case AxisFormat.Percent:
 					// Parsing reverses the percent display, so 25 parses to 0.25.
-					return Double.Parse( str, Culture ) / 100.0;
+					return Double.Parse( str.Trim().TrimEnd( '%' ), Culture ) / 100.0;
 				case AxisFormat.Date:
 				case AxisFormat.DateTime:
 				case AxisFormat.Long_Date:
