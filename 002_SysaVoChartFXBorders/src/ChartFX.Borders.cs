@@ -301,12 +301,12 @@ namespace SysaVo.ChartFX.Borders {
 		public override void Dispose () {
 			if (this.Images != null) {
 				foreach (Image im in this.Images)
-					if (im != null)
+					if (im != null && !IsStock (im))
 						im.Dispose ();
 			}
 			if (this.MaskImages != null) {
 				foreach (Image im in this.MaskImages)
-					if (im != null)
+					if (im != null && !IsStock (im))
 						im.Dispose ();
 			}
 			if (this.CornerImages != null) {
@@ -318,6 +318,11 @@ namespace SysaVo.ChartFX.Borders {
 
 		public override BorderPainter BuildPainter() {
 			return new BitmapBorderPainter (this);
+		}
+
+		private static bool IsStock (Image im) {
+			return (StockImages != null && Array.IndexOf (StockImages, im) >= 0)
+				|| (StockMasks != null && Array.IndexOf (StockMasks, im) >= 0);
 		}
 	}
 
