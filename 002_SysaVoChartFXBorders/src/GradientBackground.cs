@@ -103,7 +103,11 @@ namespace SysaVo.ChartFX.Borders
                     if (items.Count > 1) 
                         items[items.Count - 1] = value;
                     else 
+                    {
+                        if (items.Count == 0)
+                            items.Add(System.Drawing.Color.Empty);
                         items.Add(value);
+                    }
                 }
             }
 
