@@ -69,7 +69,7 @@ namespace Miroria.TASCommunications
 		{
 			lock(this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; i < count; i++)
 				{
 					__TASInterface_SinkHelper helper = (__TASInterface_SinkHelper) m_aEventSinkHelpers[i];
@@ -95,7 +95,7 @@ namespace Miroria.TASCommunications
 		{
 			lock(this)
 			{
-				int count = m_aEventSinkHelpers.Count;
+				int count = (null == m_aEventSinkHelpers) ? 0 : m_aEventSinkHelpers.Count;
 				for (int i = 0; i < count; i++)
 				{
 					__TASInterface_SinkHelper helper = (__TASInterface_SinkHelper) m_aEventSinkHelpers[i];
