@@ -67,6 +67,8 @@ namespace Miroria.TASCommunications
 		{
 			lock(this)
 			{
+				if (null == m_aEventSinkHelpers)
+					return;
 				int count = m_aEventSinkHelpers.Count;
 				for (int i = 0; i < count; i++)
 				{
@@ -93,6 +95,8 @@ namespace Miroria.TASCommunications
 		{
 			lock(this)
 			{
+				if (null == m_aEventSinkHelpers)
+					return;
 				int count = m_aEventSinkHelpers.Count;
 				for (int i = 0; i < count; i++)
 				{
