@@ -415,9 +415,9 @@ namespace Infragistics.Win.UltraWinDock
 			if ( rects.Length < 5 )
 				return region;
 
-			unionedRect = rects[5];
+			unionedRect = rects[4];
 
-			for ( int i = 6; i < rects.Length; i++ )
+			for ( int i = 5; i < rects.Length; i++ )
 			{
 				Rectangle iRect = rects[ i ];
 				unionedRect = Rectangle.Union( unionedRect, iRect );
