@@ -592,10 +592,11 @@ namespace Infragistics.Win.UltraWinDock
 							{
 								// A single child with no maximum makes the summed axis unbounded,
 								// so that axis is dropped for the whole group.
-								if ( size.IsEmpty )
+								if ( size.Height == 0 )
 								{
 									heightMakesSense = false;
-									break;
+									if ( size.IsEmpty )
+										break;
 								}
 
 								paneMaxSize.Height += size.Height;
@@ -607,10 +608,11 @@ namespace Infragistics.Win.UltraWinDock
 								break;
 							case ChildPaneStyle.VerticalSplit:
 							{
-								if ( size.IsEmpty )
+								if ( size.Width == 0 )
 								{
 									widthMakesSense = false;
-									break;
+									if ( size.IsEmpty )
+										break;
 								}
 
 								paneMaxSize.Width += size.Width;
