@@ -1813,8 +1813,8 @@ namespace Infragistics.Win.UltraWinDock
 			if ( null == relativePane )
 				throw new ArgumentNullException( ResourceStringLookup.GetString("LE_V2_Exception_61") );
 			
-			// Within is handled by moving the pane into the relative group. Control still falls
-			// through to the code after this block, where the switch below has no Within case.
+			// Within is handled by moving the pane into the relative group, and the method
+			// returns once that move is done.
 			if ( PanePosition.Within == relationship ) 
 			{
 				if ( !( relativePane is DockableGroupPane ) ) 
@@ -1823,6 +1823,7 @@ namespace Infragistics.Win.UltraWinDock
 				}
 
 				RepositionToGroup( (DockableGroupPane)relativePane );
+				return;
 			}
 			else
 			{
@@ -3102,7 +3103,7 @@ namespace Infragistics.Win.UltraWinDock
 		{
 			// Only the axis the parent splits along is constrained; every other pane style returns
 			// the request unchanged. Note that the width and height flags are passed on to the
-			// three-argument overload, and that overload clamps both axes regardless of them.
+			// three-argument overload, which clamps only the axes they select.
 			bool width, height;
 
 			switch ( this.PaneStyle )
@@ -3139,19 +3140,19 @@ namespace Infragistics.Win.UltraWinDock
 
 			// A negative bound means no limit, so each side is checked only when it is 0 or more.
 			// Example: minimum (-1, 50) with a request of (30, 20) gives (30, 50).
-			if ( minimum.Width >= 0 && size.Width < minimum.Width )
+			if ( width && minimum.Width >= 0 && size.Width < minimum.Width )
 				size.Width = minimum.Width;
 
 			// A maximum is applied only when it is greater than the minimum, so a maximum at or
 			// below the minimum is ignored and the minimum wins. Example: minimum width 200 with
 			// maximum width 150 leaves a request of 300 at 300.
-			if ( maximum.Width >= 0 && maximum.Width > minimum.Width && size.Width > maximum.Width )
+			if ( width && maximum.Width >= 0 && maximum.Width > minimum.Width && size.Width > maximum.Width )
 				size.Width = maximum.Width;
 
-			if ( minimum.Height >= 0 && size.Height < minimum.Height )
+			if ( height && minimum.Height >= 0 && size.Height < minimum.Height )
 				size.Height = minimum.Height;
 
-			if ( maximum.Height >= 0 && maximum.Height > minimum.Height && size.Height > maximum.Height )
+			if ( height && maximum.Height >= 0 && maximum.Height > minimum.Height && size.Height > maximum.Height )
 				size.Height = maximum.Height;
 
 			return size;
