@@ -203,6 +203,7 @@ namespace Infragistics.Win.UltraWinDock.Menus
 					case (int)NativeMethods.WindowMessage.EraseBackground:
 						{
 							Graphics		g = null;
+							bool			handled = false;
 
 							try
 							{
@@ -214,7 +215,8 @@ namespace Infragistics.Win.UltraWinDock.Menus
 
 								// A zero result is set only when the menu handled erasing;
 								// otherwise the default result from base.WndProc stands.
-								if ( this.menu.EraseBackground( paintEventArgs ) )
+								handled = this.menu.EraseBackground( paintEventArgs );
+								if ( handled )
 									m.Result = new IntPtr( 0 );
 							}
 							finally
@@ -224,9 +226,11 @@ namespace Infragistics.Win.UltraWinDock.Menus
 								g = null;
 							}
 
-							// Returning here skips base.WndProc, so the default erase never runs
-							// and never paints over the custom background.
-							return;
+							// When the menu handled erasing, returning here skips base.WndProc, so
+							// the default erase never runs and never paints over the custom background.
+							if ( handled )
+								return;
+							break;
 						}
 					// The size or position of the window is about to change.
 					case (int)NativeMethods.WindowMessage.WindowPosChanging:
@@ -367,6 +371,9 @@ namespace Infragistics.Win.UltraWinDock.Menus
 				// Messages not fully handled above, including a failed print, get default
 				// processing.
 				base.WndProc ( ref m );
+
+				if ( m.Msg == (int)NativeMethods.WindowMessage.Destroy && this.DestroyWindow != null )
+					this.DestroyWindow( this, EventArgs.Empty );
 			}
 
 			#endregion //NativeWindow
@@ -669,7 +676,7 @@ namespace Infragistics.Win.UltraWinDock.Menus
 			internal NativeRect ProposedRect;
 			internal NativeRect PreviousRect;
 			internal NativeRect ValidRect;
-			internal WindowPosition WindowPos;
+			internal IntPtr WindowPos;
 		}
 		#endregion //NcCalcSizeParams Struct
 
