@@ -2505,7 +2505,7 @@ namespace Infragistics.Win.UltraWinDock
 				this.appearanceHolderControlPane = null;
 			}
 
-			base.Dispose();		
+			base.OnDispose();		
 		}
 		#endregion //OnDispose
 	}
