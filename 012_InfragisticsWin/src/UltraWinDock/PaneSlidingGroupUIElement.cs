@@ -171,7 +171,7 @@ namespace Infragistics.Win.UltraWinDock
 				// sibling pane.
 				return null != thisPane 
 					&& null != thisPane.Parent 
-					&& thisPane.Parent.Panes.GetVisibleCount( ) > 0;
+					&& thisPane.Parent.Panes.GetVisibleCount( ) > 1;
 			}		
 		}
 
