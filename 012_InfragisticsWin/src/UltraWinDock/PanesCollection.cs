@@ -338,9 +338,9 @@ namespace Infragistics.Win.UltraWinDock
         //      Clear out all DockablePanes
         public void Clear()
         {
-            // Without a manager there are no handlers to detach, so the group is not told about
-            // each removal either.
-            if (m_dockManager != null)
+            // Without a manager there are no handlers to detach, but the group is still told
+            // about each removal.
+            if (m_dockManager != null || m_oGroup != null)
             {
                 DockablePaneBase pane;
                 DockablePaneBaseEnumerator enumerator = this.GetEnumerator();
