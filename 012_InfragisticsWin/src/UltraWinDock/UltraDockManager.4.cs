@@ -1233,14 +1233,14 @@ namespace Infragistics.Win.UltraWinDock
 			// move the hosted controls back to the host control before getting rid of the container
 			if ( container is DockableWindow || container is WindowDockingArea || container is AutoHideControl )
 			{
-				foreach ( Control child in container.Controls )
+				foreach ( Control child in new ArrayList( container.Controls ) )
 				{
 					if ( null == child )
 						continue;
 
 					if ( child is DockableWindow )
 					{
-						foreach ( Control grandChild in child.Controls )
+						foreach ( Control grandChild in new ArrayList( child.Controls ) )
 						{
 							if ( null != grandChild && ! grandChild.Disposing && ! grandChild.IsDisposed )
 								this.AttachControlToParent( grandChild, this.HostControl );
