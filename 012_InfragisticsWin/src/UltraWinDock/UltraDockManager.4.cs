@@ -430,7 +430,8 @@ namespace Infragistics.Win.UltraWinDock
 			{
 				// The unpinned tab area array always has four slots, which this loop relies on.
 				for (int i = 0; i < 4; i++)
-					this.unpinnedTabAreas[i].OnManagerVisibleChanged();
+					if (this.unpinnedTabAreas[i] != null)
+						this.unpinnedTabAreas[i].OnManagerVisibleChanged();
 
 				foreach (WindowDockingArea windowDockingArea in this.WindowDockingAreas)
 				{
@@ -472,7 +473,8 @@ namespace Infragistics.Win.UltraWinDock
 				for ( int i = 0; i < 4; i++ )
 				{
 					UnpinnedTabArea unpinnedTabArea = this.unpinnedTabAreas[i];
-					unpinnedTabArea.Enabled = enabled;
+					if ( null != unpinnedTabArea )
+						unpinnedTabArea.Enabled = enabled;
 				}
 				
 				foreach ( WindowDockingArea windowDockingArea in this.WindowDockingAreas )

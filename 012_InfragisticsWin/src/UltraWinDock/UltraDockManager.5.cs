@@ -364,7 +364,7 @@ namespace Infragistics.Win.UltraWinDock
                     // Do not maintain a reference to disposed Windows.Forms controls.  
                     // They can only be recreated, not reconstructed.
                     //
-                    windowDockingArea = this.AcquireWindowDockingArea();
+                    return this.AcquireWindowDockingArea();
                 }
             }
             else
@@ -465,7 +465,7 @@ namespace Infragistics.Win.UltraWinDock
                     // Do not maintain a reference to disposed Windows.Forms controls.  
                     // They can only be recreated, not reconstructed.
                     //
-                    dockableWindow = this.AcquireDockableWindow();
+                    return this.AcquireDockableWindow();
                 }
             }
             else
@@ -597,6 +597,8 @@ namespace Infragistics.Win.UltraWinDock
             for (int index = 0; index < 4; index++)
             {
                 UnpinnedTabArea tabArea = this.unpinnedTabAreas[index];
+                if (tabArea == null)
+                    continue;
                 tabArea.Enabled = this.Enabled;
                 tabArea.Visible = this.IsUnpinnedTabAreaVisible(tabArea);
             }
@@ -624,7 +626,7 @@ namespace Infragistics.Win.UltraWinDock
             DockStyle dock = DockAreaPane.ToDockStyle(pane.DockAreaPane.DockedLocation);
             foreach (UnpinnedTabArea tabArea in this.UnpinnedTabAreas)
             {
-                if (tabArea.Dock == dock)
+                if (tabArea != null && tabArea.Dock == dock)
                     return tabArea;
             }
 
@@ -1465,7 +1467,7 @@ namespace Infragistics.Win.UltraWinDock
 		private void SubscribeFormEvents( )
 		{
 			// Clears earlier subscriptions first, so repeated calls do not attach handlers twice.
-			this.UnsubscribeHostEvents( );
+			this.UnsubscribeFormEvents( );
 
 			if ( this.HostControl == null )
 				return;

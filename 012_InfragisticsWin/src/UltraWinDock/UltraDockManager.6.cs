@@ -565,7 +565,7 @@ namespace Infragistics.Win.UltraWinDock
 			foreach( UnpinnedTabArea area in this.UnpinnedTabAreas )
 			{
 				// When requested, the cached unpinned tabs are rebuilt before the repaint.
-				if ( dirtyTabs )
+				if ( dirtyTabs && null != area )
 					area.DirtyUnpinnedTabs( );
 				
 				InvalidateElementTree( area, dirtyUIElements, false, false );
@@ -1216,7 +1216,8 @@ namespace Infragistics.Win.UltraWinDock
 
 			foreach( UnpinnedTabArea area in this.UnpinnedTabAreas )
 			{
-				area.AllowDrop = allowDrop;
+				if ( null != area )
+					area.AllowDrop = allowDrop;
 			}
 
 			foreach ( WindowDockingArea area in this.WindowDockingAreas )
