@@ -939,9 +939,9 @@ namespace Infragistics.Win.UltraWinDock
 
 					if ( this.IsInitialized )
 						this.controlPaneCollection.InitFromOwner(this);
-					// The collection is hooked through the subObjectChangeSink field, not through
-					// SubObjectPropChangeHandler as the other sub-objects are.
-					this.controlPaneCollection.SubObjectPropChanged += this.subObjectChangeSink;
+					// The collection is hooked through SubObjectPropChangeHandler, as the other
+					// sub-objects are.
+					this.controlPaneCollection.SubObjectPropChanged += this.SubObjectPropChangeHandler;
 				}
 
 				return this.controlPaneCollection;
