@@ -57,13 +57,9 @@ namespace Infragistics.Win.UltraWinEditors
 		/// <returns>The value of from the object passed in or None</returns>
 		public override object GetValue( object ownerContext )
 		{
-			// A DropDownList combo only holds values from its list, so the owner reports the
-			// selected item itself; other styles report whatever text is typed, which need not
-			// match any item.
-			if ( this.comboEditorControl.DropDownStyle == DropDownStyle.DropDownList )
-				return this.comboEditorControl.SelectedItem;
-			else
-				return this.comboEditorControl.Text;
+			// The owner reports the data value that the control's editor holds, in every style,
+			// so it matches the value list.
+			return this.editor.Value;
 		}
 
 
