@@ -183,6 +183,7 @@ namespace Infragistics.Win.UltraWinEditors
 			// property always returns the same delegate instance. That lets any later unhook
 			// remove exactly what was added here.
 			this.ControlEditor.SelectionChanged += this.SelectionChangedEventHandler;
+			this.ControlEditor.SelectionChangeCommitted += this.SelectionChangeCommittedEventHandler;
 			this.ControlEditor.ValueChanged += this.ValueChangedEventHandler;			
 			this.ControlEditor.BeforeDropDown += this.BeforeDropDownEventHandler;
 			this.ControlEditor.AfterCloseUp += this.AfterCloseUpEventHandler;

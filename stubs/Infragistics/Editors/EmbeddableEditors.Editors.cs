@@ -153,6 +153,7 @@ namespace Infragistics.Win
 		public event EventHandler AfterDropDown;
 		public event EventHandler AfterCloseUp;
 		public event EventHandler SelectionChanged;
+		public event EventHandler SelectionChangeCommitted;
 
 		/// <summary>Whether the drop-down of the editor is open.</summary>
 		public bool IsDroppedDown { get { return this.droppedDown; } }
