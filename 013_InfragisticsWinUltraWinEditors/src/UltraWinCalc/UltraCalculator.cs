@@ -898,7 +898,7 @@ namespace Infragistics.Win.UltraWinEditors.UltraWinCalc
 		{
 			if ( this.HasButtonHotTrackingAppearance )
 			{
-				this.ButtonHotTrackingAppearance.Reset();
+				this.buttonhottrackingappearanceHolder.Reset();
 				this.UltraCalculatorUIElement.DirtyChildElements(true);
 				this.NotifyPropChange(PropertyID.Appearance);
 			}
