@@ -120,9 +120,9 @@ namespace Infragistics.Win.UltraWinEditors
         // Only change the value if it is different from what we already have
 
         object val = value;
-        // Equals is called on the incoming string, so a null assignment would throw here rather
-        // than reaching SetValue.
-        if ( !val.Equals(this.GetValue()) )
+        // The static Equals accepts null on either side, so a null assignment is compared
+        // rather than dereferenced.
+        if ( !object.Equals(val, this.GetValue()) )
         {
           // Let the derived class set its value in its own way
           this.SetValue( value );
