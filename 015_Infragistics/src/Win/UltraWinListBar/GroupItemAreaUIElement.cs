@@ -150,7 +150,7 @@ namespace Infragistics.Win.UltraWinListBar
 					// If this element caused an overflow,
 					// make sure at least one element is displayed
 					//
-					if (rectUsed.Width >= rectRemaining.Width)
+					if (rectUsed.Width > rectRemaining.Width)
 					{
 						if (i == ((GroupUIElement)this.Parent).FirstItemIndex)
 						{
@@ -165,6 +165,8 @@ namespace Infragistics.Win.UltraWinListBar
 					}
 					// Adjust the remaining rect
 					//
+					if (rectUsed.Width == rectRemaining.Width)
+						break;
 					rectRemaining.X += rectUsed.Width;
 					rectRemaining.Width -= rectUsed.Width;
 				}
