@@ -313,9 +313,8 @@ namespace Infragistics.Win.UltraWinListBar
 				// Add in some additional padding to the width
 				textWidth += TEXT_OFFSET_X;
 
-				// This x is relative to the parent and does not include parentRect.Left, unlike
-				// the image.
-				int x = ( parentRect.Width / 2 ) - ( textWidth / 2 );
+				// This x includes parentRect.Left, like the image.
+				int x = parentRect.Left + ( parentRect.Width / 2 ) - ( textWidth / 2 );
 					
 				itemTextUIElement.Rect = new Rectangle(x,
 					itemImgUIElement.Rect.Bottom, 
