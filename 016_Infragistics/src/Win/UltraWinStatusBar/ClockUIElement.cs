@@ -57,6 +57,13 @@ namespace Infragistics.Win.UltraWinStatusBar
 
 		private void OnMinuteElapsed( object sender, EventArgs e )
 		{
+			// A disposed element stops listening to the shared timer.
+			if ( this.Disposed )
+			{
+				TimerManager.TimeElapsed -= new EventHandler( OnMinuteElapsed );
+				return;
+			}
+
 			// Writes the field rather than Time, so the check below decides whether to repaint.
 			this.time = DateTime.Now;
 
