@@ -2183,8 +2183,8 @@ namespace Infragistics.Win.UltraWinStatusBar
 
             bool updateTimedEvents = false;
 
-			// During disposal updateTimedEvents stays false, which makes the block below
-			// unsubscribe. This is how Dispose detaches from the static TimerManager.
+			// Once the base is disposing, updateTimedEvents stays false, which makes the block
+			// below unsubscribe. Dispose itself detaches from the static TimerManager directly.
 			if ( false == base.Disposing && this.PanelsVisibleResolved )
 			{
 				// iterate the panels
@@ -2233,8 +2233,8 @@ namespace Infragistics.Win.UltraWinStatusBar
 		{
 			bool probingForKeyState = false;
 
-			// As with the timer, during disposal this evaluates to false and the branch below
-			// removes the static key state subscription.
+			// As with the timer, once the base is disposing this evaluates to false and the
+			// branch below removes the static key state subscription; Dispose removes it directly.
 			if ( false == base.Disposing && this.PanelsVisibleResolved )
 			{
 				// iterate the panels
@@ -2534,10 +2534,18 @@ namespace Infragistics.Win.UltraWinStatusBar
 					this.toolTipPanelText = null;
 				}
 
-				// Both monitors are called during disposal, when Disposing is true, so they
-				// unsubscribe from their static events instead of checking the panels.
-				this.ManageTimeElapsedUpdating( );
-				this.ManageKeyStateProbing( );
+				// Disposing is not yet true here, so both static subscriptions are removed
+				// directly instead of through the monitors, which would still check the panels.
+				if ( this.isMonitoringTimedEvents )
+				{
+					TimerManager.TimeElapsed -= this.TimeElapsedHandler;
+					this.isMonitoringTimedEvents = false;
+				}
+				if ( this.isMonitoringKeyState )
+				{
+					KeyStateNotifier.KeyStateChanged -= this.KeyStateChangedHandler;
+					this.isMonitoringKeyState = false;
+				}
 
 				try
 				{
