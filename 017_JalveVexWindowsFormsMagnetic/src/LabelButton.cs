@@ -128,7 +128,7 @@ namespace JalveVex.Windows.Forms.Magnetic
 				// and a text rect Width-18 wide.
 				textOffset += Image.Size.Width + 2;
 			}
-			else if(ImageList != null && ImageIndex < ImageList.Images.Count)
+			else if(ImageList != null && ImageIndex >= 0 && ImageIndex < ImageList.Images.Count)
 			{				
 				int x0 =
 					textOffset;
