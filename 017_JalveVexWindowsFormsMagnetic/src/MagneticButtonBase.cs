@@ -315,7 +315,7 @@ namespace JalveVex.Windows.Forms.Magnetic
 				g.DrawImage(Image,x0,y0);
 				textLeft += Image.Size.Width / 2;
 			}
-			else if(imageList != null && imageIndex < imageList.Images.Count)
+			else if(imageList != null && imageIndex >= 0 && imageIndex < imageList.Images.Count)
 			{
 				int x0 = captionRect.X + captionRect.Width / 2 - imageList.ImageSize.Width / 2 - (int) captionSize.Width / 2 ;
 				int y0 = captionRect.Y + captionRect.Height / 2 - imageList.ImageSize.Height / 2;
