@@ -413,10 +413,8 @@ namespace API_viewer
 
         /// <summary>
         /// Busy-waits, with the CPU spinning and the UI thread blocked, until delay milliseconds of
-        /// wall-clock time have passed. It uses the time of day, so a wait that runs across
-        /// midnight starts again from zero and can spin for almost a full day. For example, started
-        /// at 86399950 ms with a delay of 100, the loop waits for 86400050, which the clock never
-        /// reaches.
+        /// wall-clock time have passed. It uses the full date and time, so a wait that runs across
+        /// midnight ends on time.
         /// </summary>
         private void Delay_Millisec(int delay)
         {
@@ -428,7 +426,7 @@ namespace API_viewer
 
             // Last Millisec
             dt = DateTime.Now;
-            ts = dt.TimeOfDay;
+            ts = new TimeSpan(dt.Ticks);
             Current_Millisec = ts.TotalMilliseconds;
 
             Last_Millisec = Current_Millisec; 
@@ -436,7 +434,7 @@ namespace API_viewer
             {
                 // Current Time
                 dt = DateTime.Now;
-                ts = dt.TimeOfDay;
+                ts = new TimeSpan(dt.Ticks);
                 Current_Millisec = ts.TotalMilliseconds;
             }
         }
