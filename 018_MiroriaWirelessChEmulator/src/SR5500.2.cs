@@ -438,13 +438,16 @@ namespace Miroria.WirelessChEmulator
 			System.Array[] retVal = null;
 			byte[] darr = null;
             Monitor.Enter(Comm);
-            // The Comm monitor and inCommMutex are both held across enqueue and send so no other
-            // command slips in between.
+            // The Comm monitor, inCommMutex and the queue lock are held across enqueue and send so
+            // no other command slips in between.
             Comm.inCommMutex.WaitOne();
             try
             {
-                EnqueueCmd(cmd);
-                retVal = PerformCmdIO();
+                lock (cmdQueue)
+                {
+                    EnqueueCmd(cmd);
+                    retVal = PerformCmdIO();
+                }
                 // A null result means the batch was not sent (not connected or smart download
                 // off); the command stays queued and null is returned.
                 if (retVal == null) darr = null;
