@@ -83,6 +83,33 @@ namespace SR5500.Tests.CS.Suite2
         }
 
         [Fact]
+        public void CurrencyEditorClearedWithNullTextTakesZero()
+        {
+            using (var form = new Form())
+            {
+                var currency = OnForm<UltraCurrencyEditor>(form);
+                currency.Value = 12.5m;
+                currency.Text = null;
+                Assert.Equal(0m, currency.Value);
+            }
+        }
+
+        [Fact]
+        public void CalculatorHotTrackingResetLeavesASharedAppearanceAsItIs()
+        {
+            using (var form = new Form())
+            {
+                var calculator = OnForm<UltraCalculator>(form);
+                var shared = new Infragistics.Win.Appearance();
+                shared.BackColor = Color.Red;
+                calculator.ButtonHotTrackingAppearance = shared;
+                calculator.ResetButtonHotTrackingAppearance();
+                Assert.Equal(Color.Red, shared.BackColor);
+                Assert.False(calculator.HasButtonHotTrackingAppearance);
+            }
+        }
+
+        [Fact]
         public void CalculatorWorksOutAKeySequenceLeftToRight()
         {
             using (var form = new Form())

@@ -39,5 +39,33 @@ namespace SR5500.Tests.CS.Suite2
                 UltraLicenseProvider.GrantedForTests = false;
             }
         }
+
+        [Fact]
+        public void LargeIconItemTextIsCentredInTheItem()
+        {
+            UltraLicenseProvider.GrantedForTests = true;
+            try
+            {
+                using (var form = new Form { Size = new Size(300, 400) })
+                using (var bar = new UltraListBar { Dock = DockStyle.Fill })
+                {
+                    form.Controls.Add(bar);
+                    form.Show();
+                    Group group = bar.Groups.Add("units", "Units");
+                    group.Items.Add("unit1", "Unit 1");
+                    group.Selected = true;
+
+                    bar.UIElement.VerifyChildElements(true);
+                    UIElement item = bar.UIElement.GetDescendant(typeof(ItemUIElement));
+                    UIElement text = item.GetDescendant(typeof(ItemTextUIElement));
+                    Assert.True(item.Rect.Left > 0, "the item area lies right of the group header");
+                    Assert.InRange(text.Rect.Left + text.Rect.Right, item.Rect.Left + item.Rect.Right - 2, item.Rect.Left + item.Rect.Right + 2);
+                }
+            }
+            finally
+            {
+                UltraLicenseProvider.GrantedForTests = false;
+            }
+        }
     }
 }
