@@ -676,7 +676,7 @@ namespace JalveVex.Windows.Forms.Magnetic
 				g.DrawImage(this.Image, x, y);
 				left += this.Image.Size.Width + 2;
 			}
-			else if (this.ImageList != null && this.ImageIndex < this.ImageList.Images.Count)
+			else if (this.ImageList != null && this.ImageIndex >= 0 && this.ImageIndex < this.ImageList.Images.Count)
 			{
 				int x = left;
 				int y = this.Height / 2 - this.ImageList.ImageSize.Height / 2;
