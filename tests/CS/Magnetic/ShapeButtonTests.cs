@@ -33,6 +33,25 @@ namespace SR5500.Tests.CS.Magnetic
         }
 
         [Fact]
+        public void ButtonsWithImageIndexNonePaintWithoutAnImage()
+        {
+            using (var images = new ImageList())
+            {
+                images.Images.Add(new System.Drawing.Bitmap(16, 16));
+                foreach (MagneticButtonBase button in new MagneticButtonBase[] { new Shape3DButton(), new LabelButton(), new JalveVex.Windows.Forms.Magnetic.RadioButton() })
+                    using (button)
+                    using (var bmp = new System.Drawing.Bitmap(80, 24))
+                    {
+                        button.Size = bmp.Size;
+                        button.Text = "Open";
+                        button.ImageList = images;
+                        button.ImageIndex = -1;
+                        button.DrawToBitmap(bmp, new System.Drawing.Rectangle(0, 0, 80, 24));
+                    }
+            }
+        }
+
+        [Fact]
         public void GroupBoxCollapsesToItsCaptionAndExpandsBack()
         {
             using (var box = new MagneticGroupBox { AllowCollapse = true, Height = 120 })
