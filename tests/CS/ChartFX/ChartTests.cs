@@ -134,6 +134,18 @@ namespace SR5500.Tests.CS.ChartFX
 		}
 
 		[Fact]
+		public void PercentValueShownInTheDataEditorParsesBack()
+		{
+			// The data editor shows a cell with HF and reads the edited text back with HG.
+			ValueFormat format = NewChart().AxisY.SelectValueFormat(true);
+			format.Format = AxisFormat.Percent;
+			format.Culture = System.Globalization.CultureInfo.InvariantCulture;
+			string text = format.HF(0.3);
+			Assert.Equal("30%", text);
+			Assert.Equal(0.3, format.HG(text), 10);
+		}
+
+		[Fact]
 		public void GradientBackgroundFillsFromStartToEndColour()
 		{
 			GradientBackground gradient = new GradientBackground(GradientType.Horizontal);
