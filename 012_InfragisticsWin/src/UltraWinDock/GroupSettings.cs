@@ -675,7 +675,7 @@ namespace Infragistics.Win.UltraWinDock
                 this.tabAreaAppearance = null;
             }
 
-            base.Dispose();
+            base.OnDispose();
         }
         #endregion // OnDispose
 
