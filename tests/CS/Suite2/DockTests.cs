@@ -1,4 +1,5 @@
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using Infragistics.Shared;
 using Infragistics.Win.UltraWinDock;
@@ -40,6 +41,81 @@ namespace SR5500.Tests.CS.Suite2
                 Assert.Same(form, dockingArea.Parent);
                 Assert.Equal(DockStyle.Left, dockingArea.Dock);
                 Assert.True(box.Parent.Bounds.Height > 0 && box.Visible);
+            }
+        }
+
+        [Fact]
+        public void RemovingADockAreaGivesEachOfItsControlsBackToTheForm()
+        {
+            using (var form = new Form { Size = new Size(600, 400) })
+            using (UltraDockManager manager = NewManager())
+            {
+                manager.HostControl = form;
+                form.Show();
+                var first = new TextBox();
+                var second = new TextBox();
+                DockAreaPane area = manager.DockAreas.Add(DockedLocation.DockedLeft);
+                area.Panes.Add(new DockableControlPane("first", "First", first));
+                area.Panes.Add(new DockableControlPane("second", "Second", second));
+                Application.DoEvents();
+
+                manager.DockAreas.Remove(area);
+
+                Assert.False(first.IsDisposed || second.IsDisposed);
+                Assert.Same(form, first.Parent);
+                Assert.Same(form, second.Parent);
+            }
+        }
+
+        [Fact]
+        public void PaneRepositionedWithinAnotherDockAreaMovesThere()
+        {
+            using (var form = new Form { Size = new Size(600, 400) })
+            using (UltraDockManager manager = NewManager())
+            {
+                manager.HostControl = form;
+                form.Show();
+                var box = new TextBox();
+                DockAreaPane left = manager.DockAreas.Add(DockedLocation.DockedLeft);
+                DockAreaPane right = manager.DockAreas.Add(DockedLocation.DockedRight);
+                var pane = new DockableControlPane("log", "Log", box);
+                left.Panes.Add(pane);
+                right.Panes.Add(new DockableControlPane("notes", "Notes", new TextBox()));
+                Application.DoEvents();
+
+                pane.RepositionToPane(right, PanePosition.Within);
+
+                Assert.Same(right, pane.Parent);
+                Assert.Equal(DockStyle.Right, box.Parent.Parent.Dock);
+            }
+        }
+
+        [Fact]
+        public void ManagerDisabledBeforeItHasAHostShowsDisabledTabAreas()
+        {
+            using (var form = new Form { Size = new Size(600, 400) })
+            using (UltraDockManager manager = NewManager())
+            {
+                manager.Enabled = false;
+                manager.HostControl = form;
+                form.Show();
+
+                var tabAreas = form.Controls.OfType<UnpinnedTabArea>().ToList();
+                Assert.Equal(4, tabAreas.Count);
+                Assert.All(tabAreas, tabArea => Assert.False(tabArea.Enabled));
+            }
+        }
+
+        private static UltraDockManager NewManager()
+        {
+            UltraLicenseProvider.GrantedForTests = true;
+            try
+            {
+                return new UltraDockManager();
+            }
+            finally
+            {
+                UltraLicenseProvider.GrantedForTests = false;
             }
         }
     }
