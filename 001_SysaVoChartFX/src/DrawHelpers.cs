@@ -48,137 +48,137 @@ namespace SysaVo.ChartFX {
 			c = e;
 		}
 		/// <summary>
-		/// Widens to long before multiplying so c * e cannot overflow int; the quotient is
-		/// truncated toward zero and f must not be zero. Example: MultiplyDivide(100000, 100000,
+		/// Widens to long before multiplying so value * multiplier cannot overflow int; the quotient is
+		/// truncated toward zero and divisor must not be zero. Example: MultiplyDivide(100000, 100000,
 		/// 1000) gives 10000000.
 		/// </summary>
-		internal static int MultiplyDivide(int c, int e, int f) {
-			long g = (long)c * e;
-			return (int)(g / f);
+		internal static int MultiplyDivide(int value, int multiplier, int divisor) {
+			long product = (long)value * multiplier;
+			return (int)(product / divisor);
 		}
-		internal static void SwapInts(ref int c, ref int e) {
-			int f = c;
-			c = e;
-			e = f;
+		internal static void SwapInts(ref int first, ref int second) {
+			int temp = first;
+			first = second;
+			second = temp;
 		}
-		internal static void SwapDoubles(ref double c, ref double e) {
-			double f = c;
-			c = e;
-			e = f;
+		internal static void SwapDoubles(ref double first, ref double second) {
+			double temp = first;
+			first = second;
+			second = temp;
 		}
-		internal static SetPropFlag DockAreaToFlag(DockArea c){
+		internal static SetPropFlag DockAreaToFlag(DockArea dockArea){
 			// Each DockArea value maps to one bit, so DockArea 3 yields flag value 8.
-			return (SetPropFlag)(1 << (int)c);
+			return (SetPropFlag)(1 << (int)dockArea);
 		}
-		internal static void ReleaseFont(ref Font c, bool e) {
-			if (e && c != null) {
-				c.Dispose();
-				c = null;
+		internal static void ReleaseFont(ref Font font, bool dispose) {
+			if (dispose && font != null) {
+				font.Dispose();
+				font = null;
 			}
 		}
-		internal static void Discard(Object c) {}
+		internal static void Discard(Object obj) {}
 		internal static Font CreateDefaultFont() {
 			Font e = new Font("Arial", 8.0f);
 			return e;
 		}
-		internal static void ApplySmoothing(IGraphicsEx c, SmoothFlags e) {
+		internal static void ApplySmoothing(IGraphicsEx gx, SmoothFlags flags) {
 			// High-contrast mode drops text anti-aliasing from the requested flags but keeps the
 			// other smoothing flags.
 			if (SystemInformation.HighContrast) { // disregard AntiAliasText, it doesn't work in high contrast colors
-				e &= ~SmoothFlags.AntiAliasText;
+				flags &= ~SmoothFlags.AntiAliasText;
 			}
-			c.Smooth = e;
+			gx.Smooth = flags;
 		}
-		internal static void SetDisplayInfoRecursive(Object c, IDisplayInfo e) {
-			if (c == null) return;
-			IRequiresDisplayInfo f = c as IRequiresDisplayInfo;
-			if (f != null) {
-				f.SetDisplayInfo(e);
+		internal static void SetDisplayInfoRecursive(Object obj, IDisplayInfo displayInfo) {
+			if (obj == null) return;
+			IRequiresDisplayInfo target = obj as IRequiresDisplayInfo;
+			if (target != null) {
+				target.SetDisplayInfo(displayInfo);
 			}
 			// Collections are walked depth-first; an object that is both IRequiresDisplayInfo and
 			// IEnumerable gets the info itself and then passes it to each item.
-			IEnumerable g = c as IEnumerable;
-			if (g != null) {
-				foreach (Object item in g)
-					DrawHelpers.SetDisplayInfoRecursive(item, e);
+			IEnumerable items = obj as IEnumerable;
+			if (items != null) {
+				foreach (Object item in items)
+					DrawHelpers.SetDisplayInfoRecursive(item, displayInfo);
 				return;
 			}
 		}
-		internal static void SetPositionRecursive(object c, int e) {
-			IPositionable f = c as IPositionable;
-			if (f != null) f.Position = e;
-			IEnumerable g = c as IEnumerable;
-			if (g != null) {
-				// Items are numbered in sequence from e, and nested collections restart from the
+		internal static void SetPositionRecursive(object obj, int position) {
+			IPositionable positionable = obj as IPositionable;
+			if (positionable != null) positionable.Position = position;
+			IEnumerable items = obj as IEnumerable;
+			if (items != null) {
+				// Items are numbered in sequence from position, and nested collections restart from the
 				// number their parent item received.
-				foreach (object item in g)
-					DrawHelpers.SetPositionRecursive(item, e++);
+				foreach (object item in items)
+					DrawHelpers.SetPositionRecursive(item, position++);
 				return;
 			}
 		}
 		/// <summary>
-		/// j is the default state of flag g. The value is inverted before and after Serialize, so
+		/// defaultState is the default state of flag. The value is inverted before and after Serialize, so
 		/// the stored bool means "differs from default" and writing the default state stores false.
 		/// </summary>
-		internal static UInt32 SerializeFlag(IPersistBase c, String e, UInt32 f, UInt32 g, bool i, bool j) {
-			bool k = ((f & (UInt32)g) != 0);
-			if (!j) 
-				k = !k;
-			c.Serialize(e, ref k, i);		
-			// After reading, k false means the default state, so j is flipped and the final test
-			// sets or clears g to match.
-			if (!k) 
-				j = !j;
-			if (j) 
-				return f | (UInt32)g;
+		internal static UInt32 SerializeFlag(IPersistBase persist, String name, UInt32 flags, UInt32 flag, bool defaultValue, bool defaultState) {
+			bool value = ((flags & (UInt32)flag) != 0);
+			if (!defaultState) 
+				value = !value;
+			persist.Serialize(name, ref value, defaultValue);		
+			// After reading, value false means the default state, so defaultState is flipped and the final test
+			// sets or clears flag to match.
+			if (!value) 
+				defaultState = !defaultState;
+			if (defaultState) 
+				return flags | (UInt32)flag;
 			else 
-				return f & ~(UInt32)g;
+				return flags & ~(UInt32)flag;
 		}
 
-		internal static double DegToRad(double c) {
-			return c * Math.PI / 180.0;
+		internal static double DegToRad(double degrees) {
+			return degrees * Math.PI / 180.0;
 		}
 
-		internal static double RadToDeg(double c) {
-			return c * 180.0 / Math.PI;
+		internal static double RadToDeg(double radians) {
+			return radians * 180.0 / Math.PI;
 		}
-		internal static int Clamp(int c, int e, int f) {
-			// Min is applied before Max, so if e > f the lower bound e wins.
-			c = Math.Min(c, f);
-			c = Math.Max(c, e);
-			return c;
+		internal static int Clamp(int value, int min, int max) {
+			// Min is applied before Max, so if min > max the lower bound min wins.
+			value = Math.Min(value, max);
+			value = Math.Max(value, min);
+			return value;
 		}
-		public static void PaintAdornmentOrFill(IGraphicsEx c, ref Rectangle e, IAdornment f, Color g, IAdornmentHost i) {
-			PaintInfo j;
+		public static void PaintAdornmentOrFill(IGraphicsEx gx, ref Rectangle rect, IAdornment adornment, Color color, IAdornmentHost host) {
+			PaintInfo paintInfo;
 
-			if (f != null) {
-				j = new PaintInfo();
-				j.gx = c;
-				j.adornmentInfo.host = i;
+			if (adornment != null) {
+				paintInfo = new PaintInfo();
+				paintInfo.gx = gx;
+				paintInfo.adornmentInfo.host = host;
 				// Falls back to the solid fill unless the adornment reports that it handled
 				// drawing.
-				if ((f.Draw(AdornmentItem.ChartArea, c, ref e, ref j.adornmentInfo, ref j) & Handled.Draw) != 0)
+				if ((adornment.Draw(AdornmentItem.ChartArea, gx, ref rect, ref paintInfo.adornmentInfo, ref paintInfo) & Handled.Draw) != 0)
 					return;
 			}
 		
-			Brush k = new SolidBrush(g);
-			c.FillRectangle(k, e);
-			k.Dispose();
+			Brush brush = new SolidBrush(color);
+			gx.FillRectangle(brush, rect);
+			brush.Dispose();
 		}
-		internal static void PaintAdornmentOrFillInfo(ref PaintInfo c, ref Rectangle e, IAdornment f, Color g) {
-			if (f != null && (f.Draw(AdornmentItem.ChartArea, c.gx, ref e, ref c.adornmentInfo, ref c) & Handled.Draw) != 0)
+		internal static void PaintAdornmentOrFillInfo(ref PaintInfo paintInfo, ref Rectangle rect, IAdornment adornment, Color color) {
+			if (adornment != null && (adornment.Draw(AdornmentItem.ChartArea, paintInfo.gx, ref rect, ref paintInfo.adornmentInfo, ref paintInfo) & Handled.Draw) != 0)
 				return;
 			
-			Brush k = new SolidBrush(g);
-			c.gx.FillRectangle(k, e);
-			k.Dispose();
+			Brush brush = new SolidBrush(color);
+			paintInfo.gx.FillRectangle(brush, rect);
+			brush.Dispose();
 		}
-		internal static bool IsRightToLeft(CultureInfo c) {
+		internal static bool IsRightToLeft(CultureInfo culture) {
 			// Compares only the two-letter language code, so every region of Arabic, Hebrew,
 			// Persian, Urdu or Syriac counts as right-to-left.
-			return "ar" == c.TwoLetterISOLanguageName || "he" == c.TwoLetterISOLanguageName 
-				|| "fa" == c.TwoLetterISOLanguageName || "ur" == c.TwoLetterISOLanguageName 
-				|| "syr" == c.TwoLetterISOLanguageName;
+			return "ar" == culture.TwoLetterISOLanguageName || "he" == culture.TwoLetterISOLanguageName 
+				|| "fa" == culture.TwoLetterISOLanguageName || "ur" == culture.TwoLetterISOLanguageName 
+				|| "syr" == culture.TwoLetterISOLanguageName;
 		}
 		internal static Color GetBorderColor(BorderEffect c, Color e) {
 			System.Drawing.Color f, g, i, j;
@@ -201,14 +201,14 @@ namespace SysaVo.ChartFX {
 					return Color.Transparent;
 			}
 		}
-		internal static Pen CreateBorderPen(Pen c, Color e, BorderEffect f) {
-			e = GetBorderColor(f, e);
-			Pen g = new Pen(e, c.Width);
+		internal static Pen CreateBorderPen(Pen pen, Color color, BorderEffect effect) {
+			color = GetBorderColor(effect, color);
+			Pen borderPen = new Pen(color, pen.Width);
 			// The border pen copies the width and any non-solid dash style; other pen settings are
 			// not carried over.
-			if (c.DashStyle != DashStyle.Solid)
-				g.DashStyle = c.DashStyle;
-			return g;
+			if (pen.DashStyle != DashStyle.Solid)
+				borderPen.DashStyle = pen.DashStyle;
+			return borderPen;
 		}
 		internal static void DrawImageMode(IGraphicsEx c, ref Rectangle e, Image f, ImageMode g, Color i, float j) {
 			int k, m;
@@ -284,11 +284,11 @@ namespace SysaVo.ChartFX {
 			}
 		}
 
-		internal static DateTime FromOADate(double c) {
-			return DateTime.FromOADate(c);
+		internal static DateTime FromOADate(double value) {
+			return DateTime.FromOADate(value);
 		}
-		internal static double ToOADate(ref DateTime c) {
-			return c.ToOADate();
+		internal static double ToOADate(ref DateTime date) {
+			return date.ToOADate();
 		}
 		internal static object LoadResource(String c, bool e) {
 			return DrawHelpers.GetResourceObject(Chart.sk, c, e);
@@ -372,36 +372,36 @@ namespace SysaVo.ChartFX {
 			}
 			return Color.FromArgb(c, i, j, k);
 		}
-		internal static void GetDarkShades(Color c, out Color e, out Color f) {
+		internal static void GetDarkShades(Color color, out Color dark, out Color darker) {
 			// Adding 1 before scaling lets 255 map to 224 and 192 instead of 223 and 191.
-			int g = (int)c.R + 1, i = (int)c.G + 1, j = (int)c.B + 1;
+			int red = (int)color.R + 1, green = (int)color.G + 1, blue = (int)color.B + 1;
 
-			e = Color.FromArgb(c.A,
-				7 * g / 8, 
-				7 * i / 8, 
-				7 * j / 8);
-			f = Color.FromArgb(c.A,
-				6 * g / 8, 
-				6 * i / 8, 
-				6 * j / 8);
+			dark = Color.FromArgb(color.A,
+				7 * red / 8, 
+				7 * green / 8, 
+				7 * blue / 8);
+			darker = Color.FromArgb(color.A,
+				6 * red / 8, 
+				6 * green / 8, 
+				6 * blue / 8);
 		}
-		internal static void GetLightShades(Color c, out Color e, out Color f) {
-			int g = (int)c.R, i = (int)c.G, j = (int)c.B;
+		internal static void GetLightShades(Color color, out Color light, out Color lighter) {
+			int red = (int)color.R, green = (int)color.G, blue = (int)color.B;
 			
 			/* can't let it overflow past 255... */
-			e = Color.FromArgb(c.A, 
-				Math.Min(0xff, 9 * g / 8), 
-				Math.Min(0xff, 9 * i / 8), 
-				Math.Min(0xff, 9 * j / 8));
-			f = Color.FromArgb(c.A, 
-				Math.Min(0xff, 10 * g / 8), 
-				Math.Min(0xff, 10 * i / 8), 
-				Math.Min(0xff, 10 * j / 8));
+			light = Color.FromArgb(color.A, 
+				Math.Min(0xff, 9 * red / 8), 
+				Math.Min(0xff, 9 * green / 8), 
+				Math.Min(0xff, 9 * blue / 8));
+			lighter = Color.FromArgb(color.A, 
+				Math.Min(0xff, 10 * red / 8), 
+				Math.Min(0xff, 10 * green / 8), 
+				Math.Min(0xff, 10 * blue / 8));
 		}
-		internal static void GetBevelColors(Color c, out Color e, out Color f, out Color g, out Color i) {
+		internal static void GetBevelColors(Color color, out Color dark, out Color darker, out Color light, out Color lighter) {
 			// The four outputs are ordered dark, darker, light, lighter.
-			DrawHelpers.GetDarkShades(c, out e, out f);
-			DrawHelpers.GetLightShades(c, out g, out i);
+			DrawHelpers.GetDarkShades(color, out dark, out darker);
+			DrawHelpers.GetLightShades(color, out light, out lighter);
 		}
 
 		/// <exclude/>
@@ -415,28 +415,28 @@ namespace SysaVo.ChartFX {
 			}
 		}
 
-		internal static IGraphicsEx CreateGraphics(object c) {
-			Graphics g;
-			Control control = c as Control;
+		internal static IGraphicsEx CreateGraphics(object owner) {
+			Graphics graphics;
+			Control control = owner as Control;
 			if (control != null)
-				g = control.CreateGraphics();
+				graphics = control.CreateGraphics();
 			else
-				g = Graphics.FromHwnd(IntPtr.Zero);
-			return new GraphicsEx(g);
+				graphics = Graphics.FromHwnd(IntPtr.Zero);
+			return new GraphicsEx(graphics);
 		}
-		internal static void OffsetRectByFlag(ref Rectangle c, SetPropFlag e, int f) {
-			switch (e){
+		internal static void OffsetRectByFlag(ref Rectangle rect, SetPropFlag flag, int offset) {
+			switch (flag){
 				case SetPropFlag.X:
-					c.X += f;
+					rect.X += offset;
 					break;
 				case SetPropFlag.Y:
-					c.Y += f;
+					rect.Y += offset;
 					break;
 				case SetPropFlag.Width:
-					c.Width += f;
+					rect.Width += offset;
 					break;
 				case SetPropFlag.Height:
-					c.Height += f;
+					rect.Height += offset;
 					break;
 				// X and Y together, and any other combination of flags, leave the rectangle
 				// unchanged.
@@ -465,54 +465,54 @@ namespace SysaVo.ChartFX {
 
 			return DrawHelpers.SubtractRects(ref g, ref i, f);
 		}
-		internal static void NormalizeDegrees(ref double c) {
+		internal static void NormalizeDegrees(ref double degrees) {
 			// The result lies in 0..360 inclusive; 360 is kept and -360 becomes 0.
-			while (c > 360) 
-				c = c - 360; 
-			while (c < 0) 
-				c = c + 360; 
+			while (degrees > 360) 
+				degrees = degrees - 360; 
+			while (degrees < 0) 
+				degrees = degrees + 360; 
 		}
-		internal static double GetAngle(double c, int e, int f) {
-			double g, i, j;
+		internal static double GetAngle(double degrees, int radiusX, int radiusY) {
+			double angle, x, y;
 
-			// Projects the angle onto an ellipse with radii e and f, so the returned angle is the
+			// Projects the angle onto an ellipse with radii radiusX and radiusY, so the returned angle is the
 			// ellipse's apparent angle. Example: 45 degrees on a 2:1 ellipse gives about 26.6.
-			DrawHelpers.GetPointOnCircle(c, e, f, 0, 0, out i, out j);
+			DrawHelpers.GetPointOnCircle(degrees, radiusX, radiusY, 0, 0, out x, out y);
 
-			if (i != 0) {
-				g = DrawHelpers.RadToDeg(Math.Atan(j / i)); 
-				if (i < 0) 
-					g += 180; 
+			if (x != 0) {
+				angle = DrawHelpers.RadToDeg(Math.Atan(y / x)); 
+				if (x < 0) 
+					angle += 180; 
 			} else {
-				if (j < 0)
-					g = -90; 
+				if (y < 0)
+					angle = -90; 
 				else
-					g = 90;
+					angle = 90;
 			}
 			// Negative results are moved into 0..360 only for positive input angles.
-			if (g < 0 && c > 0) 
-				g += 360; 
-			return g; 
+			if (angle < 0 && degrees > 0) 
+				angle += 360; 
+			return angle; 
 		}
-		internal static void GetPointOnCircle(double c, int e, int f, int g, int i, out double j, out double k) {
-			double m, n;
+		internal static void GetPointOnCircle(double degrees, int radiusX, int radiusY, int centerX, int centerY, out double x, out double y) {
+			double sin, cos;
 
-			double o = DrawHelpers.DegToRad(c);
-			m = Math.Sin(o);
-			n = Math.Cos(o);
-			if (m == 0 && n == 0) {
-				m = 0;
-				n = 1;
+			double radians = DrawHelpers.DegToRad(degrees);
+			sin = Math.Sin(radians);
+			cos = Math.Cos(radians);
+			if (sin == 0 && cos == 0) {
+				sin = 0;
+				cos = 1;
 			}
-			k = i + f * m;
-			j = g + e * n;
+			y = centerY + radiusY * sin;
+			x = centerX + radiusX * cos;
 		}
-		internal static void GetPointOnCircleInt(double c, int e, int f, int g, int i, out int j, out int k) {
-			double m, n;
+		internal static void GetPointOnCircleInt(double degrees, int radiusX, int radiusY, int centerX, int centerY, out int x, out int y) {
+			double exactX, exactY;
 
-			DrawHelpers.GetPointOnCircle(c, e, f, g, i, out m, out n);
-			k = (int)Math.Floor(n + 0.5);
-			j = (int)Math.Floor(m + 0.5);
+			DrawHelpers.GetPointOnCircle(degrees, radiusX, radiusY, centerX, centerY, out exactX, out exactY);
+			y = (int)Math.Floor(exactY + 0.5);
+			x = (int)Math.Floor(exactX + 0.5);
 		}
 		private static double GetEllipseDistance(int c, int e, int f, int g, int i, int j) {
 			double k, m, n; 
@@ -538,221 +538,221 @@ namespace SysaVo.ChartFX {
 			m = Math.Sqrt(c * c + e * e);
 			return n - m; 
 		}
-		internal static bool MoveRectToEdge(ref Rectangle c, ref Rectangle e, double f) {
-			int g, i;
-			int j = e.Width / 2;
-			int k = e.Height / 2;
-			g = (e.X + e.Right) / 2;
-			i = (e.Y + e.Bottom) / 2;
+		internal static bool MoveRectToEdge(ref Rectangle rect, ref Rectangle ellipse, double angle) {
+			int centerX, centerY;
+			int radiusX = ellipse.Width / 2;
+			int radiusY = ellipse.Height / 2;
+			centerX = (ellipse.X + ellipse.Right) / 2;
+			centerY = (ellipse.Y + ellipse.Bottom) / 2;
 
-			double n;
-			double m = DrawHelpers.GetEllipseDistance(c.Right, c.Y, g, i, j, k);
-			// Any corner outside the ellipse aborts the move and leaves c unchanged.
-			if (m < 0) return false;
-			n = m;
-			m = DrawHelpers.GetEllipseDistance(c.Right, c.Bottom, g, i, j, k);
-			if (m < 0) return false;
-			if (m < n) n = m;
-			m = DrawHelpers.GetEllipseDistance(c.X, c.Bottom, g, i, j, k);
-			if (m < 0) return false;
-			if (m < n) n = m;
-			m = DrawHelpers.GetEllipseDistance(c.X, c.Y, g, i, j, k);
-			if (m < 0) return false;
-			if (m < n) n = m;
+			double minDistance;
+			double distance = DrawHelpers.GetEllipseDistance(rect.Right, rect.Y, centerX, centerY, radiusX, radiusY);
+			// Any corner outside the ellipse aborts the move and leaves rect unchanged.
+			if (distance < 0) return false;
+			minDistance = distance;
+			distance = DrawHelpers.GetEllipseDistance(rect.Right, rect.Bottom, centerX, centerY, radiusX, radiusY);
+			if (distance < 0) return false;
+			if (distance < minDistance) minDistance = distance;
+			distance = DrawHelpers.GetEllipseDistance(rect.X, rect.Bottom, centerX, centerY, radiusX, radiusY);
+			if (distance < 0) return false;
+			if (distance < minDistance) minDistance = distance;
+			distance = DrawHelpers.GetEllipseDistance(rect.X, rect.Y, centerX, centerY, radiusX, radiusY);
+			if (distance < 0) return false;
+			if (distance < minDistance) minDistance = distance;
 
-			// Moves c toward angle f in radians by half the smallest corner clearance.
-			c.X += (int)(n * Math.Cos(f) / 2);
-			c.Y += (int)(n * Math.Sin(f) / 2);
+			// Moves rect toward angle in radians by half the smallest corner clearance.
+			rect.X += (int)(minDistance * Math.Cos(angle) / 2);
+			rect.Y += (int)(minDistance * Math.Sin(angle) / 2);
 			return true;
 		}
-		internal static void GetSquareMetrics(ref Rectangle c, bool e, out int f, out int g, out int i, out int j, bool k) {
-			if (k) {
-				int m;
+		internal static void GetSquareMetrics(ref Rectangle rect, bool is3D, out int centerX, out int centerY, out int radiusX, out int radiusY, bool square) {
+			if (square) {
+				int offset;
 
-				if (c.Width < c.Height) {
-					m = (c.Height - c.Width) / 2;
-					c.Height = c.Width;
-					c.Y += m;
+				if (rect.Width < rect.Height) {
+					offset = (rect.Height - rect.Width) / 2;
+					rect.Height = rect.Width;
+					rect.Y += offset;
 				} else {
-					m = (c.Width - c.Height) / 2;
-					c.Width = c.Height;
-					c.X += m;
+					offset = (rect.Width - rect.Height) / 2;
+					rect.Width = rect.Height;
+					rect.X += offset;
 				}
 			}
 			// Dimensions are rounded down to multiples of 4 so the half sizes and centre are whole
 			// numbers. Example: 103 becomes 100 with a half size of 50.
-			c.Width -= c.Width % 4;
-			c.Height -= c.Height % 4;
-			i = c.Width / 2;
-			j = c.Height / 2;
-			f = (c.Right + c.Left) / 2;
-			g = (c.Top + c.Bottom) / 2;
+			rect.Width -= rect.Width % 4;
+			rect.Height -= rect.Height % 4;
+			radiusX = rect.Width / 2;
+			radiusY = rect.Height / 2;
+			centerX = (rect.Right + rect.Left) / 2;
+			centerY = (rect.Top + rect.Bottom) / 2;
 		}
-		internal static void SwapSize(ref Size c) {
-			int e;
+		internal static void SwapSize(ref Size size) {
+			int width;
 
-			e = c.Width;
-			c.Width = c.Height;
-			c.Height = e;
+			width = size.Width;
+			size.Width = size.Height;
+			size.Height = width;
 		}
-		internal static void RotateSize(ref Size c, int e) {
-			double f = DrawHelpers.DegToRad(e);
-			double g = Math.Sin(f);
-			double i = Math.Cos(f);
-			// This is the bounding box of a w by h box rotated by e degrees. Example: 100x20 at 90
+		internal static void RotateSize(ref Size size, int degrees) {
+			double radians = DrawHelpers.DegToRad(degrees);
+			double sin = Math.Sin(radians);
+			double cos = Math.Cos(radians);
+			// This is the bounding box of a w by h box rotated by degrees. Example: 100x20 at 90
 			// degrees becomes 20x100.
-			int j = (int)(Math.Abs(c.Width * g) + Math.Abs(c.Height * i));
-			int k = (int)(Math.Abs(c.Width * i) + Math.Abs(c.Height * g));
+			int height = (int)(Math.Abs(size.Width * sin) + Math.Abs(size.Height * cos));
+			int width = (int)(Math.Abs(size.Width * cos) + Math.Abs(size.Height * sin));
 
-			c.Width = k;
-			c.Height = j;
+			size.Width = width;
+			size.Height = height;
 		}
-		internal static void RotateRect(ref Rectangle c) {
-			int e = c.Width;
+		internal static void RotateRect(ref Rectangle rect) {
+			int width = rect.Width;
 
 			// Swaps width and height about the same centre point.
-			c.X += c.Width / 2 - c.Height / 2;
-			c.Y += c.Height / 2 - c.Width / 2;
-			c.Width = c.Height;
-			c.Height = e;
+			rect.X += rect.Width / 2 - rect.Height / 2;
+			rect.Y += rect.Height / 2 - rect.Width / 2;
+			rect.Width = rect.Height;
+			rect.Height = width;
 		}
-		internal static Rectangle AlignRectangle(ref Rectangle c, ref Size e, StringAlignment f, StringAlignment g, bool i, bool j) {
-			Rectangle k;
+		internal static Rectangle AlignRectangle(ref Rectangle rect, ref Size size, StringAlignment horizontal, StringAlignment vertical, bool invertVertical, bool invertHorizontal) {
+			Rectangle result;
 
-			k = new Rectangle();
-			k.Width = e.Width;
-			k.Height = e.Height;
+			result = new Rectangle();
+			result.Width = size.Width;
+			result.Height = size.Height;
 
-			StringAlignment alignment = f;
+			StringAlignment alignment = horizontal;
 			switch (alignment){
 				case StringAlignment.Near:
-					// Near and Far swap meaning when j (horizontal) or i (vertical) is set. The +1
+					// Near and Far swap meaning when invertHorizontal or invertVertical is set. The +1
 					// makes the far edge inclusive.
-					if (j) 
-						k.X = c.Right - e.Width + 1;
+					if (invertHorizontal) 
+						result.X = rect.Right - size.Width + 1;
 					else
-						k.X = c.X;
+						result.X = rect.X;
 					break;
 				case StringAlignment.Far:
-					if (j) 
-						k.X = c.X;
+					if (invertHorizontal) 
+						result.X = rect.X;
 					else
-						k.X = c.Right - e.Width + 1;
+						result.X = rect.Right - size.Width + 1;
 					break;
 				case StringAlignment.Center:
-					k.X = (c.Left + c.Right) / 2 - e.Width / 2;
+					result.X = (rect.Left + rect.Right) / 2 - size.Width / 2;
 					break;
 			}
 
-			alignment = g;
+			alignment = vertical;
 			switch (alignment){
 				case StringAlignment.Near:
-					if (i) 
-						k.Y = c.Bottom - e.Height + 1;
+					if (invertVertical) 
+						result.Y = rect.Bottom - size.Height + 1;
 					else
-						k.Y = c.Y;
+						result.Y = rect.Y;
 					break;
 				case StringAlignment.Far:
-					if (i) 
-						k.Y = c.Y;
+					if (invertVertical) 
+						result.Y = rect.Y;
 					else
-						k.Y = c.Bottom - e.Height + 1;
+						result.Y = rect.Bottom - size.Height + 1;
 					break;
 				case StringAlignment.Center:
-					k.Y = (c.Top + c.Bottom) / 2 - e.Height / 2;
+					result.Y = (rect.Top + rect.Bottom) / 2 - size.Height / 2;
 					break;
 			}
-			return k;
+			return result;
 		}
-		internal static Font ShowFontDialog(Font c) {
+		internal static Font ShowFontDialog(Font font) {
 			using (FontDialog fontDialog = new FontDialog()) {
-				fontDialog.Font = c; 
+				fontDialog.Font = font; 
 				if (fontDialog.ShowDialog() == DialogResult.OK)
-					c = fontDialog.Font;
+					font = fontDialog.Font;
 			}
-			return c;
+			return font;
 		}
-		internal static void FillAndOutline(Graphics c, Color e, Rectangle f) {
-			System.Drawing.Color g, i;
-			Brush j;
-			Pen k;
+		internal static void FillAndOutline(Graphics graphics, Color color, Rectangle rect) {
+			System.Drawing.Color dark, darker;
+			Brush brush;
+			Pen pen;
 
 			// Transparent draws nothing, not even the outline.
-			if (e == Color.Transparent) 
+			if (color == Color.Transparent) 
 				return;
 
-			DrawHelpers.GetDarkShades(e, out g, out i);
-			j = new SolidBrush(e);
-			k = new Pen(i, 1);
-			c.FillRectangle(j, f);
-			c.DrawRectangle(k, f);
-			j.Dispose();
-			k.Dispose();
+			DrawHelpers.GetDarkShades(color, out dark, out darker);
+			brush = new SolidBrush(color);
+			pen = new Pen(darker, 1);
+			graphics.FillRectangle(brush, rect);
+			graphics.DrawRectangle(pen, rect);
+			brush.Dispose();
+			pen.Dispose();
 		}
 		internal static String[] SchemeNames {
 			get {
 				// The list is built once and cached. It is not locked, so concurrent first calls
 				// may each build it.
 				if (schemeNames == null) {
-					ArrayList c = new ArrayList();
+					ArrayList names = new ArrayList();
 						
-						Chart.to.ListPaletteNames("Default", c);
-						Chart.to.ListPaletteNames("ChartFX5", c);
-						Chart.to.ListPaletteNames("DarkPastels", c);
-						Chart.to.ListPaletteNames("HighContrast", c);
+						Chart.to.ListPaletteNames("Default", names);
+						Chart.to.ListPaletteNames("ChartFX5", names);
+						Chart.to.ListPaletteNames("DarkPastels", names);
+						Chart.to.ListPaletteNames("HighContrast", names);
 
-					schemeNames = (String[])c.ToArray(typeof(String));
+					schemeNames = (String[])names.ToArray(typeof(String));
 				}
 				return schemeNames;
 			}
 		}
-		internal static void DrawColorSwatch(Graphics c, Rectangle e, String f, bool g) {
-			ColorPalette i;
-			Rectangle j;
+		internal static void DrawColorSwatch(Graphics graphics, Rectangle rect, String schemeName, bool enabled) {
+			ColorPalette palette;
+			Rectangle cell;
 
-			i = new ColorPalette(f);
+			palette = new ColorPalette(schemeName);
 
-			DrawHelpers.FillAndOutline(c, i.ResolveColor((ElementColor)0, Color.Empty), e);
-			j = e;
-			j.Inflate(-8, -3);
-			DrawHelpers.FillAndOutline(c, i.ResolveColor((ElementColor)2, Color.Empty), j);
-			if (g) 
-				j.Inflate(-2, -2);
+			DrawHelpers.FillAndOutline(graphics, palette.ResolveColor((ElementColor)0, Color.Empty), rect);
+			cell = rect;
+			cell.Inflate(-8, -3);
+			DrawHelpers.FillAndOutline(graphics, palette.ResolveColor((ElementColor)2, Color.Empty), cell);
+			if (enabled) 
+				cell.Inflate(-2, -2);
 			else 
-				j.Inflate(-4, -3);
+				cell.Inflate(-4, -3);
 			// Splits the inner strip into six series cells with 4-pixel spacing.
-			j.Width = j.Width / 6 - 3;
+			cell.Width = cell.Width / 6 - 3;
 			for (int k = 0; k < 6; k++) {
-				DrawHelpers.FillAndOutline(c, i.GetSeriesColor(k), j);
-				j.X += j.Width + 4;
+				DrawHelpers.FillAndOutline(graphics, palette.GetSeriesColor(k), cell);
+				cell.X += cell.Width + 4;
 			}
-			if (g)
-				c.DrawRectangle(Pens.Black, e);
+			if (enabled)
+				graphics.DrawRectangle(Pens.Black, rect);
 		}
-		internal static void ShowDockMenu(Chart c, IBarImpl e, Point f, Rectangle g, CommandEventHandler i) {
-			ICommandBar j = c.Commands;
+		internal static void ShowDockMenu(Chart chart, IBarImpl bar, Point point, Rectangle clientRect, CommandEventHandler handler) {
+			ICommandBar commands = chart.Commands;
 
-			if (!g.Contains(f)) {
-				IUIObject k = c.ta;
-				int m;
-				m = k.GetCommandMenu(null, f.X, f.Y);
-				j.ShowCommandMenu(null, m, e.Control, f, null, (CommandMenuFlags)1, k);
+			if (!clientRect.Contains(point)) {
+				IUIObject uiObject = chart.ta;
+				int menu;
+				menu = uiObject.GetCommandMenu(null, point.X, point.Y);
+				commands.ShowCommandMenu(null, menu, bar.Control, point, null, (CommandMenuFlags)1, uiObject);
 			} else {
-				CommandID n = CommandID.DS;
-				switch (e.Docked) {
+				CommandID commandId = CommandID.DS;
+				switch (bar.Docked) {
 					// Only the first four dock positions change the preselected item; Left,
 					// Left|Bottom and other values keep CommandID.DS.
 					case Docked.Left|Docked.Top:
-						n = CommandID.DS; 
+						commandId = CommandID.DS; 
 						break;
 					case Docked.Top:
-						n = CommandID.DT; 
+						commandId = CommandID.DT; 
 						break;
 					case Docked.Right|Docked.Top:
-						n = CommandID.DU; 
+						commandId = CommandID.DU; 
 						break;
 					case Docked.Right:
-						n = CommandID.DV; 
+						commandId = CommandID.DV; 
 						break;
 					case Docked.Left:
 						break;
@@ -760,28 +760,28 @@ namespace SysaVo.ChartFX {
 						break;
 				}
 				// Menu positions are measured as offsets from CommandID.DI.
-				j.GetCommandFromPos((int)n - (int)CommandID.DI).Checked = true;
-				j.ShowCommandMenu(null, (int)CommandID.DW - (int)CommandID.DI, e.Control, f, i, (CommandMenuFlags)1, null);
+				commands.GetCommandFromPos((int)commandId - (int)CommandID.DI).Checked = true;
+				commands.ShowCommandMenu(null, (int)CommandID.DW - (int)CommandID.DI, bar.Control, point, handler, (CommandMenuFlags)1, null);
 			}
 		}
 		/// <summary>
 		/// Indexes 0 to 3 match the order of the dock menu cases; other values leave Docked
 		/// unchanged.
 		/// </summary>
-		internal static void SetDocked(IBarImpl c, int e) {
-			int f = e;
+		internal static void SetDocked(IBarImpl bar, int index) {
+			int f = index;
 			switch (f) {
 				case 0:
-					c.Docked = Docked.Left|Docked.Top;
+					bar.Docked = Docked.Left|Docked.Top;
 					break;
 				case 1:
-					c.Docked = Docked.Top;
+					bar.Docked = Docked.Top;
 					break;
 				case 2:
-					c.Docked = Docked.Right|Docked.Top;
+					bar.Docked = Docked.Right|Docked.Top;
 					break;
 				case 3:
-					c.Docked = Docked.Right;
+					bar.Docked = Docked.Right;
 					break;
 				default:
 					break;
@@ -815,22 +815,22 @@ namespace SysaVo.ChartFX {
 				c.Items.Add(e.EF(String.Format(j, f, i)));
 			c.MaxDropDownItems = g;
 		}
-		internal static void SerializeCulture(IPersistBase c, bool e, ref CultureInfo f) {
+		internal static void SerializeCulture(IPersistBase persist, bool storing, ref CultureInfo culture) {
 			// A null culture is stored as null, and loading null gives a null culture.
-			String g = (f == null) ? null : f.Name;
+			String name = (culture == null) ? null : culture.Name;
 
-			c.Serialize("Culture", ref g, null);
-			if (!e) 
-				f = (g == null) ? null : new CultureInfo(g);
+			persist.Serialize("Culture", ref name, null);
+			if (!storing) 
+				culture = (name == null) ? null : new CultureInfo(name);
 		}
-		internal static double FloorEpsilon(double c) {
+		internal static double FloorEpsilon(double value) {
 			// The small epsilon absorbs floating-point error, so 2.9999999999999996 floors to 3.
 			// CeilingEpsilon at 749 mirrors this in the other direction.
-			return Math.Floor(c+1e-13);
+			return Math.Floor(value+1e-13);
 		}
 
-		internal static double CeilingEpsilon(double c) {
-			return Math.Ceiling(c-1e-13);
+		internal static double CeilingEpsilon(double value) {
+			return Math.Ceiling(value-1e-13);
 		}
 	}
 }
