@@ -78,8 +78,7 @@ namespace SysaVo.ChartFX {
 		}
 		internal static void Discard(Object obj) {}
 		internal static Font CreateDefaultFont() {
-			Font e = new Font("Arial", 8.0f);
-			return e;
+			return new Font("Arial", 8.0f);
 		}
 		internal static void ApplySmoothing(IGraphicsEx gx, SmoothFlags flags) {
 			// High-contrast mode drops text anti-aliasing from the requested flags but keeps the
@@ -769,8 +768,7 @@ namespace SysaVo.ChartFX {
 		/// unchanged.
 		/// </summary>
 		internal static void SetDocked(IBarImpl bar, int index) {
-			int f = index;
-			switch (f) {
+			switch (index) {
 				case 0:
 					bar.Docked = Docked.Left|Docked.Top;
 					break;
