@@ -120,7 +120,7 @@ namespace SysaVo.ChartFX {
 		/// the stored bool means "differs from default" and writing the default state stores false.
 		/// </summary>
 		internal static UInt32 SerializeFlag(IPersistBase persist, String name, UInt32 flags, UInt32 flag, bool defaultValue, bool defaultState) {
-			bool value = ((flags & (UInt32)flag) != 0);
+			bool value = ((flags & flag) != 0);
 			if (!defaultState) 
 				value = !value;
 			persist.Serialize(name, ref value, defaultValue);		
@@ -129,9 +129,9 @@ namespace SysaVo.ChartFX {
 			if (!value) 
 				defaultState = !defaultState;
 			if (defaultState) 
-				return flags | (UInt32)flag;
+				return flags | flag;
 			else 
-				return flags & ~(UInt32)flag;
+				return flags & ~flag;
 		}
 
 		internal static double DegToRad(double degrees) {
@@ -373,7 +373,7 @@ namespace SysaVo.ChartFX {
 		}
 		internal static void GetDarkShades(Color color, out Color dark, out Color darker) {
 			// Adding 1 before scaling lets 255 map to 224 and 192 instead of 223 and 191.
-			int red = (int)color.R + 1, green = (int)color.G + 1, blue = (int)color.B + 1;
+			int red = color.R + 1, green = color.G + 1, blue = color.B + 1;
 
 			dark = Color.FromArgb(color.A,
 				7 * red / 8, 
@@ -385,7 +385,7 @@ namespace SysaVo.ChartFX {
 				6 * blue / 8);
 		}
 		internal static void GetLightShades(Color color, out Color light, out Color lighter) {
-			int red = (int)color.R, green = (int)color.G, blue = (int)color.B;
+			int red = color.R, green = color.G, blue = color.B;
 			
 			/* can't let it overflow past 255... */
 			light = Color.FromArgb(color.A, 
