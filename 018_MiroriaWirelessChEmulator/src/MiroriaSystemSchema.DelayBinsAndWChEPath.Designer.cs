@@ -15,9 +15,9 @@ namespace Miroria.WirelessChEmulator
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			protected void raise_DelayBinsRowDeleting(object sender, DelayBinsRowChangeEvent e)
 			{
-				if (eas != null)
+				if (delayBinsRowDeletingHandler != null)
 				{
-					eas(sender, e);
+					delayBinsRowDeletingHandler(sender, e);
 				}
 			}
 		}
@@ -395,13 +395,13 @@ namespace Miroria.WirelessChEmulator
 
 			private DataColumn columnWChEChannel_Id;
 
-			private WChEPathRowChangeEventHandler eax;
+			private WChEPathRowChangeEventHandler wChEPathRowChangedHandler;
 
-			private WChEPathRowChangeEventHandler eay;
+			private WChEPathRowChangeEventHandler wChEPathRowChangingHandler;
 
-			private WChEPathRowChangeEventHandler eaz;
+			private WChEPathRowChangeEventHandler wChEPathRowDeletedHandler;
 
-			private WChEPathRowChangeEventHandler eba;
+			private WChEPathRowChangeEventHandler wChEPathRowDeletingHandler;
 
 			[Browsable(false)]
 			public int Count => base.Rows.Count;
@@ -450,10 +450,10 @@ namespace Miroria.WirelessChEmulator
 			internal WChEPathDataTable(DataTable table)
 				: base(table.TableName)
 			{
-				eax = null;
-				eay = null;
-				eaz = null;
-				eba = null;
+				wChEPathRowChangedHandler = null;
+				wChEPathRowChangingHandler = null;
+				wChEPathRowDeletedHandler = null;
+				wChEPathRowDeletingHandler = null;
 				if (table.CaseSensitive != table.DataSet.CaseSensitive)
 				{
 					CaseSensitive = table.CaseSensitive;
@@ -475,10 +475,10 @@ namespace Miroria.WirelessChEmulator
 			internal WChEPathDataTable()
 				: base("WChEPath")
 			{
-				eax = null;
-				eay = null;
-				eaz = null;
-				eba = null;
+				wChEPathRowChangedHandler = null;
+				wChEPathRowChangingHandler = null;
+				wChEPathRowDeletedHandler = null;
+				wChEPathRowDeletingHandler = null;
 				InitClass();
 			}
 
@@ -641,27 +641,27 @@ namespace Miroria.WirelessChEmulator
 			protected override void OnRowChanged(DataRowChangeEventArgs e)
 			{
 				base.OnRowChanged(e);
-				if (eax != null)
+				if (wChEPathRowChangedHandler != null)
 				{
-					eax(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
+					wChEPathRowChangedHandler(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
 				}
 			}
 
 			protected override void OnRowChanging(DataRowChangeEventArgs e)
 			{
 				base.OnRowChanging(e);
-				if (eay != null)
+				if (wChEPathRowChangingHandler != null)
 				{
-					eay(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
+					wChEPathRowChangingHandler(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
 				}
 			}
 
 			protected override void OnRowDeleted(DataRowChangeEventArgs e)
 			{
 				base.OnRowDeleted(e);
-				if (eaz != null)
+				if (wChEPathRowDeletedHandler != null)
 				{
-					eaz(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
+					wChEPathRowDeletedHandler(this, new WChEPathRowChangeEvent((WChEPathRow)e.Row, e.Action));
 				}
 			}
 		}

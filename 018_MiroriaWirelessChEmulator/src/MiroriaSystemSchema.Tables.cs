@@ -3505,15 +3505,15 @@ namespace Miroria.WirelessChEmulator
 			private DataColumn columnDelayBins_Id;
 			private DataColumn columnWChEChannel_Id;
 
-			private DelayBinsRowChangeEventHandler eas;
+			private DelayBinsRowChangeEventHandler delayBinsRowDeletingHandler;
 
 			public event DelayBinsRowChangeEventHandler DelayBinsRowChanged;
 			public event DelayBinsRowChangeEventHandler DelayBinsRowChanging;
 			public event DelayBinsRowChangeEventHandler DelayBinsRowDeleted;
 			public event DelayBinsRowChangeEventHandler DelayBinsRowDeleting
 			{
-				add { eas += value; }
-				remove { eas -= value; }
+				add { delayBinsRowDeletingHandler += value; }
+				remove { delayBinsRowDeletingHandler -= value; }
 			}
 
 			internal DelayBinsDataTable()

@@ -126,7 +126,7 @@ namespace Miroria.WirelessChEmulator
         //
         //*****************Event Handlers******************************
         //        
-		private CoupledParamChangeHandler       ecc;
+		private CoupledParamChangeHandler       coupledParamChangeHandler;
 		public override event CoupledParamChangeHandler    OnCoupledParamChange
 		{
 			// Synchronized accessors lock the instance, so handlers can be added and removed while
@@ -134,65 +134,65 @@ namespace Miroria.WirelessChEmulator
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			add
 			{
-				ecc = (CoupledParamChangeHandler) System.Delegate.Combine(ecc, value);
+				coupledParamChangeHandler = (CoupledParamChangeHandler) System.Delegate.Combine(coupledParamChangeHandler, value);
 			}
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			remove
 			{
-				ecc = (CoupledParamChangeHandler) System.Delegate.Remove(ecc, value);
+				coupledParamChangeHandler = (CoupledParamChangeHandler) System.Delegate.Remove(coupledParamChangeHandler, value);
 			}
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
 		protected override void raise_OnCoupledParamChange(object i1, CoupledParamEventArgs i2)
 		{
-			if(ecc != null)
-				ecc(i1, i2);        
+			if(coupledParamChangeHandler != null)
+				coupledParamChangeHandler(i1, i2);        
 		}
 
-		private AutosetProgressChangeHandler       ecd;
+		private AutosetProgressChangeHandler       autosetProgressChangeHandler;
 		public override event AutosetProgressChangeHandler    OnAutosetProgressChange
 		{
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			add
 			{
-				ecd = (AutosetProgressChangeHandler) System.Delegate.Combine(ecd, value);
+				autosetProgressChangeHandler = (AutosetProgressChangeHandler) System.Delegate.Combine(autosetProgressChangeHandler, value);
 			}
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			remove
 			{
-				ecd = (AutosetProgressChangeHandler) System.Delegate.Remove(ecd, value);
+				autosetProgressChangeHandler = (AutosetProgressChangeHandler) System.Delegate.Remove(autosetProgressChangeHandler, value);
 			}
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
 		protected override void raise_OnAutosetProgressChange(object i1, DriverFunction.AutosetProgressEventArgs i2)
 		{
-			if(ecd != null)
-				ecd(i1, i2);        
+			if(autosetProgressChangeHandler != null)
+				autosetProgressChangeHandler(i1, i2);        
 		}
 
-		private RecoverRTServerEventHandler                  ece;
+		private RecoverRTServerEventHandler                  recoverRTServerHandler;
 		[EditorBrowsable(EditorBrowsableState.Advanced)]
 		public override event RecoverRTServerEventHandler    OnRecoverRTServer
 		{
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			add
 			{
-				ece = (RecoverRTServerEventHandler) System.Delegate.Combine(ece, value);
+				recoverRTServerHandler = (RecoverRTServerEventHandler) System.Delegate.Combine(recoverRTServerHandler, value);
 			}
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			remove
 			{
-				ece = (RecoverRTServerEventHandler) System.Delegate.Remove(ece, value);
+				recoverRTServerHandler = (RecoverRTServerEventHandler) System.Delegate.Remove(recoverRTServerHandler, value);
 			}
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
 		protected override void raise_OnRecoverRTServer(object i1, System.EventArgs i2)
 		{
-			if(ece != null)
-				ece(i1, i2);        
+			if(recoverRTServerHandler != null)
+				recoverRTServerHandler(i1, i2);        
 		}
 		#endregion 
 		#region External and Internal utility routines

@@ -39,7 +39,7 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 		
 		// Event implementer
 		#region Event implementer
-		private DEECompileProgressChangeHandler ecb;   
+		private DEECompileProgressChangeHandler deeCompileProgressChangeHandler;   
 		internal override void Fire_OnDEECompileProgressChange(object sender, DriverFunction.DEECompileProgressEventArgs args) {
 		TraceLevel tl;
 		
@@ -308,11 +308,11 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 				// the handler list is never changed during a raise.
 				[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] 
 					add{ 
-						ecb +=value; 
+						deeCompileProgressChangeHandler +=value; 
 					} 
 				[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] 
 				remove{ 
-						ecb -=value; 
+						deeCompileProgressChangeHandler -=value; 
 					}
 			}
 
@@ -321,8 +321,8 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] 		
         protected override void raise_OnDEECompileProgressChange(System.Object i1, DriverFunction.DEECompileProgressEventArgs i2) {
 
-			if(ecb != null){ 
-				ecb(i1, i2);
+			if(deeCompileProgressChangeHandler != null){ 
+				deeCompileProgressChangeHandler(i1, i2);
 			} 
 		} 
 	}
