@@ -108,19 +108,19 @@ namespace Miroria.WirelessChEmulator
 
         #region OnCoupledParamChange Event
         public virtual event Miroria.WirelessChEmulator.CoupledParamChangeHandler OnCoupledParamChange;
-        protected virtual void raise_OnCoupledParamChange(Object i1, CoupledParamEventArgs i2)
+        protected virtual void raise_OnCoupledParamChange(Object sender, CoupledParamEventArgs e)
         {
             // An event with no subscribers is null; invoking it without this check would throw
             // NullReferenceException. Handlers run synchronously on the raising thread.
-            if (OnCoupledParamChange != null) OnCoupledParamChange(i1, i2);
+            if (OnCoupledParamChange != null) OnCoupledParamChange(sender, e);
         }
         #endregion OnCoupledParamChange Event
 
         #region OnAutosetProgressChange Event
         public virtual event Miroria.WirelessChEmulator.AutosetProgressChangeHandler OnAutosetProgressChange;
-        protected virtual void raise_OnAutosetProgressChange(Object i1, AutosetProgressEventArgs i2)
+        protected virtual void raise_OnAutosetProgressChange(Object sender, AutosetProgressEventArgs e)
         {
-            if (OnAutosetProgressChange != null) OnAutosetProgressChange(i1, i2);
+            if (OnAutosetProgressChange != null) OnAutosetProgressChange(sender, e);
         }
         #endregion OnAutosetProgressChange Event
         #region Events
@@ -140,10 +140,10 @@ namespace Miroria.WirelessChEmulator
         [EditorBrowsable(EditorBrowsableState.Never)]
         public virtual event RecoverRTServerEventHandler OnRecoverRTServer;
 
-        protected virtual void raise_OnRecoverRTServer(Object i1, System.EventArgs i2)
+        protected virtual void raise_OnRecoverRTServer(Object sender, System.EventArgs e)
         {
             // Same null guard as the other raise methods; a missing handler is silently skipped.
-            if (OnRecoverRTServer != null) OnRecoverRTServer(i1, i2);
+            if (OnRecoverRTServer != null) OnRecoverRTServer(sender, e);
         }
 
         #endregion Specialized Event(s)

@@ -344,9 +344,9 @@ namespace Miroria.WirelessChEmulator
 			/// another thread that adds or removes a handler of this table will deadlock.
 			/// </summary>
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_MiroriaSystemRowChanged(object i1, MiroriaSystemRowChangeEvent i2) {
+			protected void raise_MiroriaSystemRowChanged(object sender, MiroriaSystemRowChangeEvent e) {
 				if ((rowChangedHandler != null)) {
-					rowChangedHandler(i1, i2);
+					rowChangedHandler(sender, e);
 				}
 			}
 
@@ -362,9 +362,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_MiroriaSystemRowChanging(object i1, MiroriaSystemRowChangeEvent i2) {
+			protected void raise_MiroriaSystemRowChanging(object sender, MiroriaSystemRowChangeEvent e) {
 				if ((rowChangingHandler != null)) {
-					rowChangingHandler(i1, i2);
+					rowChangingHandler(sender, e);
 				}
 			}
 
@@ -380,9 +380,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_MiroriaSystemRowDeleted(object i1, MiroriaSystemRowChangeEvent i2) {
+			protected void raise_MiroriaSystemRowDeleted(object sender, MiroriaSystemRowChangeEvent e) {
 				if ((rowDeletedHandler != null)) {
-					rowDeletedHandler(i1, i2);
+					rowDeletedHandler(sender, e);
 				}
 			}
             
@@ -398,9 +398,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_MiroriaSystemRowDeleting(object i1, MiroriaSystemRowChangeEvent i2) {
+			protected void raise_MiroriaSystemRowDeleting(object sender, MiroriaSystemRowChangeEvent e) {
 				if ((rowDeletingHandler != null)) {
-					rowDeletingHandler(i1, i2);
+					rowDeletingHandler(sender, e);
 				}
 			}
 		}
@@ -667,9 +667,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_SoftwareOptionsRowChanged(object i1, SoftwareOptionsRowChangeEvent i2) {
+			protected void raise_SoftwareOptionsRowChanged(object sender, SoftwareOptionsRowChangeEvent e) {
 				if ((rowChangedHandler != null)) {
-					rowChangedHandler(i1, i2);
+					rowChangedHandler(sender, e);
 				}
 			}
 
@@ -685,9 +685,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_SoftwareOptionsRowChanging(object i1, SoftwareOptionsRowChangeEvent i2) {
+			protected void raise_SoftwareOptionsRowChanging(object sender, SoftwareOptionsRowChangeEvent e) {
 				if ((rowChangingHandler != null)) {
-					rowChangingHandler(i1, i2);
+					rowChangingHandler(sender, e);
 				}
 			}
 
@@ -703,9 +703,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_SoftwareOptionsRowDeleted(object i1, SoftwareOptionsRowChangeEvent i2) {
+			protected void raise_SoftwareOptionsRowDeleted(object sender, SoftwareOptionsRowChangeEvent e) {
 				if ((rowDeletedHandler != null)) {
-					rowDeletedHandler(i1, i2);
+					rowDeletedHandler(sender, e);
 				}
 			}
 
@@ -721,9 +721,9 @@ namespace Miroria.WirelessChEmulator
 			}
             
 			[System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-			protected void raise_SoftwareOptionsRowDeleting(object i1, SoftwareOptionsRowChangeEvent i2) {
+			protected void raise_SoftwareOptionsRowDeleting(object sender, SoftwareOptionsRowChangeEvent e) {
 				if ((rowDeletingHandler != null)) {
-					rowDeletingHandler(i1, i2);
+					rowDeletingHandler(sender, e);
 				}
 			}
 		}

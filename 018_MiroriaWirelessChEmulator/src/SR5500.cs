@@ -144,10 +144,10 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
-		protected override void raise_OnCoupledParamChange(object i1, CoupledParamEventArgs i2)
+		protected override void raise_OnCoupledParamChange(object sender, CoupledParamEventArgs e)
 		{
 			if(coupledParamChangeHandler != null)
-				coupledParamChangeHandler(i1, i2);        
+				coupledParamChangeHandler(sender, e);        
 		}
 
 		private AutosetProgressChangeHandler       autosetProgressChangeHandler;
@@ -166,10 +166,10 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
-		protected override void raise_OnAutosetProgressChange(object i1, DriverFunction.AutosetProgressEventArgs i2)
+		protected override void raise_OnAutosetProgressChange(object sender, DriverFunction.AutosetProgressEventArgs e)
 		{
 			if(autosetProgressChangeHandler != null)
-				autosetProgressChangeHandler(i1, i2);        
+				autosetProgressChangeHandler(sender, e);        
 		}
 
 		private RecoverRTServerEventHandler                  recoverRTServerHandler;
@@ -189,10 +189,10 @@ namespace Miroria.WirelessChEmulator
 		}
 
 		[MethodImpl(MethodImplOptions.Synchronized)]
-		protected override void raise_OnRecoverRTServer(object i1, System.EventArgs i2)
+		protected override void raise_OnRecoverRTServer(object sender, System.EventArgs e)
 		{
 			if(recoverRTServerHandler != null)
-				recoverRTServerHandler(i1, i2);        
+				recoverRTServerHandler(sender, e);        
 		}
 		#endregion 
 		#region External and Internal utility routines

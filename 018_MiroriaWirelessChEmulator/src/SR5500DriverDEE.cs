@@ -319,10 +319,10 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 
 		[System.Runtime.CompilerServices.SpecialName]
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)] 		
-        protected override void raise_OnDEECompileProgressChange(System.Object i1, DriverFunction.DEECompileProgressEventArgs i2) {
+        protected override void raise_OnDEECompileProgressChange(System.Object sender, DriverFunction.DEECompileProgressEventArgs e) {
 
 			if(deeCompileProgressChangeHandler != null){ 
-				deeCompileProgressChangeHandler(i1, i2);
+				deeCompileProgressChangeHandler(sender, e);
 			} 
 		} 
 	}

@@ -26,10 +26,10 @@ namespace Miroria.WirelessChEmulator {
 
         #region OnCoupledParamChange Event
         public virtual event Miroria.WirelessChEmulator.CoupledParamChangeHandler OnCoupledParamChange;
-        protected virtual void raise_OnCoupledParamChange(Object i1, CoupledParamEventArgs i2)
+        protected virtual void raise_OnCoupledParamChange(Object sender, CoupledParamEventArgs e)
         {
             // A null check is needed because an event with no subscribers is null.
-            if (OnCoupledParamChange != null) OnCoupledParamChange(i1, i2);
+            if (OnCoupledParamChange != null) OnCoupledParamChange(sender, e);
         }
         #endregion OnCoupledParamChange Event
 

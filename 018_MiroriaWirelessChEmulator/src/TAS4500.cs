@@ -84,11 +84,11 @@ namespace Miroria.WirelessChEmulator
         /// using this instrument can deadlock.
         /// </summary>
         [MethodImpl(MethodImplOptions.Synchronized)]
-        protected override void raise_OnCoupledParamChange(object i1, CoupledParamEventArgs i2)
+        protected override void raise_OnCoupledParamChange(object sender, CoupledParamEventArgs e)
         {
             if (this.coupledParamChangeHandler != null)
             {
-                this.coupledParamChangeHandler(i1, i2);
+                this.coupledParamChangeHandler(sender, e);
             }
         }
     }

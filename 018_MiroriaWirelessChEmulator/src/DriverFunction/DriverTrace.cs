@@ -281,14 +281,14 @@ namespace Miroria.WirelessChEmulator.DriverFunction
 		/// handler that waits on another thread raising here would deadlock.
 		/// </summary>
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized), System.Runtime.CompilerServices.SpecialName]
-		protected void raise_OnDriverTraceWrite(object i1, DriverTraceEventArgs i2) { if (OnDriverTraceWrite!= null) OnDriverTraceWrite(i1, i2); }
+		protected void raise_OnDriverTraceWrite(object sender, DriverTraceEventArgs e) { if (OnDriverTraceWrite!= null) OnDriverTraceWrite(sender, e); }
 		public event ProgressWriteHandler OnProgressWrite;
 		/// <summary>
 		/// Progress raises use the same instance lock as trace raises, so they also block each
 		/// other.
 		/// </summary>
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized), System.Runtime.CompilerServices.SpecialName]
-		protected void raise_OnProgressWrite(object i1, ProgressEventArgs i2) { if (OnProgressWrite!= null) OnProgressWrite(i1, i2); }
+		protected void raise_OnProgressWrite(object sender, ProgressEventArgs e) { if (OnProgressWrite!= null) OnProgressWrite(sender, e); }
 
         public virtual bool IsCacheEnabled
         {

@@ -404,7 +404,7 @@ namespace Miroria.WirelessChEmulator
 		/// handler holds up other raises on the same instance.
 		/// </summary>
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized), System.Runtime.CompilerServices.SpecialName]
-		protected virtual void raise_OnDEECompileProgressChange(object i1, DEECompileProgressEventArgs i2) { if (OnDEECompileProgressChange!= null) OnDEECompileProgressChange(i1, i2); }
+		protected virtual void raise_OnDEECompileProgressChange(object sender, DEECompileProgressEventArgs e) { if (OnDEECompileProgressChange!= null) OnDEECompileProgressChange(sender, e); }
 
         public virtual void AbortCompile()
         {

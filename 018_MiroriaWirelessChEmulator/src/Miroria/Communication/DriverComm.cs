@@ -596,11 +596,11 @@ namespace Miroria.Communication
 		/// handlers run one at a time.
 		/// </summary>
 		[MethodImpl(MethodImplOptions.Synchronized)]
-		protected void raise_OnCommTraceWrite(object i1, CommTraceEventArgs i2)
+		protected void raise_OnCommTraceWrite(object sender, CommTraceEventArgs e)
 		{
 			// Checking for null skips raising the event when no handler is subscribed.
 			if(OnCommTraceWrite!=null)
-				OnCommTraceWrite(i1, i2);
+				OnCommTraceWrite(sender, e);
 		}
 
 	
