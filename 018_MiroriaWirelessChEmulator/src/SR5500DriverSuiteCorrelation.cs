@@ -477,7 +477,7 @@ namespace Miroria.WirelessChEmulator
         /// Tightens [pij1, pij2] by walking each end inward in 0.01 steps until solve_rv succeeds
         /// at that value. Returns true when the ends cross, meaning no value in the range works.
         /// </summary>
-        private bool adjust_range(int int1, int int2, int int3)
+        private bool adjust_range(int p1, int rv_num_m1, int src_num)
         {
             if(pij1 <= 0.0)
             {
@@ -520,10 +520,10 @@ namespace Miroria.WirelessChEmulator
                 while(true)
                 {
                     if(_compVsEnvMode == SuiteCorrelMode.Envelope)
-                        p[int1, int3] = Math.Sqrt(pj1);
+                        p[p1, src_num] = Math.Sqrt(pj1);
                     else
-                        p[int1, int3] = pj1;
-                    if(solve_rv(int2, int3) != true)
+                        p[p1, src_num] = pj1;
+                    if(solve_rv(rv_num_m1, src_num) != true)
                     {
                         pj1 += 0.01;
                         if(pj1 > pj2)
@@ -541,10 +541,10 @@ namespace Miroria.WirelessChEmulator
                 while(true)
                 {
                     if(_compVsEnvMode == SuiteCorrelMode.Envelope)
-                        p[int1, int3] = Math.Sqrt(pj2);
+                        p[p1, src_num] = Math.Sqrt(pj2);
                     else
-                        p[int1 ,int3] = pj2;
-                    if(solve_rv(int2 ,int3) != true)
+                        p[p1 ,src_num] = pj2;
+                    if(solve_rv(rv_num_m1 ,src_num) != true)
                     {
                         pj2 -= 0.01;
                         if(pj2 < pj1)
