@@ -251,24 +251,20 @@ namespace Miroria.WirelessChEmulator
 		// This method connects to the instrument in parallel threads.
 		internal void ConnectParallel()
 		{
-			SR5500 otherSR5500 = null;
-			System.Exception localException = null;
-			otherSR5500 = (SR5500) this;
 			// Resetting the error state at the start keeps a failure from an earlier run from
 			// being reported again.
 			_parallelConnectError = false;
 			_parallelConnectException = null;
-			if (!otherSR5500.Comm.IsConnected)
+			if (!Comm.IsConnected)
 			{
 				try
 				{
-					otherSR5500.Comm.Connect();
+					Comm.Connect();
 				}
 				catch (System.Exception genE)
 				{
-					localException = genE;
 					_parallelConnectError = true;
-					_parallelConnectException = localException;
+					_parallelConnectException = genE;
 				}
 			}
 		}
@@ -297,11 +293,9 @@ namespace Miroria.WirelessChEmulator
 			set
 			{
 				string cmdStr = null;
-				SR5500 _this;
-				_this = (SR5500) this;
 				if (value) cmdStr = ":SYST:CONF:ESYS YES";
 				else cmdStr = ":SYST:CONF:ESYS NO";
-			    _this.EnqueueAndSendCmd(cmdStr);
+			    EnqueueAndSendCmd(cmdStr);
 				_lastSys = value;
 			}
 			get
@@ -642,23 +636,19 @@ namespace Miroria.WirelessChEmulator
         /// </summary>
         internal void saveGenericSWOptions(MiroriaSystemSchema sch, string instrHandle)
         {
-            SR5500 _this = (SR5500)this;
             sch.Clear();
             sch.MiroriaSystem.AddMiroriaSystemRow("1.30.2");
             sch.SoftwareOptions.AddSoftwareOptionsRow(instrHandle, sch.MiroriaSystem[0]);
             long cnt2 = sch.SoftwareOptions.Count;
             // The generic software row is attached to the SoftwareOptions row just added, the last
             // one in the table.
-            sch.GenericSoftware.AddGenericSoftwareRow(_this.Identity.DriverVersion, sch.SoftwareOptions[(int)(cnt2 - 1)]);
+            sch.GenericSoftware.AddGenericSoftwareRow(Identity.DriverVersion, sch.SoftwareOptions[(int)(cnt2 - 1)]);
         }
         internal void addDEESWOptions(MiroriaSystemSchema sch, string instrHandle)
         {
-            SR5500 _this = (SR5500)this;
             sch.SoftwareOptions.AddSoftwareOptionsRow(instrHandle, sch.MiroriaSystem[0]);
             long cnt2 = sch.SoftwareOptions.Count;
-            DEEPlayModeType temp1 = 0;
-            temp1 = _this.DEE.DEEPlayMode;
-            sch.DEESoftwareOptions.AddDEESoftwareOptionsRow(_this.DEE.SSXFile, "1.20.0", 1, _this.NumChannels, temp1.ToString(), (this.DEE as SR5500DriverDEE)._smcFile, sch.SoftwareOptions[(int)(cnt2 - 1)]);
+            sch.DEESoftwareOptions.AddDEESoftwareOptionsRow(DEE.SSXFile, "1.20.0", 1, NumChannels, DEE.DEEPlayMode.ToString(), (this.DEE as SR5500DriverDEE)._smcFile, sch.SoftwareOptions[(int)(cnt2 - 1)]);
         }
 
 		public override DriverCorrelation Correlation
