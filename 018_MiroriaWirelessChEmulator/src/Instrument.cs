@@ -82,8 +82,7 @@ namespace Miroria.WirelessChEmulator
             get
             {
                 // Forwards to IsExtFreqRangeAvailable unchanged; the two properties always agree.
-                bool ret = IsExtFreqRangeAvailable;
-                return ret;
+                return IsExtFreqRangeAvailable;
             }
         }
         #endregion Public Methods
@@ -99,8 +98,7 @@ namespace Miroria.WirelessChEmulator
             {
                 // Returns the stored reference itself, so callers share one object with the driver
                 // rather than a snapshot.
-                DriverAsyncCmdInfo ret = this._asyncCmdInfo;
-                return ret;
+                return this._asyncCmdInfo;
             }
         }
 

@@ -206,9 +206,7 @@ namespace Miroria.WirelessChEmulator
 
             get
             {
-                SR5500Suite _tmp;
-                _tmp = this._upPtr as SR5500Suite;
-                return _tmp;
+                return this._upPtr as SR5500Suite;
             }
         }
 
@@ -490,8 +488,7 @@ namespace Miroria.WirelessChEmulator
 		}
 		[EditorBrowsable(EditorBrowsableState.Advanced)]public virtual string EnqueueAndSendCmd_2(string cmd)
 		{
-			string  retVal = EnqueueAndSendCmd(cmd);
-			return retVal;
+			return EnqueueAndSendCmd(cmd);
 		}
 
 		[EditorBrowsable(EditorBrowsableState.Advanced)]public override void Fire_OnCoupledParamChange(object sender, CoupledParamEventArgs args)
@@ -507,9 +504,7 @@ namespace Miroria.WirelessChEmulator
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool retVal;
-                retVal = IsExtFreqRangeAvailable;
-                return retVal;
+                return IsExtFreqRangeAvailable;
             }
         }
 
@@ -596,8 +591,7 @@ namespace Miroria.WirelessChEmulator
             
             mySR5500 = new SR5500();
             strm.Seek(0, SeekOrigin.Begin);
-            SR5500 retVal = TestLoadConfigFile(mySR5500, strm, instrHandle);
-            return retVal;
+            return TestLoadConfigFile(mySR5500, strm, instrHandle);
         }
         public virtual void LoadConfigFile_COM(Instrument instr, string fileName, string instrHandle)
         {
@@ -605,13 +599,11 @@ namespace Miroria.WirelessChEmulator
         }
         public SR5500 LoadConfigFile_COM(string fileName, string instrHandle)
         {
-            SR5500 retVal = LoadConfigFile(fileName, instrHandle);
-            return retVal;
+            return LoadConfigFile(fileName, instrHandle);
         }
         [EditorBrowsable(EditorBrowsableState.Advanced)]public virtual SR5500 LoadConfigFile_COM_2(string fileName, string instrHandle)
         {
-            SR5500 retVal = LoadConfigFile_COM(fileName, instrHandle);
-            return retVal;
+            return LoadConfigFile_COM(fileName, instrHandle);
         }
         public virtual void SaveConfigFile(Stream strm, string instrHandle, MiroriaSystemSchema sch)
         {
@@ -655,9 +647,7 @@ namespace Miroria.WirelessChEmulator
 		{
 			get
 			{
-				DriverCorrelation retVal;
-				retVal = _correlation;
-				return retVal;
+				return _correlation;
 			}
 		}
 
@@ -668,9 +658,7 @@ namespace Miroria.WirelessChEmulator
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool retVal;
-                retVal = _isActiveInSuite;
-                return retVal;
+                return _isActiveInSuite;
             }
 			[param: MarshalAs(UnmanagedType.VariantBool)]
             set

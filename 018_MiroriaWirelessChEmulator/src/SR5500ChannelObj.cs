@@ -23,8 +23,7 @@ namespace Miroria.WirelessChEmulator {
 
 		override internal object UpPtr{
 			get{
-			SR5500 ch = _upPtr as SR5500;
-				return ch;
+				return _upPtr as SR5500;
 			}
 		}
 
@@ -100,15 +99,13 @@ namespace Miroria.WirelessChEmulator {
 		[EditorBrowsable(EditorBrowsableState.Never)]
 		public override DriverRangeChecker RangeChecker{
 			get{
-				DriverRangeChecker rangeChecker = _channelrangechecker;
-				return rangeChecker;
+				return _channelrangechecker;
 			}
 		}
 
 		public override DriverInterferer Interferer{
 			get{
-				DriverInterferer driverInt = _interferer;
-				return driverInt;
+				return _interferer;
 			}
 		}
 
@@ -145,10 +142,7 @@ namespace Miroria.WirelessChEmulator {
 		
 		public override int NumLNPathsEnabled{	
 		get{
-		int N;
-
-			N = NumLNEnabledPaths; 
-			return N;
+			return NumLNEnabledPaths;
 			}
 		}
 
@@ -280,8 +274,7 @@ public class SR5500ChannelList : ChannelList, _SR5500ChannelList
 		public override IEnumerator GetEnumerator(){
 	     //returning an explicitly typed enumerator makes easy to enumerate.
 	     
-  	      ArrayListEnumerator myAryListEnumerator = new ArrayListEnumerator(List);
- 			return myAryListEnumerator;
+ 			return new ArrayListEnumerator(List);
   		}  
   		
 
@@ -294,18 +287,12 @@ public class SR5500ChannelList : ChannelList, _SR5500ChannelList
        
 	public override Object SyncRoot{
 		get{
-		object syncObj;
-		
-			syncObj = this;
-			return syncObj;
+			return this;
 		}
 	}
 
 	public override int get_Count(){ 
-	int count;
-		
-		count = List.Count;
-		return count;
+		return List.Count;
 	}
 
 }

@@ -159,10 +159,7 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 		public override bool IsEnabled{	
 			[return:MarshalAs(UnmanagedType.VariantBool)]
 			get{
-			bool enabled;
-			
-				enabled = _isEnabled; 
-				return enabled;
+				return _isEnabled;
 			}
 			[param:MarshalAs(UnmanagedType.VariantBool)]
 			set{
@@ -172,18 +169,12 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 
 		[return:MarshalAs(UnmanagedType.VariantBool)]
 		public override bool GetNeedsCompilation() {
-			bool w;
-
-			w = NeedsCompilation;
-			return w;			
+			return NeedsCompilation;
 		}
 
 		public override string SSXFile{
 			get {
-			string f;
-
-				f = _ssxFile;
-				return f;
+				return _ssxFile;
 			}
 			set {
 				LoadSSXFile(value);
@@ -196,10 +187,7 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
         /// </summary>
         public override TraceSwitch CompilerMsgLevSwitch{
             get{
-			TraceSwitch tsw;
-
-				tsw = _compilerMsgLevSwitch; 
-				return tsw;
+				return _compilerMsgLevSwitch;
 			}
 			set{
 				_compilerMsgLevSwitch = value;
@@ -209,20 +197,14 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 		
 		public override DriverFunction.DEECompileProgressEventArgs CurrentCompileStatus {
 			get{
-			DriverFunction.DEECompileProgressEventArgs dfe;
-
-				dfe = _currentCompileStatus;
-				return dfe;
+				return _currentCompileStatus;
 			}
 		}
 
 		internal override bool IsCompileInProgress{
 			[return:MarshalAs(UnmanagedType.VariantBool)] 
 			get{
-			bool inProg;
-
-				inProg = _isCompileInProgress; 
-				return inProg;
+				return _isCompileInProgress;
 			}
 			[param:MarshalAs(UnmanagedType.U1)]
 			set{
@@ -280,19 +262,13 @@ public partial class SR5500DriverDEE: DriverDEE, _SR5500DriverDEE
 		/// </summary>
 		public override int NumStates{
 			get{
-			int N;
-		
-				N = _numStates;
-				return N;
+				return _numStates;
 			}
 		}
 
 		public override string FileKey {
 			get {
-			string K;
-
-				K = _fileKey;
-				return K;
+				return _fileKey;
 			}
 			set {
 				_fileKey = value;

@@ -66,8 +66,7 @@ namespace Miroria.WirelessChEmulator
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool ret = this._isExtFreqRangeAvailable;
-                return ret;
+                return this._isExtFreqRangeAvailable;
             }
         }
 
@@ -76,8 +75,7 @@ namespace Miroria.WirelessChEmulator
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool ret = this._isAWGNOptionAvailable;
-                return ret;
+                return this._isAWGNOptionAvailable;
             }
         }
 
@@ -86,8 +84,7 @@ namespace Miroria.WirelessChEmulator
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool ret = this._isMidFreqRangeAvailable;
-                return ret;
+                return this._isMidFreqRangeAvailable;
             }
         }
 

@@ -35,8 +35,7 @@ namespace Miroria.WirelessChEmulator
             }
             get
             {
-                object result = _upPtr;
-                return result;
+                return _upPtr;
             }
         }
 

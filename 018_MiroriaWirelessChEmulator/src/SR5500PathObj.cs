@@ -294,8 +294,7 @@ namespace Miroria.WirelessChEmulator
             get
             {
                 // Null when the owner is not an SR5500ChannelObj.
-                SR5500ChannelObj context = _upPtr as SR5500ChannelObj;
-                return context;
+                return _upPtr as SR5500ChannelObj;
             }
         }
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -311,8 +310,7 @@ namespace Miroria.WirelessChEmulator
 
         public override double GetFadingDoppFrequency()
         {
-            double ret = this.FadingDoppFrequency;
-            return ret;
+            return this.FadingDoppFrequency;
         }
 
         [EditorBrowsable(EditorBrowsableState.Never)]
@@ -320,8 +318,7 @@ namespace Miroria.WirelessChEmulator
         {
             get
             {
-                DriverRangeChecker result = this._pathrangechecker;
-                return result;
+                return this._pathrangechecker;
             }
         }
         #endregion OverridenMethodsFromPathObj

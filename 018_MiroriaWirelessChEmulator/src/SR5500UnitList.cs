@@ -59,8 +59,7 @@ namespace Miroria.WirelessChEmulator
         {
             get
             {
-                object retVal = _upPtr;
-                return retVal;
+                return _upPtr;
             }
 
             set { return; }
@@ -96,23 +95,20 @@ namespace Miroria.WirelessChEmulator
         //------------------------------------------------------------------ 
         public override IEnumerator GetEnumerator()
         {
-            ArrayListEnumerator aE = new ArrayListEnumerator(List);
-            return aE;
+            return new ArrayListEnumerator(List);
         }
 
 
         [return: MarshalAs(UnmanagedType.VariantBool)]
         public override bool get_IsSynchronized()
         {
-            bool flag = false;
-            return flag;
+            return false;
         }
         public override object SyncRoot
         {
             get
             {
-                SR5500UnitList retur = this;
-                return retur;
+                return this;
             }
         }
         //------------------------------------------------------------------
@@ -124,8 +120,7 @@ namespace Miroria.WirelessChEmulator
 
         public override int get_Count()
         {
-            int retVal = List.Count;
-            return retVal;
+            return List.Count;
         }
         #endregion
 

@@ -48,8 +48,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             get
             {
                 // Null when the owner is not an SR5500.
-                SR5500 context = _upPtr as SR5500;
-                return context;
+                return _upPtr as SR5500;
             }
         }
         /// <summary>
@@ -87,8 +86,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool result = this._corrIsValid;
-                return result;
+                return this._corrIsValid;
             }
         }
         public override bool IsAWGNCorrValid
@@ -96,8 +94,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool result = this._awgnCorrIsValid;
-                return result;
+                return this._awgnCorrIsValid;
             }
         }
         #endregion Public Properties

@@ -11,9 +11,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
         {
             get
             {
-                string s;
-                s = Assembly.GetAssembly(this.GetType()).GetName().Version.ToString();
-                return s;
+                return Assembly.GetAssembly(this.GetType()).GetName().Version.ToString();
             }
         }
     }

@@ -15,8 +15,7 @@ namespace Miroria.WirelessChEmulator.DriverFunction
             [return: MarshalAs(UnmanagedType.VariantBool)]
             get
             {
-                bool result = this._isCacheEnabled;
-                return result;
+                return this._isCacheEnabled;
             }
         }
 

@@ -40,10 +40,7 @@ public class SR5500PDPPathObj: PDPPathObj, _SR5500PDPPathObj
 	/// </summary>
 	public override double Power{
 		get {
-        double value;
-
-        value = _power ;
-		return value;
+        return _power;
 		}
     }
 
@@ -52,10 +49,7 @@ public class SR5500PDPPathObj: PDPPathObj, _SR5500PDPPathObj
 	/// </summary>
 	public override double Delay{
 		get {
-        double value;
-			
-		value = _delay;
-		return value;
+		return _delay;
 		}
     }
 
@@ -64,10 +58,7 @@ public class SR5500PDPPathObj: PDPPathObj, _SR5500PDPPathObj
 	/// </summary>
 	public override double RelPathLoss{
 		get {
-        double value;
-			
-		value = _relPLoss;
-		return value;
+		return _relPLoss;
 		}
     }
 }
@@ -89,10 +80,7 @@ public class SR5500PDPChannelObj: PDPChannelObj, _SR5500PDPChannelObj
 	[System.Runtime.CompilerServices.IndexerName("Path")]
     public override PDPPathObj this[int i] {
         get {
-        PDPPathObj pPDP;
-			
-		pPDP = _paths[i] as PDPPathObj;
-		return pPDP;
+		return _paths[i] as PDPPathObj;
 		}
     }
 }
@@ -117,10 +105,7 @@ public class SR5500PDPSampleObj: PDPSampleObj, _SR5500PDPSampleObj
     public override PDPChannelObj this[int i] 
     {
 		get {
-        PDPChannelObj pPDP;
-
-		pPDP = _channels[i] as PDPChannelObj;
-		return pPDP;
+		return _channels[i] as PDPChannelObj;
 		}
 	}
    
@@ -129,10 +114,7 @@ public class SR5500PDPSampleObj: PDPSampleObj, _SR5500PDPSampleObj
 	/// </summary>
 	public override int StateNum{
         get{
-        int S;
-
-		S = _stateNumber;
-		return S;
+		return _stateNumber;
         }
     }
 
@@ -141,10 +123,7 @@ public class SR5500PDPSampleObj: PDPSampleObj, _SR5500PDPSampleObj
 	/// </summary>
 	public override double TimeDelta{
         get{
-        double T;
-
-		T = _timeDelta;
-		return T;
+		return _timeDelta;
         }
     }
 }
@@ -190,35 +169,23 @@ public class SR5500PeriodicReportingArgs: PeriodicReportingArgs, _SR5500Periodic
     // Default Property
 	[System.Runtime.CompilerServices.SpecialName]
 	public override PDPSampleObj get_Sample(int i) {
-        PDPSampleObj pPDP;
-		
-		pPDP = _samples[i] as PDPSampleObj;
-		return pPDP;
+		return _samples[i] as PDPSampleObj;
     }
 
 	[System.Runtime.CompilerServices.SpecialName]
 	[return: MarshalAs(UnmanagedType.VariantBool)]
 	public override bool get_IsOverLoaded(int i) {
-	bool over;
-		
-		over = (bool)_isOverLoaded[i];
-		return over;
+		return (bool)_isOverLoaded[i];
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
 	public override double get_ChanInputPower(int i) {
-	double inp;
-
-		inp = (double)_chanInputPower[i];
-		return inp;
+		return (double)_chanInputPower[i];
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
 	public override double get_ChanOutputPower(int i) {
-	double op;
-		
-		op = (double)_chanOutputPower[i];
-		return op;
+		return (double)_chanOutputPower[i];
 	}
 	
 	/// <summary>
@@ -237,36 +204,24 @@ public class SR5500PeriodicReportingArgs: PeriodicReportingArgs, _SR5500Periodic
 
 	public override int DeeStateNum{
 		get {
-		int N;
-		
-		N = _deeStateNum;
-		return N;
+		return _deeStateNum;
 		}
 	}
 
 	public override int DeeLoopNum{
 		get {
-		int N;
-		
-		N = _deeLoopNum;
-		return N;
+		return _deeLoopNum;
 		}
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
 	public override double get_SetOutputPower(int i) {
-	double op;
-		
-		op = (double)_setOutputPower[i];
-		return op;
+		return (double)_setOutputPower[i];
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
 	public override double get_SetInputPower(int i) {
-	double inp;
-		
-		inp = (double)_setInputPower[i];
-		return inp;
+		return (double)_setInputPower[i];
 	}
 
 	[System.Runtime.CompilerServices.SpecialName]
@@ -277,18 +232,13 @@ public class SR5500PeriodicReportingArgs: PeriodicReportingArgs, _SR5500Periodic
 
 	[System.Runtime.CompilerServices.SpecialName]
 	public override double get_SetIntBW(int i) {
-	double set_bw;
-		
-		set_bw = (double)_setIntBW[i];
-		return set_bw;
+		return (double)_setIntBW[i];
 	}
 
 	[System.Runtime.CompilerServices.IndexerName("SetCToIRatio")]
 	public override double this[int i] {
 		get {
-		double c2i;
-		c2i = (double)_setCToIRatio[i];
-		return c2i;
+		return (double)_setCToIRatio[i];
 		}
 	}
 }
@@ -351,10 +301,7 @@ public partial class SR5500DriverRealTime: DriverRealTime, _SR5500DriverRealTime
 		{
 			get
 			{
-			Queue Q;
-			
-				Q = _reportingQueue;
-				return Q;
+				return _reportingQueue;
 			}
 		}
 		#endregion

@@ -84,8 +84,7 @@ namespace Miroria.Communication
 		{
 			get 
 			{
-				Miroria.TASCommunications.TASInterface _intfc=__intfc;
-				return _intfc; 
+				return __intfc;
 			}
 			set 
 			{ 
@@ -98,8 +97,7 @@ namespace Miroria.Communication
 		{
 			get 
 			{
-				Miroria.TASCommunications.TASTransaction _trans=__trans;
-				return _trans; 
+				return __trans;
 			}
 			set 
 			{ 
@@ -193,9 +191,7 @@ namespace Miroria.Communication
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
 		public virtual string Receive_2(string s)
 		{
-			string receiveString;
-			receiveString = Receive(s);
-			return receiveString;
+			return Receive(s);
 		}
 
 		public virtual GPIBAddressType GpibAddress
@@ -408,8 +404,7 @@ namespace Miroria.Communication
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
 		public virtual string ReceiveSerial(string s)
 		{
-			string ReceiveString = "";
-			return ReceiveString;
+			return "";
 		}
 
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
@@ -421,8 +416,7 @@ namespace Miroria.Communication
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
 		public virtual Byte[] ReceiveByteSerial(Byte[] s)
 		{
-			Byte[] retArr = null;
-			return retArr;
+			return null;
 		}
 
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
@@ -462,8 +456,7 @@ namespace Miroria.Communication
 
 			// The reply is read from the shared transaction, so overlapping calls on this instance
 			// would read each other's replies.
-			string ReceiveString = _trans.resp;
-			return ReceiveString;
+			return _trans.resp;
 
 		}
 
@@ -482,8 +475,7 @@ namespace Miroria.Communication
 			// Both ways use ASCII, so any character outside ASCII in the command or reply becomes
 			// '?'.
 			ResponseString = ReceiveGPIB(System.Text.Encoding.ASCII.GetString(s,0,s.Length));
-			Byte[] retArr = System.Text.Encoding.ASCII.GetBytes(ResponseString);
-			return retArr;
+			return System.Text.Encoding.ASCII.GetBytes(ResponseString);
 		}
 
 		[EditorBrowsableAttribute(EditorBrowsableState.Never)]
@@ -511,8 +503,7 @@ namespace Miroria.Communication
 			IsRespExpected = true;
 			_trans.cmd = s;
 			_intfc.Transact(ref __trans); 
-			string ReceiveString = _trans.resp;
-			return ReceiveString;
+			return _trans.resp;
 
 		}
 
