@@ -39,14 +39,14 @@ namespace Infragistics.Win.UltraWinDock
 		}
 
 		/// <summary>Moves the pane into this area (as the pane is unpinned).</summary>
-		internal void bce( DockableControlPane pane )
+		internal void AddUnpinnedPane( DockableControlPane pane )
 		{
 			if ( this.FindGroup( pane ) == null )
 				this.AddControlPaneAtNewLocation( pane );
 		}
 
 		/// <summary>Takes the pane out of this area (as the pane is pinned again).</summary>
-		internal void bcf( DockableControlPane pane )
+		internal void RemoveUnpinnedPane( DockableControlPane pane )
 		{
 			UnpinnedTabInfo group = this.FindGroup( pane );
 			if ( group == null )
@@ -104,13 +104,13 @@ namespace Infragistics.Win.UltraWinDock
 		}
 
 		/// <summary>Whether the pane is the one shown.</summary>
-		internal bool j( DockableControlPane pane )
+		internal bool IsFlyoutPane( DockableControlPane pane )
 		{
 			return pane != null && pane == this.flyoutPane;
 		}
 
 		/// <summary>Shows the pane, flying out from its side's tab area.</summary>
-		internal void n( DockableControlPane pane, UnpinnedTabArea tabArea, bool animate, DefaultableBoolean autoDismiss )
+		internal void ShowFlyout( DockableControlPane pane, UnpinnedTabArea tabArea, bool animate, DefaultableBoolean autoDismiss )
 		{
 			this.flyoutPane = pane;
 			this.Dock = tabArea == null ? DockStyle.Left : tabArea.Dock;
@@ -124,12 +124,12 @@ namespace Infragistics.Win.UltraWinDock
 		}
 
 		/// <summary>Applies the animation setting; the flyout is shown at once here.</summary>
-		internal void q( bool animate )
+		internal void ApplyAnimation( bool animate )
 		{
 		}
 
 		/// <summary>Hides the pane shown.</summary>
-		internal void r( bool slide, bool fireEvent )
+		internal void HideFlyout( bool slide, bool fireEvent )
 		{
 			this.flyoutPane = null;
 			this.Visible = false;
@@ -138,7 +138,7 @@ namespace Infragistics.Win.UltraWinDock
 		/// <summary>Hides the pane shown.</summary>
 		internal void Close( bool slide )
 		{
-			this.r( slide, true );
+			this.HideFlyout( slide, true );
 		}
 
 		/// <summary>Lays the shown pane out again.</summary>

@@ -599,7 +599,7 @@ namespace Infragistics.Win.UltraWinDock
 		public void FlyIn( bool slide )
 		{
 			// Does nothing when there is no autohide control.
-			this.AutoHideControl?.r(slide, true);
+			this.AutoHideControl?.HideFlyout(slide, true);
 		}
 
 
@@ -780,7 +780,7 @@ namespace Infragistics.Win.UltraWinDock
 			UnpinnedTabArea tabArea = this.FindUnpinnedTabArea(pane);
 
 			// Animation is used only when the caller requests it and AnimationEnabled is also set.
-			this.AutoHideControl.n(pane, tabArea, showWithAnimation && this.AnimationEnabled, autoDismissFlyout);
+			this.AutoHideControl.ShowFlyout(pane, tabArea, showWithAnimation && this.AnimationEnabled, autoDismissFlyout);
 
 			// The pane is activated only if it ended up as the autohide pane.
 			if (makeActive && this.IsAutoHidePane(pane))
@@ -808,13 +808,13 @@ namespace Infragistics.Win.UltraWinDock
 			if (null == this.AutoHideControl)
 				return false;
 
-			return this.AutoHideControl.j(pCP);
+			return this.AutoHideControl.IsFlyoutPane(pCP);
 		}
 
 		internal void ApplyAutoHideAnimation(bool showWithAnimation)
 		{
 			if (null != this.AutoHideControl)
-				this.AutoHideControl.q(showWithAnimation && this.AnimationEnabled);
+				this.AutoHideControl.ApplyAnimation(showWithAnimation && this.AnimationEnabled);
 		}
 		
 		
@@ -841,7 +841,7 @@ namespace Infragistics.Win.UltraWinDock
 
 			UnpinnedTabArea area = this.FindUnpinnedTabArea(pane);
 
-			area.bcf(pane);
+			area.RemoveUnpinnedPane(pane);
 		}
 		
 		
@@ -856,7 +856,7 @@ namespace Infragistics.Win.UltraWinDock
 
 			UnpinnedTabArea area = this.FindUnpinnedTabArea(pane);
 
-			area.bce(pane);
+			area.AddUnpinnedPane(pane);
 
 			
 			bool isActive = pane.IsActive;
