@@ -1070,7 +1070,7 @@ namespace Infragistics.Win.UltraWinDock
 				int count = Enum.GetValues(typeof(ButtonIcon)).Length;
 
 				buttonImages = new Image[count];
-				app = new Stream[count];
+				buttonImageStreams = new Stream[count];
 			}
             			
 			// Each icon is loaded and rotated once, then cached. The Close slot is shared by both
@@ -1079,8 +1079,8 @@ namespace Infragistics.Win.UltraWinDock
 			{
 				Stream manifestStream = typeof(UltraDockManager).Module.Assembly.GetManifestResourceStream(typeof(UltraDockManager), fileName);
 				// Image.FromStream needs its source stream to stay open for as long as the image
-				// is used, so the stream is kept in app, in the same slot as the cached image.
-				app[ btnIndex ] = manifestStream;
+				// is used, so the stream is kept in buttonImageStreams, in the same slot as the cached image.
+				buttonImageStreams[ btnIndex ] = manifestStream;
 
 				buttonImages[ btnIndex ] = Image.FromStream( manifestStream );
 

@@ -1156,9 +1156,6 @@ namespace Infragistics.Win.UltraWinDock
 		// The index of all panes by their internal id, rebuilt by RebuildPaneIndex.
 		private System.Collections.Specialized.HybridDictionary allPanes = null;
 
-		// The streams the caption button images were read from, kept open while the images live.
-		private Stream[] app = null;
-
 		// Set while the docking layout is suspended.
 		private bool arg = false;
 
@@ -1175,8 +1172,8 @@ namespace Infragistics.Win.UltraWinDock
 
 		private Stream[] m_backdropImageStreams
 		{
-			get { return this.app; }
-			set { this.app = value; }
+			get { return this.buttonImageStreams; }
+			set { this.buttonImageStreams = value; }
 		}
 
 		/// <summary>Returns the pane with the internal id, or null.</summary>
