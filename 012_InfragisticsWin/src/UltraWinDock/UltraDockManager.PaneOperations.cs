@@ -360,11 +360,11 @@ namespace Infragistics.Win.UltraWinDock
 
 			// The previous state is returned so that a caller can tell whether it did the
 			// suspending and should resume later.
-			bool oldASI = this.arg;
+			bool wasLayoutSuspended = this.isLayoutSuspended;
 
-			this.arg = true;
+			this.isLayoutSuspended = true;
 
-			return oldASI;
+			return wasLayoutSuspended;
 		}
 
 
@@ -375,10 +375,10 @@ namespace Infragistics.Win.UltraWinDock
 		{
 			// Suspension is a single flag rather than a count, so one ResumeLayout ends any number
 			// of SuspendLayout calls.
-			if ( !this.arg || this.isResumingLayout )
+			if ( !this.isLayoutSuspended || this.isResumingLayout )
 				return;
 
-			this.arg = false;
+			this.isLayoutSuspended = false;
 			this.isResumingLayout = true;
 
 			try

@@ -1002,7 +1002,7 @@ namespace Infragistics.Win.UltraWinDock
 		[ Browsable( false)]
 		public bool IsLayoutSuspended
 		{
-			get	{ return this.arg; }
+			get	{ return this.isLayoutSuspended; }
 		}
 
 		#endregion IsLayoutSuspended

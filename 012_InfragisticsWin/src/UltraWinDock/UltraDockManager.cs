@@ -1157,7 +1157,7 @@ namespace Infragistics.Win.UltraWinDock
 		private System.Collections.Specialized.HybridDictionary allPanes = null;
 
 		// Set while the docking layout is suspended.
-		private bool arg = false;
+		private bool isLayoutSuspended = false;
 
 		private ArrayList windowDockingAreas = null;
 
