@@ -8,13 +8,13 @@ namespace Infragistics.Win.UltraWinStatusBar
 	/// Resizes the form under the size grip: from the mouse press, the form's size follows the
 	/// mouse until the button is released.
 	/// </summary>
-	internal static class ae
+	internal static class SizeGripResize
 	{
 		/// <summary>
 		/// Starts resizing the form of the control from its bottom-right corner. Returns 0 when
 		/// the resize started.
 		/// </summary>
-		internal static int en( Control control )
+		internal static int StartResize( Control control )
 		{
 			Form form = control == null ? null : control.FindForm();
 			if ( form == null )

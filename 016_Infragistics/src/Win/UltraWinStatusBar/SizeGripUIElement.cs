@@ -146,7 +146,7 @@ namespace Infragistics.Win.UltraWinStatusBar
 
 			// The parent control captured above is passed in, and a result of 0 is treated as
 			// success.
-			int result = ae.en(control);
+			int result = SizeGripResize.StartResize(control);
 
 			return (result == 0); // Was it successful?
 		}
