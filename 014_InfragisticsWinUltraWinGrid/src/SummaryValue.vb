@@ -275,7 +275,7 @@ Public Class SummaryValue
                 End If
 
                 If valueChanged Then
-                    grid.csj(GridEventIds.SummaryValueChanged, New SummaryValueChangedEventArgs(Me))
+                    grid.FireEvent(GridEventIds.SummaryValueChanged, New SummaryValueChangedEventArgs(Me))
                 End If
             End If
         Finally

@@ -92,7 +92,7 @@ Partial Public Class UltraGridLayout
             If _bands Is Nothing Then
                 _bands = New BandsCollection(Me)
                 AddHandler _bands.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
-                _bands.pw(Nothing, Nothing, Nothing)
+                _bands.CreateCHBand(Nothing, Nothing, Nothing)
             End If
             ' Every read of Bands may trigger data binding through RefreshBandsBinding,
             ' including reads made by Rows and BandsSerializer.
@@ -221,7 +221,7 @@ Partial Public Class UltraGridLayout
                     ' Skipped while the grid is setting its list manager, so the live bands
                     ' are not copied mid-change.
                     If Not _grid.InternalInSet_ListManager Then
-                        _bandsSerializer.py()
+                        _bandsSerializer.Clear()
                         For Each band As UltraGridBand In Me.Bands
                             _bandsSerializer.Add(band)
                         Next
@@ -282,7 +282,7 @@ Partial Public Class UltraGridLayout
                 _scrollableRowCountManager = Nothing
             End If
             If _bands IsNot Nothing Then
-                _bands.py()
+                _bands.Clear()
                 _bands = Nothing
             End If
             If _colScrollRegions IsNot Nothing Then
@@ -302,7 +302,7 @@ Partial Public Class UltraGridLayout
         ' band's rebinding below.
         Dim oldBands As UltraGridBand() = Nothing
         If Me.Bands.Count < 1 Then
-            Me.Bands.pw(Nothing, Nothing, Nothing)
+            Me.Bands.CreateCHBand(Nothing, Nothing, Nothing)
         ElseIf Me.Bands.Count > 1 Then
             oldBands = Me.Bands.px()
         End If
@@ -341,7 +341,7 @@ Partial Public Class UltraGridLayout
             End If
         End If
 
-        _bands(0).ix(bindingManager, dataMember, oldBands)
+        _bands(0).InitializeFromBindingManager(bindingManager, dataMember, oldBands)
         InitializeBands()
 
         ' Runs only after bands have been applied at least once. In that case InitializeLayout

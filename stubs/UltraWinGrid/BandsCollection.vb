@@ -69,14 +69,10 @@ Public Class BandsCollection
     End Sub
 
     ''' <summary>Adds a band below the given band and column (the root band when both are Nothing).</summary>
-    Friend Function pw(ByVal parentBand As UltraGridBand, ByVal parentColumn As UltraGridColumn, ByVal chapterBands() As UltraGridBand) As UltraGridBand
+    Friend Function CreateCHBand(ByVal parentBand As UltraGridBand, ByVal parentColumn As UltraGridColumn, ByVal chapterBands() As UltraGridBand) As UltraGridBand
         Dim band As New UltraGridBand(Me.Layout, parentBand, parentColumn)
         Me.InternalAdd(band)
         Return band
-    End Function
-
-    Friend Function CreateCHBand(ByVal parentBand As UltraGridBand, ByVal parentColumn As UltraGridColumn, ByVal chapterBands() As UltraGridBand) As UltraGridBand
-        Return Me.pw(parentBand, parentColumn, chapterBands)
     End Function
 
     ''' <summary>The bands as an array.</summary>
@@ -85,11 +81,6 @@ Public Class BandsCollection
         Me.CopyTo(bands, 0)
         Return bands
     End Function
-
-    ''' <summary>Removes every band.</summary>
-    Friend Sub py()
-        Me.InternalClear()
-    End Sub
 
     ''' <summary>Called once loaded bands have been applied; nothing is pending here.</summary>
     Friend Sub qd()

@@ -18,10 +18,6 @@ Public Class BandsSerializer
         Return Nothing
     End Function
 
-    Friend Sub py()
-        Me.InnerList.Clear()
-    End Sub
-
     Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridBand
         Get
             Return DirectCast(Me.InnerList(index), UltraGridBand)

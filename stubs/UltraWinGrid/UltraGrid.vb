@@ -186,8 +186,4 @@ Public Class UltraGrid
     End Function
 
     Public Property UpdateMode As Object
-
-    Public Function csj(Optional ByVal a0 As Object = Nothing, Optional ByVal a1 As Object = Nothing) As Object
-        Return Nothing
-    End Function
 End Class

@@ -209,11 +209,6 @@ Public Class UltraGridBand
         Return x
     End Function
 
-    ''' <summary>Binds the root band; see InitializeFromBindingManager.</summary>
-    Friend Sub ix(ByVal bindingManager As BindingManagerBase, ByVal dataMember As String, ByVal oldBands() As UltraGridBand)
-        Me.InitializeFromBindingManager(bindingManager, dataMember, oldBands)
-    End Sub
-
     ''' <summary>Whether the band lies below the given band.</summary>
     Friend Function jn(ByVal band As UltraGridBand) As Boolean
         Dim parent As UltraGridBand = Me._parentBand
