@@ -428,7 +428,7 @@ Public NotInheritable Class SummarySettingsCollection
     ''' </summary>
     Friend Function HasSummariesForBand(band As UltraGridBand) As Boolean
         ' Only summaries whose source column is directly in the given band count here, unlike
-        ' ResetSummariesForBand, which also accepts bands passing jn.
+        ' ResetSummariesForBand, which also accepts bands passing IsDescendantOfBand.
         For i As Integer = 0 To Me.Count - 1
             Dim settings As SummarySettings = Me(i)
 
@@ -455,7 +455,7 @@ Public NotInheritable Class SummarySettingsCollection
             Dim settings As SummarySettings = Me(i)
             Dim sourceBand As UltraGridBand = If(settings.SourceColumn IsNot Nothing, settings.SourceColumn.Band, Nothing)
 
-            If sourceBand Is band OrElse (sourceBand IsNot Nothing AndAlso sourceBand.jn(band)) Then
+            If sourceBand Is band OrElse (sourceBand IsNot Nothing AndAlso sourceBand.IsDescendantOfBand(band)) Then
                 settings.IncrementCalculationsVersion()
                 result = True
             End If
@@ -518,9 +518,9 @@ Public NotInheritable Class SummarySettingsCollection
                         column = newBand.Columns(colKey)
 
                         If column.Band IsNot Nothing Then
-                            ' The source column must belong to this band or pass jn(Me.Band),
+                            ' The source column must belong to this band or pass IsDescendantOfBand(Me.Band),
                             ' the same rule CalculateValue enforces.
-                            If column.Band Is Me.Band OrElse column.Band.jn(Me.Band) Then
+                            If column.Band Is Me.Band OrElse column.Band.IsDescendantOfBand(Me.Band) Then
                                 exists = True
                             End If
                         End If

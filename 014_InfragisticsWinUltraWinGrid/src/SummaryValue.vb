@@ -319,7 +319,7 @@ Public Class SummaryValue
 
         ' Make sure the summary's source column's band is the summary's band or one of its descendants.
         If settings.SourceColumn.Band IsNot settings.ParentCollection.Band AndAlso _
-            Not settings.SourceColumn.Band.jn(settings.ParentCollection.Band) Then
+            Not settings.SourceColumn.Band.IsDescendantOfBand(settings.ParentCollection.Band) Then
             Return Nothing
         End If
 
@@ -469,10 +469,10 @@ Public Class SummaryValue
                 Dim parentRow As UltraGridRow = row.ParentRow
 
                 ' The walk climbs ancestors while their band is the summary's band or passes
-                ' jn. A hidden row within that range excludes the row; ancestors above that
+                ' IsDescendantOfBand. A hidden row within that range excludes the row; ancestors above that
                 ' range are not checked.
                 While parentRow IsNot Nothing
-                    If parentRow.Band IsNot Me.settings.Band AndAlso Not parentRow.Band.jn(Me.settings.Band) Then
+                    If parentRow.Band IsNot Me.settings.Band AndAlso Not parentRow.Band.IsDescendantOfBand(Me.settings.Band) Then
                         Exit While
                     End If
 

@@ -163,7 +163,7 @@ Partial Public Class UltraGridLayout
                 ' not the live first band. A serializer already filled from the live bands, as
                 ' the design-mode BandsSerializer getter does, is not applied onto itself.
                 If _bandsSerializer.Count <= 0 OrElse Not Object.ReferenceEquals(_bandsSerializer(0), Me.Bands(0)) Then
-                    Me.Bands.qe(_bandsSerializer, PropertyCategories.All)
+                    Me.Bands.InitializeFrom(_bandsSerializer, PropertyCategories.All)
                 End If
             End If
             Me.Bands.qd()
@@ -304,7 +304,7 @@ Partial Public Class UltraGridLayout
         If Me.Bands.Count < 1 Then
             Me.Bands.CreateCHBand(Nothing, Nothing, Nothing)
         ElseIf Me.Bands.Count > 1 Then
-            oldBands = Me.Bands.px()
+            oldBands = Me.Bands.ToArray()
         End If
 
         Dim dataMember As String = _grid.DataMember

@@ -76,7 +76,7 @@ Public Class BandsCollection
     End Function
 
     ''' <summary>The bands as an array.</summary>
-    Friend Function px() As UltraGridBand()
+    Friend Function ToArray() As UltraGridBand()
         Dim bands(Me.Count - 1) As UltraGridBand
         Me.CopyTo(bands, 0)
         Return bands
@@ -87,7 +87,7 @@ Public Class BandsCollection
     End Sub
 
     ''' <summary>Applies bands loaded through a serializer, band by band in order.</summary>
-    Friend Sub qe(ByVal loaded As BandsSerializer, ByVal categories As PropertyCategories)
+    Friend Sub InitializeFrom(ByVal loaded As BandsSerializer, ByVal categories As PropertyCategories)
         For i As Integer = 0 To Math.Min(loaded.Count, Me.Count) - 1
             Me(i).Tag = loaded(i).Tag
         Next

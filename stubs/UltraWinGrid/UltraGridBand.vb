@@ -210,7 +210,7 @@ Public Class UltraGridBand
     End Function
 
     ''' <summary>Whether the band lies below the given band.</summary>
-    Friend Function jn(ByVal band As UltraGridBand) As Boolean
+    Friend Function IsDescendantOfBand(ByVal band As UltraGridBand) As Boolean
         Dim parent As UltraGridBand = Me._parentBand
         While parent IsNot Nothing
             If parent Is band Then
