@@ -523,7 +523,7 @@ Public Class RowColRegionIntersectionUIElement
 						connectorRect.Width = 5
 
 						If rowHasExpansionIndicator AndAlso connectorRect.Top > clipRect.Top Then
-							connectorRect.Offset(0, (UltraGridBand.fz + 1) \ 2)
+							connectorRect.Offset(0, (UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE + 1) \ 2)
 						End If
 
 						' First row with connectors: each non-group-by ancestor with a later
@@ -565,7 +565,7 @@ Public Class RowColRegionIntersectionUIElement
 							tempRect = connectorRect
 							If Not TypeOf previousRow Is UltraGridGroupByRow AndAlso Not isGroupByRow Then
 								If rowHasExpansionIndicator Then
-									tempRect.Height -= UltraGridBand.fz \ 2
+									tempRect.Height -= UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE \ 2
 								End If
 
 								If visibleRow.Row.ParentRow Is Nothing OrElse Not TypeOf visibleRow.Row.ParentRow Is UltraGridGroupByRow OrElse visibleRow.Row.Band.io(True) > 0 Then
@@ -598,12 +598,12 @@ Public Class RowColRegionIntersectionUIElement
 							End If
 
 							' Once joined to a sibling or parent, the row's own line shrinks
-							' to 1 pixel at the bottom of that connector, moved down by fz
+							' to 1 pixel at the bottom of that connector, moved down by the indicator size
 							' when the row shows an expansion indicator.
 							If connected Then
 								connectorRect.Y = tempRect.Bottom - 1
 								If rowHasExpansionIndicator Then
-									connectorRect.Y += UltraGridBand.fz
+									connectorRect.Y += UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE
 								End If
 								connectorRect.Height = 1
 							End If
@@ -620,7 +620,7 @@ Public Class RowColRegionIntersectionUIElement
 									prevRowRect.Height = connectorRect.Top - prevRowRect.Top
 
 									If rowHasExpansionIndicator Then
-										tempRect.Height -= (UltraGridBand.fz - 1)
+										tempRect.Height -= (UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE - 1)
 									End If
 
 									siblingConnectors(currBandLevel).Rect = tempRect
@@ -638,7 +638,7 @@ Public Class RowColRegionIntersectionUIElement
 									connectorRect.Height = connectTop - prevRowRect.Bottom
 
 									If rowHasExpansionIndicator Then
-										connectorRect.Height -= UltraGridBand.fz
+										connectorRect.Height -= UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE
 									End If
 
 									' Kept at least 1 pixel high when the gap is zero or
@@ -657,7 +657,7 @@ Public Class RowColRegionIntersectionUIElement
 											connectorRect.Y = tempRect.Bottom
 
 											If rowHasExpansionIndicator Then
-												connectorRect.Y += UltraGridBand.fz
+												connectorRect.Y += UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE
 											End If
 
 											connectorRect.Height = 1
@@ -684,7 +684,7 @@ Public Class RowColRegionIntersectionUIElement
 								tempRect.Height = connectorRect.Top - tempRect.Top
 
 								If rowHasExpansionIndicator Then
-									tempRect.Height -= UltraGridBand.fz
+									tempRect.Height -= UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE
 								Else
 									tempRect.Height += 1
 								End If
@@ -725,8 +725,8 @@ Public Class RowColRegionIntersectionUIElement
 											tempRect.Height = connectorRect.Top - tempRect.Top
 											' since this row has an expansion indicator we need to end
 											' the line at the bottom of this indicator
-											If rowHasExpansionIndicator AndAlso tempRect.Height > UltraGridBand.fz - 1 Then
-												tempRect.Height -= (UltraGridBand.fz - 1)
+											If rowHasExpansionIndicator AndAlso tempRect.Height > UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE - 1 Then
+												tempRect.Height -= (UltraGridBand.DEFAULT_EXPANSION_INDICATOR_SIZE - 1)
 											End If
 											siblingConnectors(levelIndex).Rect = tempRect
 										End If

@@ -745,8 +745,6 @@ Public Class UltraGridBand
 
     Friend Const descendantIndentationFactor As Integer = 18
 
-    Friend Const fz As Integer = 9
-
     Friend Const gb As Integer = 18
 
     Public Function hl() As Object
