@@ -210,8 +210,8 @@ Public Class CustomRowFiltersDialog
     End Sub
 
     ''' <summary>
-    ''' Parameter names do not match the items they control. addTextItems inserts the Second item
-    ''' with the blanks text, and addBlanks inserts the First item with the empty-text text.
+    ''' Parameter names do not match the items they control. addTextItems inserts the BlanksOperand item
+    ''' with the blanks text, and addBlanks inserts the EmptyTextOperand item with the empty-text text.
     ''' </summary>
     Private Sub UpdateListItems(ByVal valueList As ValueList, ByVal addTextItems As Boolean, ByVal addBlanks As Boolean, ByVal addDBNull As Boolean)
         Dim i As Integer
@@ -219,9 +219,9 @@ Public Class CustomRowFiltersDialog
         ' duplicates.
         For i = valueList.ValueListItems.Count - 1 To 0 Step -1
             Dim itm1 As ValueListItem = valueList.ValueListItems(i)
-            If TypeOf itm1.DataValue Is OperatorOptionSecond OrElse _
-                TypeOf itm1.DataValue Is OperatorOptionThird OrElse _
-                TypeOf itm1.DataValue Is OperatorOptionFirst Then
+            If TypeOf itm1.DataValue Is BlanksOperand OrElse _
+                TypeOf itm1.DataValue Is DBNullOperand OrElse _
+                TypeOf itm1.DataValue Is EmptyTextOperand Then
 
                 valueList.ValueListItems.Remove(i)
 
@@ -229,17 +229,17 @@ Public Class CustomRowFiltersDialog
         Next i
 
         ' Each item is inserted at index 0, so the last one inserted ends up on top. With all
-        ' three flags set, the order is Second, Third, First, followed by the remaining items.
+        ' three flags set, the order is BlanksOperand, DBNullOperand, EmptyTextOperand, followed by the remaining items.
         If addBlanks Then
-            valueList.ValueListItems.Insert(0, New OperatorOptionFirst(), EmptyTextItemText)
+            valueList.ValueListItems.Insert(0, New EmptyTextOperand(), EmptyTextItemText)
         End If
 
         If addDBNull Then
-            valueList.ValueListItems.Insert(0, New OperatorOptionThird(), DBNullItemText)
+            valueList.ValueListItems.Insert(0, New DBNullOperand(), DBNullItemText)
         End If
 
         If addTextItems Then
-            valueList.ValueListItems.Insert(0, New OperatorOptionSecond(), BlanksItemText)
+            valueList.ValueListItems.Insert(0, New BlanksOperand(), BlanksItemText)
         End If
     End Sub
 
@@ -299,7 +299,7 @@ Public Class CustomRowFiltersDialog
 
                 ' Lists per operator. Match gets only the sample patterns. Equals, NotEquals and
                 ' GreaterThan get all three special items plus the other columns. LessThan and
-                ' LessThanOrEqualTo get only the columns. GreaterThanOrEqualTo gets the First item
+                ' LessThanOrEqualTo get only the columns. GreaterThanOrEqualTo gets the EmptyTextOperand item
                 ' plus the columns. Any other operator, or none, gets neither columns nor samples.
                 Select Case comparisonOperator
                     Case FilterComparisionOperator.Match
@@ -381,9 +381,9 @@ Public Class CustomRowFiltersDialog
 
                     Dim operand As Object = Me.GetCellValue(row.Cells("Operand"))
                     If Not operand Is Nothing Then
-                        If TypeOf operand Is DBNull OrElse TypeOf operand Is OperatorOptionThird Then
+                        If TypeOf operand Is DBNull OrElse TypeOf operand Is DBNullOperand Then
                             opndStr = DBNullItemText
-                        ElseIf TypeOf operand Is OperatorOptionFirst Then
+                        ElseIf TypeOf operand Is EmptyTextOperand Then
                             opndStr = ""
                         Else
                             opndStr = operand.ToString()
@@ -392,7 +392,7 @@ Public Class CustomRowFiltersDialog
 
                     Dim index As Integer = 0
                     ' An empty operand is shown as two single quotes. For example, Equals with the
-                    ' First item under caption Name gives "Name = ''".
+                    ' EmptyTextOperand item under caption Name gives "Name = ''".
                     If opndStr Is Nothing OrElse opndStr.Length = 0 Then
                         opndStr = "''"
                     End If
@@ -471,12 +471,12 @@ Public Class CustomRowFiltersDialog
                     ' This pairs the single blanks row with the logical operator LoadFilter
                     ' expects: Equals forces OR and NotEquals forces AND. A saved filter then
                     ' folds back into one blanks row when the dialog is reopened.
-                    If TypeOf operand Is OperatorOptionSecond Then
+                    If TypeOf operand Is BlanksOperand Then
                         ' Blanks only applies to Equals and NotEquals. With any other operator the
                         ' operand becomes the DBNull item, and the return skips the radio and
                         ' button updates below.
                         If FilterComparisionOperator.Equals <> operatorEnum AndAlso FilterComparisionOperator.NotEquals <> operatorEnum Then
-                            Me.Grid.Rows(0).Cells(operandColumn).Value = New OperatorOptionThird()
+                            Me.Grid.Rows(0).Cells(operandColumn).Value = New DBNullOperand()
                             Return
                         End If
 
@@ -552,9 +552,9 @@ Public Class CustomRowFiltersDialog
         ' handler later adds or removes items per operator.
         Me.operandDropDown.ValueListItems.Clear()
 
-        Me.operandDropDown.ValueListItems.Add(New OperatorOptionSecond(), BlanksItemText)
-        Me.operandDropDown.ValueListItems.Add(New OperatorOptionFirst(), EmptyTextItemText)
-        Me.operandDropDown.ValueListItems.Add(New OperatorOptionThird(), DBNullItemText)
+        Me.operandDropDown.ValueListItems.Add(New BlanksOperand(), BlanksItemText)
+        Me.operandDropDown.ValueListItems.Add(New EmptyTextOperand(), EmptyTextItemText)
+        Me.operandDropDown.ValueListItems.Add(New DBNullOperand(), DBNullItemText)
 
         Return Me.operandDropDown
     End Function
@@ -606,7 +606,7 @@ Public Class CustomRowFiltersDialog
             If matched Then
                 Dim filterRow As New RowFilterCondition()
                 filterRow.Operator = CType(If(FilterLogicalOperator.Or = filter.LogicalOperator, FilterComparisionOperator.Equals, FilterComparisionOperator.NotEquals), FilterComparisionOperator)
-                filterRow.Operand = New OperatorOptionSecond()
+                filterRow.Operand = New BlanksOperand()
 
                 list.Add(filterRow)
             End If
@@ -619,12 +619,12 @@ Public Class CustomRowFiltersDialog
                 Dim filterRow As RowFilterCondition = New RowFilterCondition
                 filterRow.Operator = cond.ComparisionOperator
                 Dim cv As Object = cond.CompareValue
-                ' Empty strings become the First item and DBNull becomes the Third item, so they
+                ' Empty strings become the EmptyTextOperand item and DBNull becomes the DBNullOperand item, so they
                 ' show as their special entries. A compare value of Nothing stays Nothing.
                 If cv IsNot Nothing AndAlso TypeOf cv Is String AndAlso CType(cv, String).Length = 0 Then
-                    cv = New OperatorOptionFirst
+                    cv = New EmptyTextOperand
                 ElseIf cv IsNot Nothing AndAlso TypeOf cv Is DBNull Then
-                    cv = New OperatorOptionThird
+                    cv = New DBNullOperand
                 End If
                 filterRow.Operand = cv
                 list.Add(filterRow)
@@ -670,7 +670,7 @@ Public Class CustomRowFiltersDialog
                     ' against DBNull, an empty string and Nothing. LoadFilter folds exactly this
                     ' shape back into one blanks row. For example, Equals with blanks under OR
                     ' becomes "= DBNull OR = '' OR = Nothing".
-                    If TypeOf operand Is OperatorOptionSecond Then
+                    If TypeOf operand Is BlanksOperand Then
 
                         filter.FilterConditions.Add(comparisionOp, DBNull.Value)
                         filter.FilterConditions.Add(comparisionOp, "")
@@ -686,11 +686,11 @@ Public Class CustomRowFiltersDialog
                             filter.FilterConditions.Add(comparisionOp, frow.ToString())
                         End If
                     Else
-                        ' This mirrors LoadFilter: the First item writes an empty string, the
-                        ' Third item writes DBNull, and any other operand is written unchanged.
-                        If TypeOf operand Is OperatorOptionFirst Then
+                        ' This mirrors LoadFilter: the EmptyTextOperand item writes an empty string, the
+                        ' DBNullOperand item writes DBNull, and any other operand is written unchanged.
+                        If TypeOf operand Is EmptyTextOperand Then
                             operand = ""
-                        ElseIf TypeOf operand Is OperatorOptionThird Then
+                        ElseIf TypeOf operand Is DBNullOperand Then
                             operand = DBNull.Value
                         End If
 

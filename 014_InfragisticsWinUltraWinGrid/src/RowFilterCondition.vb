@@ -31,7 +31,7 @@ End Class
 ''' <summary>
 ''' Only ToString is defined, so a list showing this object displays EmptyTextItemText.
 ''' </summary>
-Friend Class OperatorOptionFirst
+Friend Class EmptyTextOperand
 	Friend Sub New( )
 	End Sub
 
@@ -43,7 +43,7 @@ End Class
 ''' <summary>
 ''' Displays BlanksItemText when listed.
 ''' </summary>
-Friend Class OperatorOptionSecond
+Friend Class BlanksOperand
 	Friend Sub New( )
 	End Sub
 
@@ -55,7 +55,7 @@ End Class
 ''' <summary>
 ''' Displays DBNullItemText when listed.
 ''' </summary>
-Friend Class OperatorOptionThird
+Friend Class DBNullOperand
 	Friend Sub New( )
 	End Sub
 
