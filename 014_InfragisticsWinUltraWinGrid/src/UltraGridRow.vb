@@ -4051,19 +4051,19 @@ Public Class UltraGridRow
         Return Me.CheckDisabledFull(True, False, False)
     End Function
 
-    Friend Overrides Function CheckDisabledWithFlag(ByVal flag As Boolean) As Boolean
-        Return Me.CheckDisabledFull(flag, False, False)
+    Friend Overrides Function CheckDisabledWithFlag(ByVal checkDisabled As Boolean) As Boolean
+        Return Me.CheckDisabledFull(checkDisabled, False, False)
     End Function
 
-    Friend Overrides Function CheckDisabledWithFlags(ByVal flag1 As Boolean, ByVal flag2 As Boolean) As Boolean
-        Return Me.CheckDisabledFull(flag1, flag2, False)
+    Friend Overrides Function CheckDisabledWithFlags(ByVal checkDisabled As Boolean, ByVal checkColumnSkipped As Boolean) As Boolean
+        Return Me.CheckDisabledFull(checkDisabled, checkColumnSkipped, False)
     End Function
 
     ''' <summary>
     ''' Checking whether the row is disabled activates it. The flags are not looked at, and True
     ''' means activation failed.
     ''' </summary>
-    Friend Overrides Function CheckDisabledFull(ByVal flag1 As Boolean, ByVal flag2 As Boolean, ByVal flag3 As Boolean) As Boolean
+    Friend Overrides Function CheckDisabledFull(ByVal checkDisabled As Boolean, ByVal checkColumnSkipped As Boolean, ByVal checkLastVisiblyScrollable As Boolean) As Boolean
         If Me.Activate() Then
             Return True
         End If
