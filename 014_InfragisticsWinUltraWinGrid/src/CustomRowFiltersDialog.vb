@@ -605,7 +605,7 @@ Public Class CustomRowFiltersDialog
 
             If matched Then
                 Dim filterRow As New RowFilterCondition()
-                filterRow.Operator = CType(If(FilterLogicalOperator.Or = filter.LogicalOperator, FilterComparisionOperator.Equals, FilterComparisionOperator.NotEquals), FilterComparisionOperator)
+                filterRow.Operator = If(FilterLogicalOperator.Or = filter.LogicalOperator, FilterComparisionOperator.Equals, FilterComparisionOperator.NotEquals)
                 filterRow.Operand = New BlanksOperand()
 
                 list.Add(filterRow)
@@ -704,7 +704,7 @@ Public Class CustomRowFiltersDialog
 
         ' The logical operator always comes from the radio buttons, even when they were disabled
         ' for a single row.
-        filter.LogicalOperator = CType(If(Me.andRadioButton.Checked, FilterLogicalOperator.And, FilterLogicalOperator.Or), FilterLogicalOperator)
+        filter.LogicalOperator = If(Me.andRadioButton.Checked, FilterLogicalOperator.And, FilterLogicalOperator.Or)
     End Sub
 
     Private Function GetDropDownImage(ByVal width As Integer, ByVal height As Integer) As System.Drawing.Image

@@ -1885,7 +1885,7 @@ namespace Infragistics.Win.UltraWinListBar
 				// Item values come first. Once no requested flags remain, the group is not
 				// consulted; otherwise the group resolves whatever is left.
 				this.appHolder.Appearance.MergeData (ref appData, ref requestedProps);
-				if (requestedProps == (AppearancePropFlags)AppearancePropFlags.None)
+				if (requestedProps == AppearancePropFlags.None)
 					return;
 			}
 
