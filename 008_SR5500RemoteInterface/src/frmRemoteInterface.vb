@@ -22,7 +22,7 @@ Public Class frmRemoteInterface
 
     Public WithEvents instrOperation As Miroria.WirelessChEmulator.DriverFunction.DriverOperation
 
-    Private Shared m_iPort As Int32
+    Private Shared m_iPort As Int32 = 6002
     Private Shared m_objIPAddr As IPAddress
     Private Shared m_iInstanceNum As Int32
 
