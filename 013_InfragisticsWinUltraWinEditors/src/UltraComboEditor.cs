@@ -71,10 +71,6 @@ namespace Infragistics.Win.UltraWinEditors
 		[DefaultValue(null)]
 		public IValueList ValueList { get; set; }
 
-		/// <summary>The item picked from the list.</summary>
-		[Browsable(false)]
-		public object SelectedItem { get; set; }
-
 		[DefaultValue(DropDownStyle.Default)]
 		public DropDownStyle DropDownStyle { get; set; }
 
