@@ -250,8 +250,10 @@ Public Class NetIPAddress
 
 		' Four digits are measured though a box holds three, leaving margin so three digits are
 		' not clipped.
-		sf1 = pnlIP.CreateGraphics().MeasureString("0000", pnlIP.Font)
-		sf2 = pnlIP.CreateGraphics().MeasureString(".", pnlIP.Font)
+		Using g As System.Drawing.Graphics = pnlIP.CreateGraphics()
+			sf1 = g.MeasureString("0000", pnlIP.Font)
+			sf2 = g.MeasureString(".", pnlIP.Font)
+		End Using
 
 		txtDigit1.Width = CInt(sf1.Width)
 		txtDigit1.Height = CInt(sf1.Height)
@@ -616,7 +618,7 @@ Public Class NetIPAddress
 
 		' Empty text is not numeric, so an empty box is rejected too. Any focus change between
 		' boxes, including by arrows or dot, raises Validating. e.Cancel keeps focus here.
-		If Not (IsNumeric(txtDigit1.Text)) Then
+		If Not (System.Text.RegularExpressions.Regex.IsMatch(txtDigit1.Text, "^[0-9]+$")) Then
 			MsgBox(txtDigit1.Text & " is not a valid entry.  " & _
 			  "Please enter a value between 0 and 255.", MsgBoxStyle.Exclamation, "Error")
 			txtDigit1.Text = mDigits(0)
@@ -638,7 +640,7 @@ Public Class NetIPAddress
 
 	Private Sub txtDigit2_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDigit2.Validating
 
-		If Not (IsNumeric(txtDigit2.Text)) Then
+		If Not (System.Text.RegularExpressions.Regex.IsMatch(txtDigit2.Text, "^[0-9]+$")) Then
 			MsgBox(txtDigit2.Text & " is not a valid entry.  " & _
 			  "Please enter a value between 0 and 255.", MsgBoxStyle.Exclamation, "Error")
 			txtDigit2.Text = mDigits(1)
@@ -659,7 +661,7 @@ Public Class NetIPAddress
 
 	Private Sub txtDigit3_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDigit3.Validating
 
-		If Not (IsNumeric(txtDigit3.Text)) Then
+		If Not (System.Text.RegularExpressions.Regex.IsMatch(txtDigit3.Text, "^[0-9]+$")) Then
 			MsgBox(txtDigit3.Text & " is not a valid entry.  " & _
 			  "Please enter a value between 0 and 255.", MsgBoxStyle.Exclamation, "Error")
 			txtDigit3.Text = mDigits(2)
@@ -680,7 +682,7 @@ Public Class NetIPAddress
 
 	Private Sub txtDigit4_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDigit4.Validating
 
-		If Not (IsNumeric(txtDigit4.Text)) Then
+		If Not (System.Text.RegularExpressions.Regex.IsMatch(txtDigit4.Text, "^[0-9]+$")) Then
 			MsgBox(txtDigit4.Text & " is not a valid entry.  " & _
 			  "Please enter a value between 0 and 255.", MsgBoxStyle.Exclamation, "Error")
 			txtDigit4.Text = mDigits(3)
