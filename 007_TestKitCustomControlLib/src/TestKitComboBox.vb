@@ -76,6 +76,7 @@ Partial Public Class TestKitComboBox
                 ' both must be set. Nothing is asked of the host in design mode.
                 If m_bValidateExternal And Not m_sParmID = "" And Not Me.DesignMode Then
                     ' Retrieve all valid values from the API, then stick them in.
+                    Items.Clear()
                     Dim vEvent As New ParamListRequestedEventArgs(m_sParmID)
                     Dim sValue As String
                     RaiseEvent ParamListRequested(Me, vEvent)
@@ -123,6 +124,7 @@ Partial Public Class TestKitComboBox
 
                 If m_bValidateExternal And Not m_sParmID = "" And Not Me.DesignMode Then
                     ' Retrieve all valid values from the API, then stick them in.
+                    Items.Clear()
                     Dim vEvent As New ParamListRequestedEventArgs(m_sParmID)
                     Dim sValue As String
                     RaiseEvent ParamListRequested(Me, vEvent)
