@@ -245,9 +245,11 @@ Public Class frmRemoteInterface
             frm.server = Nothing
         End If
 
-        frm.myInstr.Comm.DisConnect()
+        If Not frm.myInstr Is Nothing Then
+            frm.myInstr.Comm.DisConnect()
+        End If
 
-        If frm.tcpThread.IsAlive Then
+        If Not frm.tcpThread Is Nothing AndAlso frm.tcpThread.IsAlive Then
             frm.tcpThread.Abort()
             frm.tcpThread = Nothing
         End If
@@ -313,7 +315,7 @@ Public Class frmRemoteInterface
 
             If m_bCmdLine Then
                 lblPort.Text = CStr(m_iPort)
-                lblRemoteIP.Text = m_objIPAddr.ToString
+                If Not m_objIPAddr Is Nothing Then lblRemoteIP.Text = m_objIPAddr.ToString
 
                 If m_iInstanceNum <> 0 Then
                     Me.Text = "SR5500 Remote Command Interface (" & m_iInstanceNum.ToString & ")"
@@ -741,66 +743,71 @@ Public Class frmRemoteInterface
 
             Do
                 MessageToMonitor("Waiting for a client connection...")
-                lblClientServerStatus.ForeColor = System.Drawing.Color.Red
-                lblClientServerStatus.Text = "Waiting for a client connection..."
+                SetClientStatus(System.Drawing.Color.Red, "Waiting for a client connection...")
                 client = server.AcceptTcpClient()
                 MessageToMonitor("Client connected.")
-                lblClientServerStatus.ForeColor = System.Drawing.Color.Green
-                lblClientServerStatus.Text = "Client connected."
+                SetClientStatus(System.Drawing.Color.Green, "Client connected.")
                 inData = Nothing
                 msg = Nothing
                 remoteStream = client.GetStream()
                 Dim strmBytes() As Byte
 
-                'Give user a prompt
-                outData = System.Text.Encoding.ASCII.GetBytes("SR5500> ")
-                remoteStream.Write(outData, 0, outData.Length)
+                Try
+                    'Give user a prompt
+                    outData = System.Text.Encoding.ASCII.GetBytes("SR5500> ")
+                    remoteStream.Write(outData, 0, outData.Length)
 
-                'Read the client's request string into the buffer
-                cnt = remoteStream.Read(bytes, 0, bytes.Length)
-                Dim bEnterHit As Boolean
-                bEnterHit = False
-                Do While cnt <> 0
-                    inData = System.Text.Encoding.ASCII.GetString(bytes, 0, cnt)
-                    chars = inData.GetEnumerator()
-                    Do While chars.MoveNext()
-                        curChar = CType(chars.Current, Char)
-                        If curChar = vbCr And Not (msg = Nothing) Then
-                            'User has pressed the enter key.  Parse and execute the
-                            'commands.
-                            ClientToMonitor(String.Format("{0}", msg))
-                            cmdNum = ParseInputData(msg)
-
-                            If cmdNum = -1 Then
-                                MessageToMonitor(ERR_COMMAND_ERR)
-                                EnQueueError(ERR_COMMAND_ERR)
-                            Else
-                                ExecuteCommand(cmdNum)
-                            End If
-
-                            strmBytes = System.Text.Encoding.ASCII.GetBytes(vbCrLf + "SR5500> ")
-                            remoteStream.Write(strmBytes, 0, strmBytes.Length)
-                            msg = Nothing
-                            bEnterHit = True
-                        End If
-                        If (curChar = vbBack And Not (msg = Nothing) AndAlso msg.Length > 0) Then
-                            'User has pressed the backspace key. Back up the received input,
-                            'remove the backspace character as well as the one before it. Also
-                            'send appropriate characters to the client to remove the backspaced
-                            'characters from the client terminal.
-                            msg = msg.Remove(msg.Length - 1, 1)
-                            strmBytes = System.Text.Encoding.ASCII.GetBytes(vbBack & " " & vbBack)
-                            remoteStream.Write(strmBytes, 0, strmBytes.Length)
-                        End If
-                        If Not (curChar = vbCr) And Not (curChar = vbLf) And Not (curChar = vbBack) Then
-                            msg = msg + curChar
-                            strmBytes = System.Text.Encoding.ASCII.GetBytes(curChar)
-                            remoteStream.Write(strmBytes, 0, strmBytes.Length)
-                        End If
-                    Loop
-
+                    'Read the client's request string into the buffer
                     cnt = remoteStream.Read(bytes, 0, bytes.Length)
-                Loop
+                    Dim bEnterHit As Boolean
+                    bEnterHit = False
+                    Do While cnt <> 0
+                        inData = System.Text.Encoding.ASCII.GetString(bytes, 0, cnt)
+                        chars = inData.GetEnumerator()
+                        Do While chars.MoveNext()
+                            curChar = CType(chars.Current, Char)
+                            If curChar = vbCr And Not (msg = Nothing) Then
+                                'User has pressed the enter key.  Parse and execute the
+                                'commands.
+                                ClientToMonitor(String.Format("{0}", msg))
+                                cmdNum = ParseInputData(msg)
+
+                                If cmdNum = -1 Then
+                                    MessageToMonitor(ERR_COMMAND_ERR)
+                                    EnQueueError(ERR_COMMAND_ERR)
+                                Else
+                                    ExecuteCommand(cmdNum)
+                                End If
+
+                                strmBytes = System.Text.Encoding.ASCII.GetBytes(vbCrLf + "SR5500> ")
+                                remoteStream.Write(strmBytes, 0, strmBytes.Length)
+                                msg = Nothing
+                                bEnterHit = True
+                            End If
+                            If (curChar = vbBack And Not (msg = Nothing) AndAlso msg.Length > 0) Then
+                                'User has pressed the backspace key. Back up the received input,
+                                'remove the backspace character as well as the one before it. Also
+                                'send appropriate characters to the client to remove the backspaced
+                                'characters from the client terminal.
+                                msg = msg.Remove(msg.Length - 1, 1)
+                                strmBytes = System.Text.Encoding.ASCII.GetBytes(vbBack & " " & vbBack)
+                                remoteStream.Write(strmBytes, 0, strmBytes.Length)
+                            End If
+                            If Not (curChar = vbCr) And Not (curChar = vbLf) And Not (curChar = vbBack) Then
+                                msg = msg + curChar
+                                strmBytes = System.Text.Encoding.ASCII.GetBytes(curChar)
+                                remoteStream.Write(strmBytes, 0, strmBytes.Length)
+                            End If
+                        Loop
+
+                        cnt = remoteStream.Read(bytes, 0, bytes.Length)
+                    Loop
+                Catch objExc As IOException
+                    Trace.Write("Info: Client connection lost")
+                Catch objExc As ObjectDisposedException
+                    Trace.Write("Info: Client connection closed")
+                End Try
+                If Me.IsDisposed Then Exit Do
                 'If the code gets here, the client has disconnected,
                 'so close the stream and socket object and look for another connection
                 client.Close()
@@ -882,6 +889,15 @@ Public Class frmRemoteInterface
     Private Sub DebugToMonitor(ByVal s As String)
     End Sub
 
+    Private Sub SetClientStatus(ByVal clr As System.Drawing.Color, ByVal s As String)
+        If lblClientServerStatus.InvokeRequired Then
+            lblClientServerStatus.BeginInvoke(New Action(Of System.Drawing.Color, String)(AddressOf SetClientStatus), clr, s)
+        Else
+            lblClientServerStatus.ForeColor = clr
+            lblClientServerStatus.Text = s
+        End If
+    End Sub
+
     Private Sub RetrieveIpAddress()
 
         Try
@@ -910,9 +926,14 @@ Public Class frmRemoteInterface
     Dim sIpAddress As String
 
     Private Sub GetRegIPSetting()
-        Dim rootKey As RegistryKey = Registry.LocalMachine.CreateSubKey(RegistryKeyRoot)
-        Dim commKey As RegistryKey = rootKey.CreateSubKey(Communication_Setting)
-        sr5500IpAddress = CStr(commKey.GetValue("IP Address"))
+        Dim rootKey As RegistryKey = Registry.LocalMachine.OpenSubKey(RegistryKeyRoot)
+        If rootKey Is Nothing Then Return
+        Dim commKey As RegistryKey = rootKey.OpenSubKey(Communication_Setting)
+        If Not commKey Is Nothing Then
+            sr5500IpAddress = CStr(commKey.GetValue("IP Address"))
+            commKey.Close()
+        End If
+        rootKey.Close()
     End Sub
 #End Region
 
@@ -1019,6 +1040,8 @@ Public Class frmRemoteInterface
 
         Dim str As String
         str = ""
+
+        If pnums Is Nothing Then ReDim pnums(0)
 
         For idx = 0 To pnums.GetUpperBound(0)
             str += "pnums(" + idx.ToString + ")=" + pnums(idx).ToString + vbCr + vbLf
