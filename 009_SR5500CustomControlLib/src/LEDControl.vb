@@ -43,8 +43,8 @@ Imports System.ComponentModel
     End Property 'Version
 
     ''' <summary>
-    ''' These fields mirror the base properties. The overriding setters below keep them in step, and
-    ''' painting reads only these copies.
+    ''' These fields mirror the base properties. The overriding setters and change handlers below keep
+    ''' them in step, and painting reads only these copies.
     ''' </summary>
     Private m_enumLEDState As LEDStates = LEDStates.ledOff
     Private m_sCaption As String = Text
@@ -98,7 +98,9 @@ Imports System.ComponentModel
             ' full paint. Until the control has painted once, that position is 0,0.
             m_enumLEDState = Value
             ' Note: m_enumLEDState is checked when painting
-            paintLED(CreateGraphics())
+            Using gLED As Graphics = CreateGraphics()
+                paintLED(gLED)
+            End Using
         End Set
     End Property 'LEDState
 
@@ -170,6 +172,21 @@ Imports System.ComponentModel
         End Set
     End Property 'RightToLeft
 
+    Protected Overrides Sub OnBackColorChanged(ByVal e As EventArgs)
+        m_colorBackColor = Me.BackColor
+        MyBase.OnBackColorChanged(e)
+    End Sub 'OnBackColorChanged
+
+    Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
+        m_fontFont = Me.Font
+        MyBase.OnFontChanged(e)
+    End Sub 'OnFontChanged
+
+    Protected Overrides Sub OnForeColorChanged(ByVal e As EventArgs)
+        m_colorForeColor = Me.ForeColor
+        MyBase.OnForeColorChanged(e)
+    End Sub 'OnForeColorChanged
+
     ''' <summary>
     ''' Redraws only the LED bitmap and its masked corners at m_iXPos/m_iYPos. It must use the same
     ''' image choice and corner masking as paintControl, or a state change would look different from
@@ -239,6 +256,8 @@ Imports System.ComponentModel
             g.DrawLine(penControlBack, m_iXPos + inHeight, m_iYPos + inHeight, m_iXPos + inHeight, m_iYPos + inHeight - 2)
             g.DrawLine(penControlBack, m_iXPos + inHeight, m_iYPos + inHeight, m_iXPos + inHeight - 1, m_iYPos + inHeight - 1)
         End If
+        penControlBack.Dispose()
+        imageLED.Dispose()
     End Sub 'paintLED
 
     ''' <summary>
@@ -409,6 +428,10 @@ Imports System.ComponentModel
         ' With HotkeyPrefix.Show, an "&" is drawn as an underline beneath the next character
         ' instead of as text.
         g.DrawString(m_sCaption, m_fontFont, brushText, inTextXPos, inTextYPos, stringformatTemp)
+        penControlBack.Dispose()
+        brushText.Dispose()
+        stringformatTemp.Dispose()
+        imageLED.Dispose()
 
     End Sub 'paintControl
 
