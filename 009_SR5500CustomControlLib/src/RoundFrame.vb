@@ -20,8 +20,8 @@ Public Class RoundFrame : Inherits System.Windows.Forms.Control
     Private m_colorBody As Color = SystemColors.Window
     Private m_bShowHeading As Boolean = True
     ''' <summary>
-    ''' These copies take the base values when the control is built. The Text, Font and ForeColor
-    ''' overrides keep them in step, and painting reads only the copies.
+    ''' These copies take the base values when the control is built. The Text override keeps the
+    ''' caption in step, painting refreshes the font and fore color copies first, and then reads only the copies.
     ''' </summary>
     Private m_sCaption As String = Me.Text
     Private m_fontFont As Font = Me.Font
@@ -208,6 +208,8 @@ Public Class RoundFrame : Inherits System.Windows.Forms.Control
         ' width of 100 gives a last column of 99.
         iWidth = Me.Width - 1
         iHeight = Me.Height - 1
+        m_fontFont = Me.Font
+        m_colorForeColor = Me.ForeColor
         borderPen.Width = 1
         sfFormat.Alignment = StringAlignment.Center
         ' Shows an ampersand in the caption as an underlined mnemonic, matching ProcessMnemonic.
@@ -345,6 +347,9 @@ Public Class RoundFrame : Inherits System.Windows.Forms.Control
             End If
         End If
 
+        borderPen.Dispose()
+        fillBrush.Dispose()
+        sfFormat.Dispose()
     End Sub
 
 
