@@ -56,8 +56,8 @@ Public Class RoundTab
     Dim tcapt() As String = {"Tab 0", "Tab 1", "Tab 2"}
     Dim m_iTabCapt As String = "Tab 0|Tab 1|Tab 2"
     ''' <summary>
-    ''' Initialised from the control's Font at construction. From then on only the Font setter below
-    ''' refreshes it, and painting uses this copy.
+    ''' Initialised from the control's Font at construction. From then on OnFontChanged refreshes
+    ''' it, and painting uses this copy.
     ''' </summary>
     Dim m_fontFont As Font = Font
     ''' <summary>
@@ -325,6 +325,16 @@ Public Class RoundTab
             Invalidate()
         End Set
     End Property
+
+    Protected Overrides Sub OnFontChanged(ByVal e As System.EventArgs)
+        m_fontFont = Font
+        MyBase.OnFontChanged(e)
+    End Sub
+
+    Protected Overrides Sub OnForeColorChanged(ByVal e As System.EventArgs)
+        m_colorForeColor = ForeColor
+        MyBase.OnForeColorChanged(e)
+    End Sub
 
     ''' <summary>
     ''' Default indexed property, so rt(2) = False disables tab 2. Valid indexes are 0 to NumTabs -
@@ -802,6 +812,9 @@ Public Class RoundTab
                 linecolor.DashStyle = Drawing2D.DashStyle.Solid
             End If
         Next
+        linecolor.Dispose()
+        fillbrush.Dispose()
+        tcf.Dispose()
         ' From here on trect is valid for the mouse handlers.
         m_bControlHasBeenDrawn = True
     End Sub
@@ -820,9 +833,9 @@ Public Class RoundTab
         If Not m_bControlHasBeenDrawn Then Exit Sub
         Dim j As Integer
         Dim tabArgs As TabChangeEventArgs
-        ' Indexing m_abIsTabEnabled is in range because it has one more element than trect.
+        ' Only indexes below m_iNumTabs are tested, so m_abIsTabEnabled is indexed in range.
         For j = 0 To trect.GetUpperBound(0)                     ' get upper bound of array trect
-            If trect(j).Contains(e.X, e.Y) And m_abIsTabEnabled(j) Then
+            If j < m_iNumTabs AndAlso trect(j).Contains(e.X, e.Y) AndAlso m_abIsTabEnabled(j) Then
                 Focus()                                     ' Yes, you gotta change the tab.
                 ' OldTab and NewTab are reached through the type name, so they are Shared: one
                 ' pair of values for all RoundTab instances.
@@ -846,7 +859,7 @@ Public Class RoundTab
         If Not m_bControlHasBeenDrawn Then Exit Sub
         Dim j As Integer
         For j = 0 To trect.GetUpperBound(0)
-            If trect(j).Contains(e.X, e.Y) And m_abIsTabEnabled(j) Then
+            If j < m_iNumTabs AndAlso trect(j).Contains(e.X, e.Y) AndAlso m_abIsTabEnabled(j) Then
                 If j = m_iMouseTab Then Exit Sub    ' No;  Already Figured Out Which Tab Mouse Is Over
                 m_iMouseTab = j
                 Invalidate()
@@ -909,10 +922,10 @@ Public Class RoundTab
                         Invalidate()
                         RaiseEvent TabChanged(Me, tabArgs)
                     Else
-                        ' On this path TabChanged is not raised; only the selection and focus
-                        ' change.
+                        ' Take focus, then notify.
                         Focus()
                         ' Don't Invalidate - OnGotFocus will handle it
+                        RaiseEvent TabChanged(Me, tabArgs)
                     End If
                 End If
                 Return True
