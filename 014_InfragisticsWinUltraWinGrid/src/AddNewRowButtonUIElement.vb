@@ -123,7 +123,7 @@ Public Class AddNewRowButtonUIElement
         ' Only a null tooltip text suppresses the tooltip; an empty string still passes this
         ' check.
         Dim hasDisplayString As Boolean = Me.Band.AddButtonToolTipText IsNot Nothing
-        If hasDisplayString Then
+        If hasDisplayString AndAlso origin IsNot Nothing Then
             Dim toolTip As ToolTip = origin.TooltipTool
             If toolTip IsNot Nothing Then
                 toolTip.SetMargin(1, 1, 1, 1)
