@@ -940,6 +940,13 @@ Public Class CardAreaUIElement
 			' Skipped while OnScroll is handling a scroll, so the bar isn't repositioned in
 			' the middle of it.
 			If Not Me.m_inOnScroll Then
+				If Me.Rows.VisibleRowCount < 1 OrElse Me.FirstVisibleRowIndex < 0 Then
+					Me.ScrollBarInfo.Maximum = 0
+					Me.ScrollBarInfo.Value = 0
+					Me.ScrollBarInfo.Enabled = False
+					Return
+				End If
+
 				visibleCards = Me.TotalVisibleCards
 				rowCount = Me.Rows.VisibleRowCount
 				scrollPosition = 0
