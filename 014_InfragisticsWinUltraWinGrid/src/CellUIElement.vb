@@ -33,6 +33,11 @@ Public class CellUIElement
 	Private toolTipShowing As Boolean = False
 
 	''' <summary>
+	''' Font created for the text tooltip of this cell, released when the tooltip is hidden.
+	''' </summary>
+	Private toolTipFont As Font = Nothing
+
+	''' <summary>
 	''' Set by PositionChildElements to the layout's cell child cache version plus the column's,
 	''' as they stood when the children were last positioned.
 	''' </summary>
@@ -652,7 +657,7 @@ Public class CellUIElement
 				End If
 
 				If Not Me.Column.LastItem Then
-					borders = borders Xor Border3DSide.Right
+					borders = borders And Not Border3DSide.Right
 				End If
 			End If
 
@@ -740,7 +745,7 @@ Public class CellUIElement
 				Return False
 			End If
 
-			If Me.Column.Band.CellClickActionResolved = CellClickAction.Edit Then
+			If Me.Column.Band.CellClickActionResolved = CellClickAction.Edit AndAlso cell IsNot Nothing Then
 
 				cell.CheckDisabledWithFlags( True, True )
 				' Give the focus back to the grid where required, so that tabbing out
@@ -863,6 +868,7 @@ Public class CellUIElement
 				Dim g As Graphics = column.Layout.Grid.CreateGraphics()
 				Dim size As Size = g.MeasureString( str, font, rect.Location, sf ).ToSize()
 				g.Dispose()
+				sf.Dispose()
 
 				' Make sure we cleanup the fonts.
 				'
@@ -1067,9 +1073,10 @@ Public class CellUIElement
 						t.Show( contentRect, 0, False, False, True, Rectangle.Empty, False, False )
 						Me.toolTipShowing = True
 
-						If gridFont IsNot Nothing Then
-							gridFont.Dispose()
+						If Me.toolTipFont IsNot Nothing AndAlso Me.toolTipFont IsNot gridFont Then
+							Me.toolTipFont.Dispose()
 						End If
+						Me.toolTipFont = gridFont
 					End If
 				End If
 
@@ -1109,6 +1116,15 @@ Public class CellUIElement
 
 				t.Hide()
 
+				If Me.toolTipFont IsNot Nothing Then
+					t.Font = grid.Font
+				End If
+
+			End If
+
+			If Me.toolTipFont IsNot Nothing Then
+				Me.toolTipFont.Dispose()
+				Me.toolTipFont = Nothing
 			End If
 		End If
 
