@@ -1061,7 +1061,7 @@ Public NotInheritable Class ColScrollRegion
 
 		Dim adjRect As Rectangle = Rectangle.Intersect(rowRect, helperRect)
 
-		If adjRect.IsEmpty AndAlso _
+		If Not adjRect.IsEmpty AndAlso _
 			Object.Equals(adjRect, rowRect) Then
 			Return
 		End If
