@@ -286,7 +286,7 @@ Public NotInheritable Class ColScrollRegionsCollection
 
 			' create a new col scroll region
 			'
-			Dim newScrollRegion As New ColScrollRegion(Me)
+			Dim newScrollRegion As New ColScrollRegion(newCollection)
 
 			' clone this scroll region into the new one
 			'
