@@ -143,7 +143,16 @@ Public NotInheritable Class ColumnHeader
 #Region "SetColumn"
 
     Friend Sub SetColumn(ByVal column As UltraGridColumn)
+        If Me._column IsNot Nothing Then
+            RemoveHandler Me._column.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+        End If
+
         Me._column = column
+
+        If Me._column IsNot Nothing Then
+            ' Column property changes reach OnSubObjectPropChanged through this subscription.
+            AddHandler Me._column.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+        End If
         ' Appearances are refreshed whenever the column is replaced.
         Me.RefreshAppearanceCollection()
     End Sub
@@ -1091,7 +1100,7 @@ Public NotInheritable Class ColumnHeader
         If TypeOf activeItem Is GroupHeader Then
             activeGroup = DirectCast(activeItem, GroupHeader).Group
 
-            If activeGroup IsNot Me.Column.Group Then
+            If Me.Column.Group IsNot Nothing AndAlso activeGroup IsNot Me.Column.Group Then
                 ' If the active item is a group header of another group, the anchor moves to
                 ' that group's far edge so the range covers the whole group. That is the last
                 ' selectable column when the group lies to the right, otherwise the first.
@@ -1118,7 +1127,7 @@ Public NotInheritable Class ColumnHeader
         If Not shiftDown Then
             Dim visPos As Integer
             Dim thisVisPos As Integer = Me.Column.GetVisiblePosition()
-            Dim activeVisPos As Integer = activeCol.VisiblePosition
+            Dim activeVisPos As Integer = If(activeCol IsNot Nothing, activeCol.VisiblePosition, thisVisPos)
 
             ' Also preserve the currently selected columns outside the range.
             '
