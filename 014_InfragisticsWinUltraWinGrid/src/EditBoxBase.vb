@@ -301,6 +301,8 @@ Imports System.Security.Permissions
                End If
            End If
 
+           grx.Dispose()
+
            ' Location is reassigned unchanged; the box only grows to the right and downward.
            Me.Location = bounds.Location
            Me.Size = bounds.Size
@@ -338,6 +340,8 @@ Imports System.Security.Permissions
 		Dim regions() As System.Drawing.Region = grx.MeasureCharacterRanges( str, Me.Font, rect, strFmt )
 		Dim r As RectangleF = regions( 0 ).GetBounds( grx )
 		regions( 0 ).Dispose()
+		strFmt.Dispose()
+		grx.Dispose()
 
 		' Fix truncates, so 37.8 by 15.6 becomes 37 by 15.
 		Return New Size( CInt( Fix( r.Width ) ), CInt( Fix( r.Height ) ) )
