@@ -217,6 +217,7 @@ End Sub
 
 			left += leftOffset
 			extent -= leftOffset
+			If extent < 0 Then Continue For
 
                         ' Calculate the rect for the column.
                         Dim rectColumn As New Rectangle(left, areaRect.Y, extent, areaRect.Height)
