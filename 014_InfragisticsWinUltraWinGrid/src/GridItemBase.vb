@@ -364,7 +364,7 @@ Public MustInherit Class GridItemBase
 
     Private ReadOnly Property ISelectableItem_IsDraggable() As Boolean Implements ISelectableItem.IsDraggable
         Get
-            Return True
+            Return Me.Draggable
         End Get
     End Property
 #End Region ' ISelectableItem Interface
