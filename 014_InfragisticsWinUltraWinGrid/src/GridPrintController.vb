@@ -376,9 +376,9 @@ Partial Friend Class GridPrintController
     ' Copies the default layout info into the layout info used for the next logical page.
     Private Sub RefreshLogicalPageLayoutInfo()
 
-        ' Without a default layout info, the holder is reset to its defaults.
+        ' Without a default layout info, the holder is replaced with one holding the defaults.
         If defaultPageLayoutInfo_ Is Nothing Then
-            LogicalPageLayoutInfoHolder.Reset()
+            logPageInfo_ = New LogicalPageLayoutInfo(grid_)
             Return
         End If
 
@@ -501,7 +501,7 @@ Partial Friend Class GridPrintController
     Friend Function ShowPageSetup() As System.Windows.Forms.DialogResult
 
         Dim pageSetupDlg As PageSetupDialog = New PageSetupDialog
-        pageSetupDlg.Document = Me.printDocument_
+        pageSetupDlg.Document = Me.PrintDocument
 
         Return pageSetupDlg.ShowDialog()
 
@@ -928,12 +928,12 @@ Partial Friend Class GridPrintController
         Me.copyLogicalPageLayoutInfo_ = New LogicalPageLayoutInfo(Me.grid_)
         Me.copyDocument_ = New System.Drawing.Printing.PrintDocument
 
-        Me.copyLogicalPageLayoutInfo_.FitWidthToPages = Me.defaultPageLayoutInfo_.FitWidthToPages
+        Me.copyLogicalPageLayoutInfo_.FitWidthToPages = Me.DefaultLayoutInfo.FitWidthToPages
         Me.copyLogicalPageLayoutInfo_.PageFooter = Me.defaultPageLayoutInfo_.PageFooter
         Me.copyLogicalPageLayoutInfo_.PageFooterBorderStyle = Me.defaultPageLayoutInfo_.PageFooterBorderStyle
         Me.copyLogicalPageLayoutInfo_.PageFooterHeight = Me.defaultPageLayoutInfo_.PageFooterHeight
         Me.copyLogicalPageLayoutInfo_.PageHeader = Me.defaultPageLayoutInfo_.PageHeader
-        Me.copyLogicalPageLayoutInfo_.PageFooterBorderStyle = Me.defaultPageLayoutInfo_.PageHeaderBorderStyle
+        Me.copyLogicalPageLayoutInfo_.PageHeaderBorderStyle = Me.defaultPageLayoutInfo_.PageHeaderBorderStyle
         Me.copyLogicalPageLayoutInfo_.PageHeaderHeight = Me.defaultPageLayoutInfo_.PageHeaderHeight
         Me.copyDocument_.DefaultPageSettings = CType(Me.PrintDocument.DefaultPageSettings.Clone, PageSettings)
 
@@ -945,7 +945,7 @@ Partial Friend Class GridPrintController
            Me.copyLogicalPageLayoutInfo_.PageFooterBorderStyle <> Me.defaultPageLayoutInfo_.PageFooterBorderStyle OrElse _
            Me.copyLogicalPageLayoutInfo_.PageFooterHeight <> Me.defaultPageLayoutInfo_.PageFooterHeight OrElse _
            Me.copyLogicalPageLayoutInfo_.PageHeader <> Me.defaultPageLayoutInfo_.PageHeader OrElse _
-           Me.copyLogicalPageLayoutInfo_.PageFooterBorderStyle <> Me.defaultPageLayoutInfo_.PageHeaderBorderStyle OrElse _
+           Me.copyLogicalPageLayoutInfo_.PageHeaderBorderStyle <> Me.defaultPageLayoutInfo_.PageHeaderBorderStyle OrElse _
            Me.copyLogicalPageLayoutInfo_.PageHeaderHeight <> Me.defaultPageLayoutInfo_.PageHeaderHeight OrElse _
            Me.defaultPageLayoutInfo_.HasAppearanceChanged OrElse _
            Me.copyDocument_.DefaultPageSettings.Bounds <> Me.PrintDocument.DefaultPageSettings.Bounds OrElse _
