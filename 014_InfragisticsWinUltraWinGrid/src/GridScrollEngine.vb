@@ -842,8 +842,8 @@ Friend MustInherit Class GridScrollEngine
 		Do While current IsNot Nothing
 			level = current.Band.HierarchicalLevel
 			If level = rowLevel AndAlso row.Row.ParentRow Is current.Row.ParentRow Then
-				current.SetPreviousVisibleRow(row)
-				row.SetNextVisibleRow(current)
+				current.SetNextVisibleRow(row)
+				row.SetPreviousVisibleRow(current)
 			End If
 
 			If level <= rowLevel Then
@@ -1003,6 +1003,7 @@ Friend MustInherit Class GridScrollEngine
 				' After a removal the rows are validated again from the start.
 				If remove Then
 					region.RemoveVisibleRow(current)
+					state.PreviousRow = Nothing
 					restart = True
 					Exit For
 				End If
