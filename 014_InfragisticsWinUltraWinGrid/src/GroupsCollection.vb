@@ -932,7 +932,7 @@ Public Class HeadersCollection
             Return DirectCast(Me.GetItem(index), HeaderBase)
         End Get
         Set(ByVal value As HeaderBase)
-            If Not Me.[readOnly] Then
+            If Me.[readOnly] Then
                 Throw New NotSupportedException(StringResources.GetString("LE_NotSupportedException_161"))
             End If
 
