@@ -1465,6 +1465,7 @@ Public MustInherit Class HeaderBase
 				' The range includes both ends. Hidden or disabled headers, and headers in a
 				' different exclusive region, are left out.
 				For position As Integer = firstPos To lastPos
+					header = Nothing
 					If otherHeader.GetType() Is GetType(ColumnHeader) Then
 						Dim col As UltraGridColumn = Me.Band.GetColumnFromVisiblePosition(position)
 						If col IsNot Nothing Then
