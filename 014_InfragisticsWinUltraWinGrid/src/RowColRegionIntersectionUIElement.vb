@@ -674,7 +674,7 @@ Public Class RowColRegionIntersectionUIElement
 						ElseIf visibleRow.Row.HasPrevSibling(False, True) OrElse visibleRow.Row.HasNextSibling(False, True) OrElse visibleRow.Row.HasNextSiblingCore(True, True) OrElse visibleRow.Row.HasPrevSiblingCore(True, True) Then
 							needToContinueLine = True
 						Else
-							siblingConnectors(levelIndex) = Nothing
+							siblingConnectors(currBandLevel) = Nothing
 						End If
 
 						If needToContinueLine Then
