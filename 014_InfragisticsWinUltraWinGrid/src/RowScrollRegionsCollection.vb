@@ -174,7 +174,7 @@ Public NotInheritable Class RowScrollRegionsCollection
 
 		' Time to copy!
 		For i = 0 To Me.Count - 1
-			ti = New RowScrollRegion(Me)
+			ti = New RowScrollRegion(ret)
 			ti.Copy(Me(i))
 
 			ret.AddHelper(ti)
