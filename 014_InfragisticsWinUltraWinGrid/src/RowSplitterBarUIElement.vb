@@ -99,10 +99,10 @@ Public Class RowSplitterBarUIElement
 				' sizable one, which is resized last.
 				Do While i >= 0
 					If Me.m_RowScrollRegion.Layout.RowScrollRegions(i).SizingMode = Infragistics.Win.UltraWinGrid.SizingMode.Sizable Then
-						Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(i), delta.X)
+						Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(i), delta.Y)
 						Exit Do
 					Else
-						Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(i), delta.X)
+						Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(i), delta.Y)
 					End If
 					i -= 1
 				Loop
@@ -122,7 +122,7 @@ Public Class RowSplitterBarUIElement
 					Exit Do
 				End If
 
-				Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(j), delta.X)
+				Me.m_RowScrollRegion.Layout.RowScrollRegions.ResizeRegion(Me.m_RowScrollRegion.Layout.RowScrollRegions(j), delta.Y)
 
 				j += 1
 			Loop
