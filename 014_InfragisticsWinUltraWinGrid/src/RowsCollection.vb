@@ -756,7 +756,7 @@ Partial Public Class RowsCollection
     End Sub
 
     Friend Sub BumpVersionAndInvalidate()
-        m_verifyVersion += 1
+        Me.TopLevelRowsCollection.m_verifyVersion += 1
 
         Me.InvalidateSummaries()
     End Sub
@@ -1500,7 +1500,7 @@ Partial Public Class RowsCollection
                 Dim visibleRow As UltraGridRow = newActiveRow
                 While Not newActiveRow Is Nothing AndAlso Not newActiveRow.ParentRow Is Nothing
                     If Not newActiveRow.ParentRow.Expanded Then
-                        visibleRow = newActiveRow.ParentRow.ParentRow
+                        visibleRow = newActiveRow.ParentRow
                     End If
                     newActiveRow = newActiveRow.ParentRow
                 End While
@@ -2085,7 +2085,7 @@ Partial Public Class RowsCollection
 
         If row Is Me.m_band.Layout.ActiveRow Then
             Dim lv As UltraGrid = TryCast(Me.m_band.Layout.Grid, UltraGrid)
-            lv.ClearActiveRowEditCellAndNullifyLastActions()
+            If Not lv Is Nothing Then lv.ClearActiveRowEditCellAndNullifyLastActions()
         End If
 
         Me.m_band.Layout.RowScrollRegions.ScrollToRow(row)
@@ -2121,8 +2121,10 @@ Partial Public Class RowsCollection
             Return
         End If
 
-        Dim row As UltraGridRow = Me(lastRowIndex)
-        row.Refresh(RefreshRow.FireInitializeRow)
+        For i As Integer = Math.Max(0, firstRowIndex) To lastRowIndex
+            Dim row As UltraGridRow = Me(i)
+            row.Refresh(RefreshRow.FireInitializeRow)
+        Next
     End Sub
 
     Friend Sub OnRowsChanged()
@@ -2284,7 +2286,7 @@ Partial Public Class RowsCollection
         End If
 
         If result Is Nothing Then
-            cardAreaElem = Me.GetCardAreaElement(Nothing, Nothing, False, False)
+            cardAreaElem = Me.GetCardAreaElement(Nothing, Nothing, True, row, False)
 
             If Not cardAreaElem Is Nothing Then
                 result = cardAreaElem.GetNavigatedRow(row, direction, scroll)
