@@ -404,6 +404,8 @@ Public MustInherit Class ScrollRegionBase
 				End If
 
 				Me.hiddenValue = Value
+
+				Me.NotifyPropChange(PropertyIds.Hidden, Nothing)
 			End If
 		End Set
 	End Property
