@@ -155,13 +155,13 @@ Public Class Selected
 #Region "Shuffle"
     ''' <summary>
     ''' Reorders the list in place, walking from the last index down and swapping each item with
-    ''' one at a lower index chosen by a new Random.
+    ''' one at the same or a lower index chosen by a new Random.
     ''' </summary>
     Friend Shared Sub Shuffle(ByVal a As ArrayList)
         Dim random As New Random()
 
         For i As Integer = a.Count - 1 To 0 Step -1
-            Dim j As Integer = random.Next(0, i)
+            Dim j As Integer = random.Next(0, i + 1)
 
             Dim temp As Object = a(i)
 
