@@ -318,9 +318,7 @@ If SelectType.Single = resolvedSelectType OrElse SelectType.SingleAutoDrag = res
 If cells.Length + Me.Count > 1 Then
 	Throw New InvalidOperationException("Can't select more than 1 cell when SelectType is Single or SingleAutoDrag")
 End If
-End If
-
-If SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
+ElseIf SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
 Throw New InvalidOperationException("Cell selection not allowed. Invalid SelectType settings.")
 End If
 
@@ -596,9 +594,7 @@ If SelectType.Single = resolvedSelectType OrElse SelectType.SingleAutoDrag = res
 If columnHeaders.Length + Me.Count > 1 Then
 	Throw New InvalidOperationException("Can't select more than 1 column when SelectType is Single or SingleAutoDrag")
 End If
-End If
-
-If SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
+ElseIf SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
 Throw New InvalidOperationException("Column selection not allowed. Invalid SelectType settings.")
 End If
 
@@ -894,9 +890,7 @@ If SelectType.Single = resolvedSelectType OrElse SelectType.SingleAutoDrag = res
 If rows.Length + Me.Count > 1 Then
 	Throw New InvalidOperationException("Can't select more than 1 row when SelectType is Single or SingleAutoDrag")
 End If
-End If
-
-If SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
+ElseIf SelectType.Extended <> resolvedSelectType AndAlso SelectType.ExtendedAutoDrag <> resolvedSelectType Then
 Throw New InvalidOperationException("Row selection not allowed. Invalid SelectType settings.")
 End If
 
