@@ -34,7 +34,7 @@ Public Class SortedColumnsCollection
 		Dim i As Integer = 0
 		While i < Me.Count
 			If Me._band.Columns.IndexOf(Me(i)) < 0 Then
-				Me.RemoveAt(i)
+				MyBase.InternalRemove(Me(i))
 				' Stepping back keeps the element that shifted into slot i from being skipped.
 				i -= 1
 			End If
@@ -109,12 +109,14 @@ Public Class SortedColumnsCollection
 			Utils.SerializeProperty( info, "Count", nonNullCount )
 
 			' Serialize all the valid SerializedColumnIDs
+			Dim written As Integer = 0
 			For i As Integer = 0 To Me.serializedColumnIDs.Length - 1
 
 				Dim colID As SerializedColumnID = Me.serializedColumnIDs(i)
 
 				If Not colID Is Nothing Then
-					Utils.SerializeProperty( info, i.ToString, colID )
+					Utils.SerializeProperty( info, written.ToString, colID )
+					written += 1
 				End If
 
 			Next
@@ -606,7 +608,7 @@ Public Class SortedColumnsCollection
        End Sub
 
        Private Sub InitializeSerializedItems(ByVal ids() As SerializedColumnID)
-           If ids Is Nothing AndAlso Not Me._band Is Nothing Then
+           If ids Is Nothing OrElse Me._band Is Nothing Then
 
                Return
 
@@ -772,9 +774,6 @@ Public Class SortedColumnsCollection
 				While firstSortIndex < sortedColumns.Count
 					sortedColumns.RemoveAt(firstSortIndex)
 				End While
-				For k As Integer = Me.Count - 1 To firstSortIndex + 1 Step -1
-					Me.RemoveAt(k)
-				Next
 			Else
 				sortedColumns.Clear()
 			End If
@@ -922,6 +921,7 @@ Public Class SortedColumnsCollection
                End If
            Finally
                Me._isSortUpdating = False
+               Me.inBeforeSortChange = False
            End Try
 
            ' True means the change was cancelled and nothing was committed.
