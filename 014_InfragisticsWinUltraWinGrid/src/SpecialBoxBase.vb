@@ -162,7 +162,11 @@ Public MustInherit Class SpecialBoxBase
 		' The appearance is cloned so the two boxes never share one holder. If other has no
 		' holder, this box keeps its current appearance.
 		If Not other.appearanceHolderValue Is Nothing Then
+			If Not Me.appearanceHolderValue Is Nothing Then
+				RemoveHandler Me.appearanceHolderValue.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+			End If
 			Me.appearanceHolderValue = other.appearanceHolderValue.Clone()
+			AddHandler Me.appearanceHolderValue.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 		End If
 
 		' Reads other's raw field. A Nothing value leaves an unset prompt unchanged, but turns
@@ -334,8 +338,12 @@ Public MustInherit Class SpecialBoxBase
 				appData.FontData.SizeInPoints = Me.Layout.Grid.Font.SizeInPoints * 110 / 100
 			End If
 
-			context.RequestedProps = context.RequestedProps Or CType(65011720L, AppearancePropFlags)
+			context.RequestedProps = context.RequestedProps And Not CType(65011720L, AppearancePropFlags)
 		End If
+
+		' let the layout resolve the rest of the appearance
+		'
+		Me.Layout.ResolveAppearance(appData, context)
 	End Sub
 
 #End Region ' ResolveAppearance
@@ -351,9 +359,8 @@ Public MustInherit Class SpecialBoxBase
 
 		If Not headerArea Is Nothing Then
 
-			' Looks up the descendant element of this box's runtime type whose context is this
-			' instance.
-			headerArea = headerArea.GetDescendant(Me.GetType(), Me)
+			' Looks up the descendant element whose context is this instance.
+			headerArea = headerArea.GetDescendant(GetType(UIElement), Me)
 
 			If Not headerArea Is Nothing Then
 				headerArea.Invalidate(True)
@@ -773,6 +780,10 @@ Public NotInheritable Class AddNewBox
 
 					Me.Style = CType(Utils.DeserializeProperty(entry, GetType(AddNewBoxStyle), Me.Style), AddNewBoxStyle)
 
+				Case "ButtonStyle"
+
+					Me.ButtonStyle = CType(Utils.DeserializeProperty(entry, GetType(UIElementButtonStyle), Me.buttonStyleValue), UIElementButtonStyle)
+
 				Case "ButtonAppearanceHolder"
 
 					' Stored directly in the field. UpdateAppearanceCollection binds it to a
@@ -833,7 +844,11 @@ Public NotInheritable Class AddNewBox
 		' ButtonStyle is copied only when other also has a button appearance holder. The
 		' holder is cloned so the two boxes don't share it.
 		If TypeOf other Is AddNewBox AndAlso Not CType(other, AddNewBox).buttonAppearanceHolder Is Nothing Then
+			If Not Me.buttonAppearanceHolder Is Nothing Then
+				RemoveHandler Me.buttonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+			End If
 			Me.buttonAppearanceHolder = CType(other, AddNewBox).buttonAppearanceHolder.Clone()
+			AddHandler Me.buttonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
 			Me.ButtonStyle = CType(other, AddNewBox).buttonStyleValue
 		End If
 	End Sub
@@ -863,15 +878,9 @@ Public NotInheritable Class AddNewBox
 	Protected Overrides Sub OnSubObjectPropChanged(ByVal propChange As PropChangeInfo)
 
 		' Changes from the box's root appearance are raised as Appearance by
-		' HandleAppearancePropChange. Every other sub-object change is forwarded under the
-		' AddNewBox id.
-		If Not Me.HandleAppearancePropChange(propChange) Then
-
-			' the context of the ppc is not about the root sub appearance object of
-			' this object, just pass the notification along
-			'
-			Me.NotifyPropChange(PropertyIds.AddNewBox, propChange)
-
+		' HandleAppearancePropChange. Changes from the button's root appearance are raised as
+		' ButtonAppearance. Every other sub-object change is forwarded under the AddNewBox id.
+		If Me.HandleAppearancePropChange(propChange) Then
 			Return
 		End If
 
@@ -880,7 +889,13 @@ Public NotInheritable Class AddNewBox
 		'
 		If Me.HasButtonAppearance AndAlso Me.buttonAppearanceHolder.RootAppearance Is propChange.Source Then
 			Me.NotifyPropChange(PropertyIds.ButtonAppearance, propChange)
+			Return
 		End If
+
+		' the context of the ppc is not about the root sub appearance object of
+		' this object, just pass the notification along
+		'
+		Me.NotifyPropChange(PropertyIds.AddNewBox, propChange)
 	End Sub
 
 #Region "Dispose Code"
