@@ -318,11 +318,10 @@ Public Class SummarySettings
 		If Me.serializedSourceColumnId IsNot Nothing AndAlso Me.serializedSourceColumnBandKey IsNot Nothing Then
 			Utils.SerializeProperty(info, "SourceColumn", Me.serializedSourceColumnId)
 			Utils.SerializeProperty(info, "SourceColumnBandKey", Me.serializedSourceColumnBandKey)
-		End If
 
-		' The live source column is saved by id only when its band has a non-null key; without
-		' a key no SourceColumn entry comes from the live column.
-		If Not Me.SourceColumn Is Nothing AndAlso Not Me.SourceColumn.Band Is Nothing _
+			' The live source column is saved by id only when its band has a non-null key; without
+			' a key no SourceColumn entry comes from the live column.
+		ElseIf Not Me.SourceColumn Is Nothing AndAlso Not Me.SourceColumn.Band Is Nothing _
 			AndAlso Not Me.SourceColumn.Band.Key Is Nothing Then
 
 			Dim id As SerializedColumnID = Me.SourceColumn.Band.SerializedColumnId(Me.SourceColumn)
@@ -773,7 +772,7 @@ Public Class SummarySettings
 	End Function
 
 	Public Function ShouldSerializeHidden() As Boolean
-		Return Me.Hidden
+		Return Me._hidden
 	End Function
 
 	Public Function ShouldSerializeAppearance() As Boolean
@@ -827,7 +826,7 @@ Public Class SummarySettings
 				Return Me.SummaryPositionColumn
 			End If
 
-			If Me.Band Is Me.SourceColumn.Band Then
+			If Me.SourceColumn IsNot Nothing AndAlso Me.Band Is Me.SourceColumn.Band Then
 				Return Me.SourceColumn
 			End If
 
