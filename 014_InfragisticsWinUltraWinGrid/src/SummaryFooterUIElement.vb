@@ -131,8 +131,10 @@ For i = 0 To contexts.Length - 1
     ''' </summary>
     Public Overrides ReadOnly Property BorderStyle() As Infragistics.Win.UIElementBorderStyle
         Get
-            ' Requires Rows to be set. With Nothing, this throws.
-            Return Me.Rows.Band.BorderStyleSummaryFooterResolved
+            ' Falls back to the base border style while no rows are set.
+            Dim rowsCollection As RowsCollection = Me.Rows
+            If rowsCollection Is Nothing Then Return MyBase.BorderStyle
+            Return rowsCollection.Band.BorderStyleSummaryFooterResolved
         End Get
     End Property
 
