@@ -141,7 +141,7 @@ Public NotInheritable Class SummaryValuesCollection
 #Region "BorderStyleSummaryCaption"
     Friend ReadOnly Property BorderStyleSummaryCaption() As UIElementBorderStyle
         Get
-            Return Me.Band.BorderStyleSummaryValueResolved
+            Return Me.Band.BorderStyleSummaryFooterCaptionResolved
         End Get
     End Property
 
@@ -150,7 +150,7 @@ Public NotInheritable Class SummaryValuesCollection
 #Region "BorderStyleSummaryArea"
     Friend ReadOnly Property BorderStyleSummaryArea() As UIElementBorderStyle
         Get
-            Return Me.Band.BorderStyleSummaryValueResolved
+            Return Me.Band.BorderStyleSummaryFooterResolved
         End Get
     End Property
 
@@ -188,6 +188,9 @@ Public NotInheritable Class SummaryValuesCollection
     ''' Removes summary value at the specified location
     ''' </summary>
     Friend Sub RemoveValue(ByVal value As SummaryValue)
+        If value IsNot Nothing Then
+            RemoveHandler value.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+        End If
         Me.InternalRemove(Me.IndexOf(value))
     End Sub
 
@@ -295,6 +298,7 @@ Public NotInheritable Class SummaryValuesCollection
 
                 If Me.SummaryValueExists(item, summaryList) = False Then
                     Me.RemoveValue(item)
+                    i -= 1
                 End If
             Else
                 Me.RemoveValueAt(i)
@@ -624,7 +628,7 @@ Public NotInheritable Class SummaryValuesCollection
                 Dim requestAll As Boolean = (1L = (CLng(cellUnresolvedAppearanceFlags) And 1L))
 
                 Dim resultPropFlags As New AppearanceMergeRequest(GetType(UltraGridCell), cellUnresolvedAppearanceFlags)
-                rowsBand.ResolveAppearance(appData, convertedPropFlags)
+                rowsBand.ResolveAppearance(appData, resultPropFlags)
                 cellUnresolvedAppearanceFlags = resultPropFlags.RequestedProps
 
                 If requestAll Then
