@@ -249,7 +249,7 @@ Public MustInherit Class UltraDropDownBase
             ' already selected does the list scroll a page and select the new top row.
             row = Me.ActiveRowScrollRegion.FirstVisibleRowInBand(Me.DisplayLayout.BandZero)
 
-            If row.Selected Then
+            If row IsNot Nothing AndAlso row.Selected Then
                 Me.SelectedRow = Nothing
                 Me.ActiveRowScrollRegion.Scroll(RowScrollAction.PageUp)
                 Me.ActiveRowScrollRegion.VerifyRowVisibilityFlags()
@@ -291,9 +291,9 @@ Public MustInherit Class UltraDropDownBase
         End If
 
         If first Then
-            Me.SelectedRow = Me.ActiveRowScrollRegion.LastFullyVisibleRowInBand(Me.DisplayLayout.BandZero)
-        Else
             Me.SelectedRow = Me.ActiveRowScrollRegion.FirstVisibleRowInBand(Me.DisplayLayout.BandZero)
+        Else
+            Me.SelectedRow = Me.ActiveRowScrollRegion.LastFullyVisibleRowInBand(Me.DisplayLayout.BandZero)
         End If
     End Sub
 
@@ -952,7 +952,7 @@ Public MustInherit Class UltraDropDownBase
         If Me.DropDownWidth > 0 Then
             sz.Width = Me.DropDownWidth
         ElseIf Me.DropDownWidth = 0 Then
-            sz.Width = Me.Width
+            sz.Width = rectMain.Width
         Else
             sz.Width = maxwidth
 
