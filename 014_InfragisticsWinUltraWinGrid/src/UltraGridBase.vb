@@ -664,6 +664,15 @@ Public MustInherit Class UltraGridBase
 				Me.tempActiveRowTimer = Nothing
 			End If
 
+			Dim cm As System.Windows.Forms.CurrencyManager = TryCast(Me.bindingManagerValue, System.Windows.Forms.CurrencyManager)
+			If cm IsNot Nothing AndAlso TypeOf cm.List Is System.ComponentModel.IBindingList Then
+				RemoveHandler CType(cm.List, System.ComponentModel.IBindingList).ListChanged, AddressOf Me.OnCurrencyManagerListChanged
+			End If
+
+			If TypeOf Me.dataSourceValue Is IComponent Then
+				RemoveHandler CType(Me.dataSourceValue, IComponent).Disposed, AddressOf Me.OnDataSourceDisposed
+			End If
+
 			If Not Me.displayLayoutValue Is Nothing Then
 				' A new delegate to the same method on the same instance compares equal. This
 				' removes the handler added in the constructor.
@@ -909,7 +918,7 @@ Public MustInherit Class UltraGridBase
 	''' </summary>
 	<EditorBrowsable(EditorBrowsableState.Advanced)> _
 	Public Sub ResetImageList()
-		Me.imageListValue = Nothing
+		Me.ImageList = Nothing
 	End Sub
 
 #End Region ' ImageList
@@ -1129,7 +1138,11 @@ Public MustInherit Class UltraGridBase
 	''' </summary>
 	Public Sub SetDataBinding(ByVal dataSource As Object, ByVal dataMember As String)
 		' Both values are stored before a single rebind. No change notification is raised, and
-		' no Disposed handler is hooked here.
+		' no Disposed handler is hooked here; the one on the previous component is removed.
+		If TypeOf Me.dataSourceValue Is IComponent Then
+			RemoveHandler CType(Me.dataSourceValue, IComponent).Disposed, AddressOf Me.OnDataSourceDisposed
+		End If
+
 		Me.dataSourceValue = dataSource
 		Me.dataMemberValue = dataMember
 
