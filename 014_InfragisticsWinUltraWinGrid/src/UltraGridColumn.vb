@@ -405,6 +405,16 @@ Partial Public Class UltraGridColumn
             Me._maskLiteralsAppearanceHolder = Nothing
         End If
 
+        If Me._cellButtonAppearanceHolder IsNot Nothing Then
+            RemoveHandler Me._cellButtonAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+            Me._cellButtonAppearanceHolder.Reset()
+            Me._cellButtonAppearanceHolder = Nothing
+        End If
+
+        If Me._valueList IsNot Nothing AndAlso TypeOf Me._valueList Is ValueList Then
+            RemoveHandler DirectCast(Me._valueList, ValueList).SubObjectPropChanged, Me.SubObjectPropChangeHandler
+        End If
+
         If Me._comboEditor IsNot Nothing Then
             DirectCast(Me._comboEditor, DisposableObject).Dispose()
             Me._comboEditor = Nothing
@@ -3715,7 +3725,7 @@ Partial Public Class UltraGridColumn
 
         ' A maxWidth of 0 means no upper bound. Example: a range of 20 to 150 turns 200 into
         ' 150 and 5 into 20.
-        If maxWidth > minWidth Then
+        If maxWidth > 0 AndAlso maxWidth >= minWidth Then
             width = Math.Min(width, maxWidth)
         End If
 
@@ -4125,8 +4135,8 @@ Partial Public Class UltraGridColumn
                     Throw New InvalidEnumArgumentException(StringResources.GetString("LE_ArgumentException_104"), CInt(Value), GetType(DefaultableBoolean))
                 End If
 
-                Me.NotifyPropChange(PropertyIds.AllowRowFiltering, Nothing)
                 Me._allowRowFiltering = Value
+                Me.NotifyPropChange(PropertyIds.AllowRowFiltering, Nothing)
             End If
         End Set
     End Property
@@ -4634,9 +4644,14 @@ Partial Public Class UltraGridColumn
                         row.ResolveCellAppearance(Me, appData)
 
                         If appData.HasFontData Then
-                            createdFont = appData.CreateFont(font)
+                            Dim rowFont As Font = appData.CreateFont(font)
 
-                            If createdFont IsNot Nothing Then
+                            If rowFont IsNot Nothing Then
+                                If createdFont IsNot Nothing Then
+                                    createdFont.Dispose()
+                                End If
+
+                                createdFont = rowFont
                                 font = createdFont
                             End If
                         End If
@@ -5491,6 +5506,16 @@ Partial Public Class UltraGridColumn
                     ' Type.GetType returns Nothing for a type name it cannot resolve.
                     If typeName IsNot Nothing AndAlso Not Me.IsBound Then
                         Me._dataType = System.Type.GetType(typeName)
+
+                        If Me._dataType Is Nothing Then
+                            For Each asm As System.Reflection.Assembly In AppDomain.CurrentDomain.GetAssemblies()
+                                Me._dataType = asm.GetType(typeName)
+
+                                If Me._dataType IsNot Nothing Then
+                                    Exit For
+                                End If
+                            Next
+                        End If
                     End If
 
                 Case "FieldLen"
