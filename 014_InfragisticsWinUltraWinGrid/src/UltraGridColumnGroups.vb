@@ -82,7 +82,7 @@ Public Class GroupColumnsCollection
 	End Sub
 
 	Private Sub DeserializeColumns(ByVal serializedColIDs As SerializedColumnID())
-		If serializedColIDs Is Nothing AndAlso Not Me.ownerGroup.Band Is Nothing Then
+		If serializedColIDs Is Nothing OrElse Me.ownerGroup.Band Is Nothing Then
 			Return
 		End If
 
