@@ -382,7 +382,7 @@ Partial Public Class UltraGridGroup
         If Me.HasCellAppearance Then
             Me.cellAppearanceHolder.Reset()
 
-            Me.NotifyPropChange(PropertyIds.Appearance)
+            Me.NotifyPropChange(PropertyIds.CellAppearance)
         End If
     End Sub
 
@@ -410,7 +410,6 @@ Partial Public Class UltraGridGroup
             If Me.widthInternal <> Value Then
 
                 Me.ApplyWidth(Value, False, True, True, True)
-                Me.NotifyPropChange(PropertyIds.Width, Nothing)
 
             End If
         End Set
@@ -615,7 +614,7 @@ Partial Public Class UltraGridGroup
 
 #Region "RefreshColumnLists"
     Friend Sub RefreshColumnLists()
-        Me.bandInternal.Layout.SynchronizedColListsDirty = False
+        Me.bandInternal.Layout.SynchronizedColListsDirty = True
         Me.bandInternal.Layout.GetColScrollRegionsSynced(False).DirtyVisibleRegion()
     End Sub
 
@@ -1141,6 +1140,7 @@ Partial Public Class UltraGridGroup
             clonedGroup.OnDispose()
 
             clonedGroups.DetachAndClear()
+            Return
         End If
 
         Me.widthInternal = value
@@ -1931,6 +1931,9 @@ Partial Public Class UltraGridGroup
 
                 Case "CellAppearanceHolder"
                     Me.cellAppearanceHolder = CType(Utils.DeserializeProperty(entry, GetType(AppearanceHolder), Nothing), AppearanceHolder)
+                    If Not Me.cellAppearanceHolder Is Nothing Then
+                        AddHandler Me.cellAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+                    End If
                     Exit Select
 
                 Case "Width"
@@ -1951,10 +1954,16 @@ Partial Public Class UltraGridGroup
 
                 Case "Columns"
                     Me.columnsList = CType(Utils.DeserializeProperty(entry, GetType(GroupColumnsCollection), Nothing), GroupColumnsCollection)
+                    If Not Me.columnsList Is Nothing Then
+                        AddHandler Me.columnsList.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+                    End If
                     Exit Select
 
                 Case "Header"
                     Me.headerInternal = CType(Utils.DeserializeProperty(entry, GetType(GroupHeader), Nothing), GroupHeader)
+                    If Not Me.headerInternal Is Nothing Then
+                        AddHandler Me.headerInternal.SubObjectPropChanged, Me.SubObjectPropChangeHandler
+                    End If
                     Exit Select
 
             End Select
@@ -2097,6 +2106,7 @@ Partial Public Class UltraGridGroup
             ' appearance.
             If Not Me.HasCellAppearance Then
                 Me.cellAppearanceHolder = New AppearanceHolder()
+                AddHandler Me.cellAppearanceHolder.SubObjectPropChanged, Me.SubObjectPropChangeHandler
             End If
 
             Me.cellAppearanceHolder.InitializeFrom(source.cellAppearanceHolder)
