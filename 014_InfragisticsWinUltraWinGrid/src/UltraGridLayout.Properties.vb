@@ -520,7 +520,13 @@ Partial Public Class UltraGridLayout
         End Get
         Set(ByVal value As UltraGridOverride)
             If value IsNot _layoutOverride Then
+                If _layoutOverride IsNot Nothing Then
+                    RemoveHandler _layoutOverride.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+                End If
                 _layoutOverride = value
+                If _layoutOverride IsNot Nothing Then
+                    AddHandler _layoutOverride.SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+                End If
                 MyBase.NotifyPropChange(PropertyIds.Override, Nothing)
             End If
         End Set
@@ -1085,7 +1091,7 @@ Partial Public Class UltraGridLayout
     End Function
 
     Public Sub ResetViewStyle()
-        _viewStyleSetting = Infragistics.Win.UltraWinGrid.ViewStyle.MultiBand
+        Me.ViewStyle = Infragistics.Win.UltraWinGrid.ViewStyle.MultiBand
     End Sub
 
 #End Region 'ViewStyle
