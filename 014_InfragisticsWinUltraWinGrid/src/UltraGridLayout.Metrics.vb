@@ -246,7 +246,7 @@ Partial Public Class UltraGridLayout
                 _colListsDirty = True
 
             ElseIf Not Value OrElse (Not _colScrollRegions Is Nothing AndAlso Not _colScrollRegions.InitializingMetrics) Then
-                _colListsDirty = True
+                _colListsDirty = Value
             End If
         End Set
     End Property
@@ -641,7 +641,7 @@ Partial Public Class UltraGridLayout
                 minHeight = bandList(0).GetMinRowHeight()
 
                 For index As Integer = 1 To bandList.Count - 1
-                    If bandList(index).HiddenResolved Then
+                    If Not bandList(index).HiddenResolved Then
                         minHeight = Math.Min(minHeight, bandList(index).GetMinRowHeight())
                     End If
                 Next
@@ -995,7 +995,7 @@ Partial Public Class UltraGridLayout
 
                     ' Suspend painting while paging because the grid may scroll.
                     '
-                    If Not gridControl.IsUpdating Then
+                    If Not gridControl Is Nothing AndAlso Not gridControl.IsUpdating Then
                         ' BeginUpdate must come before GetActionTargetItem, because the page
                         ' cases scroll the active row scroll region inside that call.
                         If aCmd = UltraGridAction.PageUpRow OrElse aCmd = UltraGridAction.PageDownRow OrElse _
@@ -1079,7 +1079,7 @@ Partial Public Class UltraGridLayout
                     If displayModeChanged Then
                         gridControl.EndUpdate()
                     End If
-                    If dispayModeRestored Then
+                    If dispayModeRestored AndAlso Not gridControl Is Nothing Then
                         gridControl.Update()
                     End If
                 End Try
