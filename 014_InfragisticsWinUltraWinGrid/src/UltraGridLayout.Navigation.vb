@@ -477,7 +477,7 @@ Partial Public Class UltraGridLayout
 
         result = targetRow.Cells(cell.Column)
         Do While result IsNot Nothing AndAlso (result.IsDisabled OrElse Not DirectCast(Me._grid, ISelectionManager).GetSelectionStrategy(result).CanItemBeNavigatedTo(result, shiftKeyDown, ctrlKeyDown)) AndAlso result IsNot cell
-            result = Me.FindAdjacentCell(first, row, result, shiftKeyDown, ctrlKeyDown, False, False, False)
+            result = Me.FindAdjacentCell(first, targetRow, result, shiftKeyDown, ctrlKeyDown, False, False, False)
         Loop
 
         Return result
