@@ -1050,7 +1050,7 @@ Public Class LayoutsCollection
     Public Function Add() As UltraGridLayout
         Dim layout As UltraGridLayout = New UltraGridLayout()
 
-        Me.InternalAdd(layout)
+        Me.AttachAndAdd(layout)
 
         Return layout
     End Function
