@@ -348,12 +348,12 @@ Partial Public Class UltraGridLayout
 		End If
 		If resolveBackColor Then
 			appearanceData.BackColor = backColor
-			request.RequestedProps = request.RequestedProps Xor AppearancePropFlags.BackColor
+			request.RequestedProps = request.RequestedProps And Not AppearancePropFlags.BackColor
 			Return
 		End If
 		If resolveForeColor Then
 			appearanceData.ForeColor = foreColor
-			request.RequestedProps = request.RequestedProps Xor AppearancePropFlags.ForeColor
+			request.RequestedProps = request.RequestedProps And Not AppearancePropFlags.ForeColor
 		End If
 	End Sub
 
