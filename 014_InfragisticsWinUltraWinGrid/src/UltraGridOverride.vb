@@ -556,6 +556,9 @@ Public Class UltraGridOverride
         Me.selectTypeCellValue = source.selectTypeCellValue
         Me.selectTypeColValue = source.selectTypeColValue
         Me.selectTypeRowValue = source.selectTypeRowValue
+        Me.cellSelectionStrategy = Nothing
+        Me.columnSelectionStrategy = Nothing
+        Me.rowSelectionStrategy = Nothing
 
         Me.tipStyleCellValue = source.tipStyleCellValue
         Me.tipStyleRowConnectorValue = source.tipStyleRowConnectorValue
@@ -574,6 +577,7 @@ Public Class UltraGridOverride
         Me.allowGroupByValue = source.allowGroupByValue
 
         Me.selectTypeGroupByRowValue = source.selectTypeGroupByRowValue
+        Me.groupByRowSelectionStrategy = Nothing
 
         Me.allowRowFilteringValue = source.allowRowFilteringValue
 
@@ -999,6 +1003,7 @@ Public Class UltraGridOverride
 
                 If Me.appearanceHoldersValue(i) IsNot Nothing Then
                     clone.appearanceHoldersValue(i) = Me.appearanceHoldersValue(i).Clone()
+                    AddHandler clone.appearanceHoldersValue(i).SubObjectPropChanged, clone.SubObjectPropChangeHandler
                 Else
                     clone.appearanceHoldersValue(i) = Nothing
                 End If
@@ -1823,9 +1828,9 @@ Public Class UltraGridOverride
         Return Me.borderStyleCardAreaValue <> UIElementBorderStyle.Default
     End Function
     Public Sub ResetBorderStyleCardArea()
-        ' This writes the field instead of going through the setter, so no change notification
-        ' is raised. This applies both when Reset calls it and when it is called directly.
-        Me.borderStyleCardAreaValue = UIElementBorderStyle.Default
+        ' This goes through the setter, so a change notification is raised when the value
+        ' changes. This applies both when Reset calls it and when it is called directly.
+        Me.BorderStyleCardArea = UIElementBorderStyle.Default
     End Sub
 
     <LocalizedDescription("LD_UltraGridOverride_P_BorderStyleHeader"), LocalizedCategory("LC_Appearance")> _
@@ -2957,6 +2962,7 @@ Public Class UltraGridOverride
                 ' first holder.
                 If holder IsNot Nothing AndAlso ndx >= 0 AndAlso ndx < Me.AppearanceHolders.Length Then
                     Me.AppearanceHolders(ndx) = holder
+                    AddHandler Me.appearanceHoldersValue(ndx).SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
                 End If
             Else
 
