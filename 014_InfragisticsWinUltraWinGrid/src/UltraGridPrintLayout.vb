@@ -1451,7 +1451,7 @@ Friend Class GroupByHeaderLayout
             If Not TypeOf visRow.Row Is UltraGridGroupByRow OrElse Not args.PreviousRow.Row.ParentRow Is visRow.Row Then
                 spacing = Me.Layout.InterBandSpacing
             End If
-        ElseIf Not TypeOf args.PreviousRow.Row Is UltraGridGroupByRow AndAlso visRow.Row.ParentRow Is args.PreviousRow.Row Then
+        ElseIf Not TypeOf visRow.Row Is UltraGridGroupByRow AndAlso args.PreviousRow.Row.ParentRow Is visRow.Row Then
             spacing = Me.Layout.InterBandSpacing
         End If
 
