@@ -787,7 +787,7 @@ Public Class UltraGridRow
 
             ' ensure the original bounds in the x direction
             cellRect.X = left
-            cellRect.Width = cellRect.Right - cellRect.X + right
+            cellRect.Width = right - left
         End If
     End Sub
 
@@ -1825,7 +1825,15 @@ Public Class UltraGridRow
         End Get
         Set(ByVal value As Global.Infragistics.Win.Appearance)
             If _rowSelectorAppearance IsNot value Then
+                If _rowSelectorAppearance IsNot Nothing Then
+                    RemoveHandler CType(_rowSelectorAppearance, SubObjectBase).SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+                End If
+
                 _rowSelectorAppearance = value
+
+                If _rowSelectorAppearance IsNot Nothing Then
+                    AddHandler CType(_rowSelectorAppearance, SubObjectBase).SubObjectPropChanged, MyBase.SubObjectPropChangeHandler
+                End If
 
                 MyBase.NotifyPropChange(PropertyIds.RowSelectorAppearance, Nothing)
             End If
@@ -2185,10 +2193,13 @@ Public Class UltraGridRow
     Friend Overridable Sub InvokeInitializeRow(ByVal reinitialize As Boolean)
         If Me.Layout.Grid IsNot Nothing Then
             _initializingRow = True
-            Dim args As InitializeRowEventArgs = New InitializeRowEventArgs(Me, reinitialize)
-            Me.Layout.Grid.FireInitializeRow(args)
-            Me.ReloadCells()
-            _initializingRow = False
+            Try
+                Dim args As InitializeRowEventArgs = New InitializeRowEventArgs(Me, reinitialize)
+                Me.Layout.Grid.FireInitializeRow(args)
+                Me.ReloadCells()
+            Finally
+                _initializingRow = False
+            End Try
         End If
     End Sub
 
@@ -2616,7 +2627,7 @@ Public Class UltraGridRow
     ''' ResolveAppearance(appData).
     ''' </summary>
     Public Sub ResolveRowSelectorAppearance(ByRef appData As AppearanceData)
-        Me.ResolveAppearance(appData, CType(77309411327L, AppearancePropFlags))
+        Me.ResolveRowSelectorAppearance(appData, CType(77309411327L, AppearancePropFlags))
     End Sub
 
     Public Sub ResolveRowSelectorAppearance(ByRef appData As AppearanceData, ByVal requestedProps As AppearancePropFlags)
@@ -3396,7 +3407,7 @@ Public Class UltraGridRow
             ' + 2) = 24.
             Dim totalHeight As Integer = _baseHeight + 2 * (_band.CellSpacingResolved + _band.CellPaddingResolved)
 
-            If Me.AutoPreviewEnabled AndAlso Not rowHeightDirty Then
+            If Me.AutoPreviewEnabled Then
                 totalHeight += Me.AutoPreviewHeight
             End If
 
