@@ -754,7 +754,7 @@ Public Class VisibleRow
 						haveRect.X = 0
 						haveRect.Y = 0
 					Case ColumnPlacement.Origin
-						haveRect.X = gcr.GetBandOrigin(Me.Band) - gcr.Position
+						haveRect.X = gcr.GetBandOrigin(Me.Band) + gcr.Origin - gcr.Position
 						' The header rectangle starts at the slot top, because the header sits
 						' above the row.
 						haveRect.Y = Me.GetTopValue() + Me.RowScrollRegion.Origin
