@@ -334,12 +334,26 @@ Public Class APIInterface
 					Case "InterfAWGNBandWidth"
 						rngList = m_API.Unit(iUnitNum).Channel(iChanIndex).Interferer.RangeChecker.Range(RangeCheckType.CHAN_WBAWGN_BANDWIDTH)			'  get the range of bandwidths available
 						convParameterRanges(rngList, minVals, maxVals)						'  convert the range values amd place them in the arrays.
+						' Convert to MHz
+						If Not minVals Is Nothing Then
+							For i As Integer = 0 To minVals.GetUpperBound(0)
+								minVals(i) = minVals(i) / 1000000
+								maxVals(i) = maxVals(i) / 1000000
+							Next
+						End If
 					Case "InterfCNRatio"
 						rngList = m_API.Unit(iUnitNum).Channel(iChanIndex).Interferer.RangeChecker.Range(RangeCheckType.CHAN_WBAWGN_C_TO_I)
 						convParameterRanges(rngList, minVals, maxVals)						'  convert the range values amd place them in the arrays.
 					Case "InterfReceiverBandWidth"
 						rngList = m_API.Unit(iUnitNum).Channel(iChanIndex).RangeChecker.Range(RangeCheckType.CHAN_BANDWIDTH)			'  get the range of bandwidths available
 						convParameterRanges(rngList, minVals, maxVals)						'  convert the range values amd place them in the arrays.
+						' Convert to MHz
+						If Not minVals Is Nothing Then
+							For i As Integer = 0 To minVals.GetUpperBound(0)
+								minVals(i) = minVals(i) / 1000000
+								maxVals(i) = maxVals(i) / 1000000
+							Next
+						End If
 					Case "InterfPowerUnits"
 						Throw New ApplicationException("APIInterface.GetPathParameterRange: Parameter " & sParamID & " is not a numeric parameter.  GetPathParameterRange only supports numeric ranges.")
 					Case "InterfCN0Ratio"
@@ -752,7 +766,7 @@ Public Class APIInterface
 							Dim iCount As Integer					'  define a counter variable.
 
 							'  Create the space to hold the correlation array.
-							ReDim dCorrMatrix(m_API.SuiteCorrelation.NumCorrElements)
+							ReDim dCorrMatrix(m_API.SuiteCorrelation.NumCorrElements - 1)
 
 							For iCount = 0 To m_API.SuiteCorrelation.NumCorrElements - 1
 								dCorrMatrix(iCount) = API.SuiteCorrelation.CorrMatrixElem(iCount)
@@ -1831,7 +1845,7 @@ Public Class APIInterface
 								' converting back rounds the stored velocity to the precision
 								' shown for that parameter. A later read of PathFadingDoppFreq
 								' can therefore differ slightly from the value entered.
-								m_API.Unit(iUnitNum).Channel(iChanIndex).Path(iPathIndex).FadingDoppVelocity = CDbl(Format(ConvToVelocityStd(dTempFadingDoppVelocity), APIConst.GetFormatString("PathFadingDoppVel")))
+								m_API.Unit(iUnitNum).Channel(iChanIndex).Path(iPathIndex).FadingDoppVelocity = CDbl(Format(dTempFadingDoppVelocity, APIConst.GetFormatString("PathFadingDoppVel")))
 							Catch ex As Exception
 								Dim strTempMessage As String = ex.Message
 
