@@ -666,9 +666,9 @@ Public Class APIConv
     ''' </summary>
     Public Shared Function SuiteCorrCoefMatrixToString(ByVal dCorrCoefMatrix() As Double) As String
         Dim i As Integer
-        Dim sResult As String
+        Dim sResult As String = String.Empty
         If dCorrCoefMatrix IsNot Nothing Then
-            ' sResult starts as Nothing, which VB string concatenation treats as empty, so the
+            ' sResult starts as an empty string, so the
             ' first pass yields "_" followed by the first value.
             For i = 0 To dCorrCoefMatrix.Length - 1 'For each value in the array
                 'Append this value to the string, separated by an underscore
