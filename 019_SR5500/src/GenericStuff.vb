@@ -95,14 +95,14 @@ Public Class clsTableConfigurationSummary
 
 		m_TableConfig = objTableConfig
 		Dim i As Integer
+		SetDefaultView()
 		For i = 0 To m_bGroupingHidden.Length - 1
 			m_bGroupingHidden(i) = m_TableConfig(i)
 		Next i
 
-		' SetDefaultView runs after the copy loop, so all nine local flags are True when the
-		' column flags are computed next. reconfigColumnHiddenArray must come last, because
+		' SetDefaultView runs before the copy loop, so the copied flags are the ones used when
+		' the column flags are computed next. reconfigColumnHiddenArray must come last, because
 		' the column flags are only ever derived from the grouping flags.
-		SetDefaultView()
 		reconfigColumnHiddenArray()
 
 	End Sub
@@ -786,7 +786,8 @@ Public Class clsTableConfiguration
            Else
                ' A different name switches to that file in Append mode. The 50,000,000-byte size
                ' check does not apply on this path.
-               If Not objSavedFileTrace.Name = sFileName Then
+               If Not objSavedFileTrace.Name = System.IO.Path.GetFullPath(sFileName) Then
+                   If Not objFileWrite Is Nothing Then objFileWrite.Close()
                    objSavedFileTrace = New System.IO.FileStream(sFileName, System.IO.FileMode.Append, System.IO.FileAccess.Write)
                    objFileWrite = New System.IO.StreamWriter(objSavedFileTrace)
                    objFileWrite.AutoFlush = True
