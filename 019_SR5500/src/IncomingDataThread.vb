@@ -169,7 +169,7 @@ Friend Class IncomingDataThread
 
 
         Catch ex As Exception
-            If ex.Message = "Thread was being aborted." Then
+            If TypeOf ex Is ThreadAbortException Then
                 Utilities.Trace(Me.m_iUnitNum, True, "!!! - > IncomingDataThread Thread was being aborted. " _
                     & vbNewLine & ex.ToString, Utilities.TraceLevels.Medium)
             Else
@@ -238,7 +238,12 @@ Friend Class IncomingDataThread
                 Dim UpdateQueueSize As Integer = 0
                 UpdateQueueSize = m_UpdateQueue.Count
                 While (m_UpdateQueue.Count > 0)
-                    m_UpdateQueue.Dequeue()
+                    Try
+                        m_UpdateQueue.Dequeue()
+                    Catch ex As InvalidOperationException
+                        ' The display thread took the last update after the count was read.
+                        Exit While
+                    End Try
                     NumUpdatesDropped += 1
                 End While
 
