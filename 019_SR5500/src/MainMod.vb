@@ -706,7 +706,7 @@ Public Module MainMod
         Try
             ' Each unit is aborted in its own Try, so one failing unit stops neither the others
             ' nor the registry save.
-            For iChNum = 0 To NumberOfUnits
+            For iChNum = 0 To NumberOfUnits - 1
                 Try
                     Console.WriteLine("******GUI(it's Closed at this point)******- > Enter Mainmod.AbortRTServet")
                     m_APIInterface.API.Unit(iChNum).AbortRTServer()
