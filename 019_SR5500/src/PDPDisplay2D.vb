@@ -105,6 +105,7 @@ Friend Class PDPDisplay2D
     Private Sub CalcRelPathLossValues()
         Dim i As Integer
         Monitor.Enter(m_Fader)
+        Try
 
         ' With no paths the list is left as it was. With every path disabled it ends up empty and
         ' dSum stays 0.
@@ -113,6 +114,7 @@ Friend Class PDPDisplay2D
             Dim pathobj As PathObj
             Dim dPathRelPathLoss As Double
 
+            SyncLock m_Chart
             m_RelPathLossValues.Clear()
 
             For i = 0 To m_Fader.Channel(m_iChannel).NumPaths - 1
@@ -135,9 +137,12 @@ Friend Class PDPDisplay2D
             For i = 0 To m_RelPathLossValues.Count - 1
                 m_RelPathLossValues(i) = 10 * System.Math.Log10(CDbl(m_RelPathLossValues(i)) / dSum)
             Next
+            End SyncLock
         End If
 
+        Finally
         Monitor.Exit(m_Fader)
+        End Try
     End Sub
 
     ' Refreshes the chart based on new data posted for a channel from the faders.
@@ -205,10 +210,14 @@ Friend Class PDPDisplay2D
             End Try
 
         Catch ex As System.Exception
-            ' An aborted refresh thread ends quietly. Any other exception goes to Debugger.Break.
+            ' An aborted refresh thread ends quietly. Any other exception is traced, and breaks into
+            ' an attached debugger.
             ' Neither is rethrown, so the frame is simply dropped.
-            If ex.Message <> "Thread was being aborted." Then
-                Debugger.Break()
+            If Not TypeOf ex Is ThreadAbortException Then
+                Utilities.Trace(m_iUnitNum, False, "GUI: PDPDisplay2D.Refresh:  " & ex.ToString(), Utilities.TraceLevels.Medium)
+                If Debugger.IsAttached Then
+                    Debugger.Break()
+                End If
             End If
         End Try
     End Sub
