@@ -104,12 +104,12 @@ Friend Class PDPDisplayHistory3D
 
             m_Chart.CloseData(SysaVo.ChartFX.COD.Values)
 
+            'reset our array of occupied bins
+            m_OccupiedBins.Clear()
+
         Finally
             System.Threading.Monitor.Exit(m_Chart)
         End Try
-
-        'reset our array of occupied bins
-        m_OccupiedBins.Clear()
 
     End Sub
 
@@ -212,7 +212,7 @@ Friend Class PDPDisplayHistory3D
 
         Catch ex As Exception
             'Thread.Abort causes this - Not a real error.
-            If (ex.Message <> "Thread was being aborted.") Then System.Diagnostics.Debugger.Break()
+            If Not TypeOf ex Is System.Threading.ThreadAbortException Then System.Diagnostics.Debugger.Break()
         End Try
 
     End Sub
