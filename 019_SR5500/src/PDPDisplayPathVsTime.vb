@@ -67,12 +67,12 @@ Class PDPDisplayPathVsTime
             m_Chart.Series(INSTANTANEOUS_SERIES).MarkerShape = MarkerShape.None
             m_Chart.Series(INSTANTANEOUS_SERIES).LineWidth = 2
             m_Chart.Series(INSTANTANEOUS_SERIES).Color = Color.Yellow ' Changed from Cyan based on customer feedback
+
+            ' Flush the existing environment
+            m_OccupiedBins.Clear()
         Finally
             Monitor.Exit(m_Chart)
         End Try
-
-        ' Flush the existing environment
-        m_OccupiedBins.Clear()
 
     End Sub
 
