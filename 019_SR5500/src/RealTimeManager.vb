@@ -303,7 +303,7 @@ Public Class RealTimeManager
         m_PDPRefreshThread.PDPActive = False
         m_bReceivingData = False
 
-        If Not (m_ThreadManager Is Nothing) Then
+        If Not (m_ThreadManager Is Nothing) AndAlso Not (m_ThreadManager Is Thread.CurrentThread) Then
             Try
                 Utilities.Trace(m_iUnitNum, True, "GUI: RealTimeManager.StopReceivingData: calling m_ThreadManager.Abort()", Utilities.TraceLevels.Medium)
                 ' ThreadManager is aborted before the workers are stopped, so stopping them
