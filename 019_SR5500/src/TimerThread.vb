@@ -10,6 +10,7 @@ Friend Class TimerThread
     Private m_Thread As Thread
     Private m_iWaitTime As Integer
     Private m_bThreadAlive As Boolean = False
+    Private m_iTimerId As Integer = 0
 
     Public ReadOnly Property ReadySignal() As AutoResetEvent
         Get
@@ -52,27 +53,40 @@ Friend Class TimerThread
     Public Sub StartTimer(ByVal iTime As Integer)
         ' Clears any expiry left from the previous period. The wait time is stored before the
         ' enable signal is set, so the thread sleeps for the new value.
-        m_ReadySignal.Reset()
-        m_iWaitTime = iTime
-        m_TimerEnableSignal.Set()
+        SyncLock m_ReadySignal
+            m_ReadySignal.Reset()
+            m_iWaitTime = iTime
+            m_iTimerId += 1
+            m_TimerEnableSignal.Set()
+        End SyncLock
     End Sub
 
     Public Sub StopTimer()
-        m_TimerEnableSignal.Reset()
-        m_ReadySignal.Reset()
+        SyncLock m_ReadySignal
+            m_iTimerId += 1
+            m_TimerEnableSignal.Reset()
+            m_ReadySignal.Reset()
+        End SyncLock
     End Sub
 
     Private Sub ThreadBody()
+        Dim iTimerId As Integer
         Try
             While (m_bThreadAlive)
                 m_TimerEnableSignal.WaitOne()
-                Thread.Sleep(m_iWaitTime)
-                m_ReadySignal.Set()
+                Do
+                    iTimerId = m_iTimerId
+                Loop While m_TimerEnableSignal.WaitOne(m_iWaitTime)
+                SyncLock m_ReadySignal
+                    If (iTimerId = m_iTimerId) Then
+                        m_ReadySignal.Set()
+                    End If
+                End SyncLock
             End While
         Catch ex As Exception
-            ' An abort is recognised by its message text, so it is traced rather than reported as
+            ' An abort is recognised by its exception type, so it is traced rather than reported as
             ' fatal.
-            If (ex.Message = "Thread was being aborted.") Then
+            If (TypeOf ex Is ThreadAbortException) Then
                 Utilities.Trace(0, True, "!!! - > TimerThread Thread was being aborted. " + vbCr + vbLf + ex.ToString)
             Else
                 Utilities.MiroriaErrorMessage(-1, "!!! - > Fatal error occurred in TimerThread: " + vbCr + vbLf + ex.ToString, True, "!!! - > Fatal error occurred in TimerThread: " + vbCr + vbLf + ex.ToString)
