@@ -174,6 +174,7 @@ Public Class Utilities
             frmMessage.TopMost = True
             ' Blocks the calling thread until the user closes the dialog.
             frmMessage.ShowDialog()
+            frmMessage.Dispose()
 
         Else
             If (iUnitNum <> 0) And (iUnitNum < 4) And (iUnitNum >= 0) Then
@@ -204,13 +205,16 @@ Public Class Utilities
                 m_frmCoupledParamMessage = New frmCoupledParamLog
                 CoupledParamMessageThread = New Thread(AddressOf startCoupledParamMessageThread)
             End If
-            If Not CoupledParamMessageThread.IsAlive Then
-                CoupledParamMessageThread.Start()
-                m_frmCoupledParamMessage.AddLine(sErrMsg, sUnitNum)
-            ElseIf (CoupledParamMessageThread.ThreadState = ThreadState.Suspended) Then
-                CoupledParamMessageThread.Resume()
+            Dim frmLog As frmCoupledParamLog = m_frmCoupledParamMessage
+            Dim thrLog As Thread = CoupledParamMessageThread
+            If frmLog Is Nothing Or thrLog Is Nothing Then Exit Sub
+            If Not thrLog.IsAlive Then
+                thrLog.Start()
+                frmLog.AddLine(sErrMsg, sUnitNum)
+            ElseIf (thrLog.ThreadState = ThreadState.Suspended) Then
+                thrLog.Resume()
             Else
-                m_frmCoupledParamMessage.AddLine(sErrMsg, sUnitNum)
+                frmLog.AddLine(sErrMsg, sUnitNum)
             End If
         End If
     End Sub
@@ -231,13 +235,16 @@ Public Class Utilities
             m_frmCoupledParamMessage = New frmCoupledParamLog
             CoupledParamMessageThread = New Thread(AddressOf startCoupledParamMessageThread)
         End If
-        If Not CoupledParamMessageThread.IsAlive Then
-            CoupledParamMessageThread.Start()
-            m_frmCoupledParamMessage.AddLine(sErrMsg, sUnitNum)
-        ElseIf (CoupledParamMessageThread.ThreadState = ThreadState.Suspended) Then
-            CoupledParamMessageThread.Resume()
+        Dim frmLog As frmCoupledParamLog = m_frmCoupledParamMessage
+        Dim thrLog As Thread = CoupledParamMessageThread
+        If frmLog Is Nothing Or thrLog Is Nothing Then Exit Sub
+        If Not thrLog.IsAlive Then
+            thrLog.Start()
+            frmLog.AddLine(sErrMsg, sUnitNum)
+        ElseIf (thrLog.ThreadState = ThreadState.Suspended) Then
+            thrLog.Resume()
         Else
-            m_frmCoupledParamMessage.AddLine(sErrMsg, sUnitNum)
+            frmLog.AddLine(sErrMsg, sUnitNum)
         End If
     End Sub
     ''' <summary>
