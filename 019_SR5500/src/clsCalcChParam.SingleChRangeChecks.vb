@@ -117,7 +117,7 @@ Partial Public Class clsCalcChParam
 		' is above it the result is NaN.
 		localmax_N1 = 10.0 * Log10(10 ^ (localoutputpowerlimit.AveMax / 10) - 10 ^ (multiplynoisewithpowerfactor / 10))
 
-		If maxpeakpower1.ToString = "NaN" AndAlso localmax_N1.ToString = "NaN" Then
+		If Double.IsNaN(maxpeakpower1) AndAlso Double.IsNaN(localmax_N1) Then
 			MessageBox.Show("We can not calculate the required value(s) based on negative log." _
 		& vbCrLf & "Please change the value by +/- 0.01.", _
 		"Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -127,9 +127,9 @@ Partial Public Class clsCalcChParam
 
 		' Math.Min returns NaN if either argument is NaN, so each NaN case is handled first and
 		' the other cap is used alone.
-		If maxpeakpower1.ToString = "NaN" Then
+		If Double.IsNaN(maxpeakpower1) Then
 			C1 = localmax_N1
-		ElseIf localmax_N1.ToString = "NaN" Then
+		ElseIf Double.IsNaN(localmax_N1) Then
 			C1 = maxpeakpower1
 		Else
 			C1 = Min(maxpeakpower1, localmax_N1)
@@ -137,7 +137,7 @@ Partial Public Class clsCalcChParam
 
 		' Log10 of exactly zero gives -Infinity, which Min keeps. This happens when the noise uses
 		' up the whole limit and leaves no room for a carrier.
-		If CStr(C1) = "-Infinity" Then
+		If Double.IsNegativeInfinity(C1) Then
 			MessageBox.Show("Noise can not be enabled with the entered value", _
 			  "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 			Return True
@@ -329,7 +329,7 @@ Partial Public Class clsCalcChParam
 			maxpeakpower1 = 10.0 * Log10((10 ^ (localpeakpowerMax / 10) - 10 ^ (multiplynoisewithpowerfactor / 10) * 31.622776601683793) / (10 ^ (localCF / 10) * 10 ^ (poModel / 10) * 15.848931924611133))
 			local_puNoise1 = 10.0 * Log10(10 ^ (localoutputpowerlimit.AveMax / 10) - 10 ^ (multiplynoisewithpowerfactor / 10))
 
-			If maxpeakpower1.ToString = "NaN" AndAlso local_puNoise1.ToString = "NaN" Then
+			If Double.IsNaN(maxpeakpower1) AndAlso Double.IsNaN(local_puNoise1) Then
 				MessageBox.Show("We can not calculate the required value(s) based on negative log." _
 			  & vbCrLf & "Please change the value by +/- 0.01.", _
 			  "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -337,15 +337,15 @@ Partial Public Class clsCalcChParam
 				Return m_IsOutOfRange
 			End If
 
-			If maxpeakpower1.ToString = "NaN" Then
+			If Double.IsNaN(maxpeakpower1) Then
 				local_C1 = local_puNoise1
-			ElseIf local_puNoise1.ToString = "NaN" Then
+			ElseIf Double.IsNaN(local_puNoise1) Then
 				local_C1 = maxpeakpower1
 			Else
 				local_C1 = Min(maxpeakpower1, local_puNoise1)
 			End If
 
-			If CStr(local_C1) = "-Infinity" Then
+			If Double.IsNegativeInfinity(local_C1) Then
 				MessageBox.Show("Noise can not be enabled with the entered value", _
 				  "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 				Return True
@@ -531,7 +531,7 @@ Partial Public Class clsCalcChParam
 		local_puNoise1 = 10.0 * Log10(10 ^ (localoutputpowerlimit.AveMax / 10) - 10 ^ (localC1 / 10))
 
 
-		If maxpeakpower2.ToString = "NaN" AndAlso local_puNoise1.ToString = "NaN" Then
+		If Double.IsNaN(maxpeakpower2) AndAlso Double.IsNaN(local_puNoise1) Then
 			MessageBox.Show("We can not calculate the required value(s) based on negative log." _
 		& vbCrLf & "Please change the value by +/- 0.01.", _
 		"Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -539,15 +539,15 @@ Partial Public Class clsCalcChParam
 			Return m_IsOutOfRange
 		End If
 
-		If maxpeakpower2.ToString = "NaN" Then
+		If Double.IsNaN(maxpeakpower2) Then
 			local_N1 = local_puNoise1
-		ElseIf local_puNoise1.ToString = "NaN" Then
+		ElseIf Double.IsNaN(local_puNoise1) Then
 			local_N1 = maxpeakpower2
 		Else
 			local_N1 = Min(maxpeakpower2, local_puNoise1)
 		End If
 
-		If CStr(local_N1) = "-Infinity" Then
+		If Double.IsNegativeInfinity(local_N1) Then
 			MessageBox.Show("Noise can not be enabled with the entered value" + vbCrLf + _
 			  "In order to achieve this value, you have to turn the noise off", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 			Return True
