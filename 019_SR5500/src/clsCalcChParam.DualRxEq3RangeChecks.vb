@@ -78,13 +78,13 @@ Partial Public Class clsCalcChParam
         min = 10 * Math.Log10((Math.Pow(10, outputPowerLimits_Total.AveMax / 10) - Math.Pow(10, c1_dB / 10))) 'ave(max) limit considered
 
         ' Log10 of a negative argument gives NaN. Each budget is used only when it is a number.
-        If max.ToString() = "NaN" AndAlso min.ToString() = "NaN" Then
+        If Double.IsNaN(max) AndAlso Double.IsNaN(min) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbNewLine & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf max.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(max) Then
             power = min
-        ElseIf min.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(min) Then
             power = max
         Else
             ' The tighter of the two budgets decides the noise ceiling.
@@ -92,7 +92,7 @@ Partial Public Class clsCalcChParam
         End If
 
         ' -Infinity means a budget came out to exactly zero, so no noise power is left.
-        If CStr(power) = "-Infinity" Then
+        If Double.IsNegativeInfinity(power) Then
             MessageBox.Show("Noise can not be enabled with the entered value" & vbNewLine & "In order to achieve this value, you have to turn the noise off", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
@@ -258,19 +258,19 @@ Partial Public Class clsCalcChParam
 
         Dim power As Double
 
-        If max.ToString() = "NaN" AndAlso min.ToString() = "NaN" Then
+        If Double.IsNaN(max) AndAlso Double.IsNaN(min) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbNewLine & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf max.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(max) Then
             power = min
-        ElseIf min.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(min) Then
             power = max
         Else
             power = Math.Min(CDbl(max), CDbl(min))
         End If
 
-        If CStr(power) = "-Infinity" Then
+        If Double.IsNegativeInfinity(power) Then
             MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
@@ -418,19 +418,19 @@ Partial Public Class clsCalcChParam
         max = 10 * Math.Log10((Math.Pow(10, peakLimit / 10) - Math.Pow(10, c2_dB / 10) * Math.Pow(10, crestFactor_CA2 / 10) * Math.Pow(10, headroom_CA2 / 10) * 15.848931924611133) / 31.622776601683793) 'peak limit considered
         min = 10 * Math.Log10((Math.Pow(10, outputPowerLimits_Total.AveMax / 10) - Math.Pow(10, c2_dB / 10))) 'ave(max) limit considered
 
-        If max.ToString() = "NaN" AndAlso min.ToString() = "NaN" Then
+        If Double.IsNaN(max) AndAlso Double.IsNaN(min) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbNewLine & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf max.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(max) Then
             power = min
-        ElseIf min.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(min) Then
             power = max
         Else
             power = Math.Min(CDbl(max), CDbl(min))
         End If
 
-        If CStr(power) = "-Infinity" Then
+        If Double.IsNegativeInfinity(power) Then
             MessageBox.Show("Noise can not be enabled with the entered value" & vbNewLine & "In order to achieve this value, you have to turn the noise off", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
