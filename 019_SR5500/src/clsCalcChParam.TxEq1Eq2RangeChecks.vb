@@ -110,16 +110,16 @@ Partial Public Class clsCalcChParam
 
         ' Log10 of a negative linear value gives NaN. Each formula can fail on its own, so they
         ' are tested separately.
-        If OptTotOutputPow.ToString = "NaN" AndAlso MaxOutputPower.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) AndAlso Double.IsNaN(MaxOutputPower) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
         End If
 
         ' The bound that is a number is used. When both are numbers, the tighter one wins.
-        If OptTotOutputPow.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) Then
             m_maxVal(0) = MaxOutputPower
-        ElseIf MaxOutputPower.ToString = "NaN" Then
+        ElseIf Double.IsNaN(MaxOutputPower) Then
             m_maxVal(0) = OptTotOutputPow
         Else
             m_maxVal(0) = Math.Min(OptTotOutputPow, MaxOutputPower)
@@ -404,16 +404,16 @@ Partial Public Class clsCalcChParam
         ReDim m_maxVal(0)
         ReDim m_minVal(0)
 
-        If OptTotOutputPow.ToString = "NaN" AndAlso MaxOutputPower.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) AndAlso Double.IsNaN(MaxOutputPower) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
         End If
 
         ' Subtracting CN turns a carrier power bound into an N bound, because N = C - C/N.
-        If OptTotOutputPow.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) Then
             m_maxVal(0) = MaxOutputPower - CN
-        ElseIf MaxOutputPower.ToString = "NaN" Then
+        ElseIf Double.IsNaN(MaxOutputPower) Then
             m_maxVal(0) = OptTotOutputPow - CN
         Else
             m_maxVal(0) = Math.Min(OptTotOutputPow, MaxOutputPower) - CN
@@ -426,7 +426,7 @@ Partial Public Class clsCalcChParam
 
         If m_IsOutOfRange = False Then
             '                            'set C to max
-            If Math.Round(m_maxVal(0) + CN, 1) >= Math.Round(powerLimits.AveMax, 1) Then
+            If Math.Round(N + CN, 1) >= Math.Round(powerLimits.AveMax, 1) Then
                 If MessageBox.Show("Based on the value that you entered, the total carrier output power of this channel will be set to max, so noise will turn ""off""." & vbCrLf & "Do you want to continue?", "Warning", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Information) = DialogResult.Yes Then
                     m_IsOutOfRange = False
@@ -480,8 +480,8 @@ Partial Public Class clsCalcChParam
             Return m_IsOutOfRange
         End If
 
-        ReDim m_maxVal(m_MaxOutputPow.Length - 1)
-        ReDim m_minVal(m_MaxOutputPow.Length - 1)
+        ReDim m_maxVal(0)
+        ReDim m_minVal(0)
 
         'Get the product output level limits
         powerLimits = getOutputPowerLimits(localAPIinterface.Parameter("FaderRFFreqMode", -1))
@@ -539,15 +539,15 @@ Partial Public Class clsCalcChParam
         ' Average-power headroom left for the carriers after the noise, in linear terms.
         MaxOutputPower = 10 * Math.Log10(Math.Pow(10, powerLimits.AveMax / 10) - Math.Pow(10, NoisePow / 10))
 
-        If OptTotOutputPow.ToString = "NaN" AndAlso MaxOutputPower.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) AndAlso Double.IsNaN(MaxOutputPower) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
         End If
 
-        If OptTotOutputPow.ToString = "NaN" Then
+        If Double.IsNaN(OptTotOutputPow) Then
             MaxCarrierPow = MaxOutputPower
-        ElseIf MaxOutputPower.ToString = "NaN" Then
+        ElseIf Double.IsNaN(MaxOutputPower) Then
             MaxCarrierPow = OptTotOutputPow
         Else
             MaxCarrierPow = Math.Min(OptTotOutputPow, MaxOutputPower)
@@ -555,7 +555,7 @@ Partial Public Class clsCalcChParam
 
         ' An available power of exactly zero gives Log10(0) = -Infinity. No carrier level is then
         ' possible, so the value is rejected.
-        If CStr(MaxCarrierPow) = "-Infinity" Then
+        If Double.IsNegativeInfinity(MaxCarrierPow) Then
             MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
@@ -583,7 +583,7 @@ Partial Public Class clsCalcChParam
         'Here is the max value for C1
         MaxC1Pow = 10 * Math.Log10(Math.Pow(10, MaxTotalC / 10) - Math.Pow(10, C2Pow / 10))
         ' C1 may be at most 30 dB above C2.
-        If MaxC1Pow.ToString = "NaN" Then
+        If Double.IsNaN(MaxC1Pow) Then
             MaxC1Pow = C2Pow + 30
         Else
             MaxC1Pow = Math.Min(MaxC1Pow, C2Pow + 30)
@@ -759,7 +759,7 @@ Partial Public Class clsCalcChParam
         Next
 
         'Call the range checking function to see if C2_N value is within the min max values
-        m_IsOutOfRange = RangeCheck(C2_N, "C1/N ", m_minVal, m_maxVal, False)
+        m_IsOutOfRange = RangeCheck(C2_N, "C2/N ", m_minVal, m_maxVal, False)
 
         'Return whether the C2_N value is in or out of range
         Return m_IsOutOfRange
