@@ -218,21 +218,21 @@ Partial Class clsCalcChParam
         CtoN_total = 10 * Math.Log10(Math.Pow(10, ((xtmp.AveMax) / 10)) - (Math.Pow(10, ((Nmax) / 10))))
 
         ' Range Checking...
-        If C2max.ToString = "NaN" AndAlso CtoN_total.ToString = "NaN" Then
+        If Double.IsNaN(C2max) AndAlso Double.IsNaN(CtoN_total) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", _
                             "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf C2max.ToString = "NaN" Then
+        ElseIf Double.IsNaN(C2max) Then
             maxVal2 = CtoN_total
-        ElseIf CtoN_total.ToString = "NaN" Then
+        ElseIf Double.IsNaN(CtoN_total) Then
             maxVal2 = C2max
         Else
             maxVal2 = Math.Min(C2max, CtoN_total)
         End If
 
         ' -Infinity comes from log of zero, meaning no carrier power is left beside the noise.
-        If CStr(maxVal2) = "-Infinity" Then
+        If Double.IsNegativeInfinity(maxVal2) Then
             MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
@@ -258,7 +258,7 @@ Partial Class clsCalcChParam
         ' The ceiling for C2 is the total ceiling minus C1's power. It is NaN when C1 alone
         ' already exceeds the total ceiling, and then only the C1 + 30 cap applies.
         m_maxVal(0) = 10 * Math.Log10(Math.Pow(10, ((maxVal2) / 10)) - Math.Pow(10, ((C1) / 10)))
-        If m_maxVal(0).ToString = "NaN" Then
+        If Double.IsNaN(m_maxVal(0)) Then
             m_maxVal(0) = C1 - -30
         Else
             m_maxVal(0) = Math.Min(m_maxVal(0), (C1 - -30))
@@ -451,7 +451,7 @@ Partial Class clsCalcChParam
 
         OutputLimits = getOutputPowerLimits(localAPIinterface.Parameter("FaderRFFreqMode", -1))
 
-        cableloss = CDbl(localAPIinterface.ChannelParameter("ChanCableLoss", 1, -1))
+        cableloss = CDbl(localAPIinterface.ChannelParameter("ChanCableLoss", 0, -1))
 
         If localAPIinterface.ChannelParameter("ChanLNEnable", 0, -1) = "True" Then
             LNHeadroomValue = LN_HEADROOM
@@ -506,20 +506,20 @@ Partial Class clsCalcChParam
         minCtot = 10 * Math.Log10(Math.Pow(10, (OutputLimits.AveMax / 10)) - Math.Pow(10, (valC / 10)))
 
 
-        If AveMax.ToString = "NaN" AndAlso minCtot.ToString = "NaN" Then
+        If Double.IsNaN(AveMax) AndAlso Double.IsNaN(minCtot) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.",
                 "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf AveMax.ToString = "NaN" Then
+        ElseIf Double.IsNaN(AveMax) Then
             AveMax = minCtot
-        ElseIf minCtot.ToString = "NaN" Then
+        ElseIf Double.IsNaN(minCtot) Then
             AveMax = AveMax
         Else
             AveMax = Math.Min(AveMax, minCtot)
         End If
 
-        If CStr(AveMax) = "-Infinity" Then
+        If Double.IsNegativeInfinity(AveMax) Then
             MessageBox.Show("Noise can not be enabled with the entered value" & vbCrLf & _
                 "In order to achieve this value, you have to turn the noise off", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
