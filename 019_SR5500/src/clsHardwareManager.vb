@@ -892,6 +892,7 @@ Public Class clsHardwareManager
                         If MainMod.IsMainFormOpen() Then
                             Dim asf As New frmMessage("Could not establish connection to SR5500 TestKit", excpt.ToString())
                             asf.ShowDialog()
+                            asf.Dispose()
                             asf = Nothing
                         Else
                             MiroriaErrorMessage(i, "Application is closed" & vbCrLf & _
@@ -1172,6 +1173,7 @@ Public Class clsHardwareManager
                             If MainMod.IsMainFormOpen() Then
                                 Dim asf As New frmMessage("Could not establish connection to SR5500 TestKit", excpt.ToString())
                                 asf.ShowDialog()
+                                asf.Dispose()
                                 asf = Nothing
                             Else
                                 MiroriaErrorMessage(i, "Application is closed" & vbCrLf & _
@@ -1213,6 +1215,7 @@ Public Class clsHardwareManager
                 If MainMod.IsMainFormOpen() Then
                     Dim asf As New frmMessage("Could not establish connection to SR5500 TestKit", excpt.ToString())
                     asf.ShowDialog()
+                    asf.Dispose()
                     asf = Nothing
                 Else
                     MiroriaErrorMessage(100, "Application is closed" & vbCrLf & _
@@ -1400,6 +1403,7 @@ Public Class clsHardwareManager
                     If MainMod.IsMainFormOpen() Then
                         Dim asf As New frmMessage("Could not establish connection to SR5500 TestKit", excpt.ToString())
                         asf.ShowDialog()
+                        asf.Dispose()
                         asf = Nothing
                     Else
                         MiroriaErrorMessage(iUnitNum, "Application is closed" & vbCrLf & _
@@ -2925,9 +2929,12 @@ Public Class clsHardwareManager
 
         Dim iErr As Integer
         ' ActiveForm is re-read after each Close, so stacked dialogs close one after another until
-        ' only the main form is active or none is.
-        While Form.ActiveForm IsNot Nothing AndAlso Form.ActiveForm IsNot MainMod.MainForm
-            Form.ActiveForm.Close()
+        ' only the main form is active, none is, or the same form is still active after Close.
+        Dim frmPrevActive As Form = Nothing
+        While Form.ActiveForm IsNot Nothing AndAlso Form.ActiveForm IsNot MainMod.MainForm _
+            AndAlso Form.ActiveForm IsNot frmPrevActive
+            frmPrevActive = Form.ActiveForm
+            frmPrevActive.Close()
         End While
 
         Me.Disconnect()
