@@ -855,7 +855,7 @@ Public Class clsTestAsstCDMA2000
                     'PathDelay
                     APIInterface.PathParameter("PathDelayValue", 0, iChan) = "0"
 
-                    For iPath As Integer = 2 To UBound(PathParameterCodes)
+                    For iPath As Integer = 1 To UBound(PathParameterCodes)
                         If APIInterface.PathParameter("PathEnabled", iPath, iChan) = APIConv.BoolToString(True) Then APIInterface.PathParameter("PathEnabled", iPath, iChan) = APIConv.BoolToString(False)
                     Next
                 Next            'Channel
@@ -912,13 +912,12 @@ Public Class clsTestAsstCDMA2000
                 m_RFChanNum(i, j) = 1
             Next
         Next
+        ' m_UserEquip is set to 0 first, so CalcCarrFreq below always uses the mobile formulas.
+        ' In the constructor m_UserEquip is already 0.
+        m_UserEquip = 0
         For i = 0 To MAX_USER_EQUIP
             CalcCarrFreq(i)
         Next
-        ' CalcCarrFreq above still reads the previous m_UserEquip. After ResetParameters on a BTS
-        ' setup, the frequencies therefore come from getCarrierFreqRVS while m_UserEquip ends at
-        ' 0. In the constructor m_UserEquip is already 0.
-        m_UserEquip = 0
     End Sub
 
     Private Sub ChReset(ByVal ChNum As Integer)
