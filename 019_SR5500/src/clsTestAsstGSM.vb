@@ -549,8 +549,8 @@ Public Class clsTestAsstGSM
 		' Cell is 45 MHz up from Mobile
 		If m_UserEquip = 0 Then
 			' Duplex offsets by band index are 45 MHz for 0, 2 and 3, 95 MHz for 1, and 80 MHz
-			' for 7. Case Else gives 45 MHz to the remaining bands 4, 5 and 6. The offset is
-			' added only when m_UserEquip is 0.
+			' for 7, 10 MHz for 4 and 5. Case Else gives 45 MHz to the remaining band 6. The
+			' offset is added only when m_UserEquip is 0.
 			Select Case m_OperBand(Channel)
 				Case 0, 2, 3 ' GSM_P, GSM_R, GSM_E = +45 MHz
 					CenterFreq = CenterFreq + 45.0
@@ -558,6 +558,8 @@ Public Class clsTestAsstGSM
 					CenterFreq = CenterFreq + 95.0
 				Case 7 ' PCS = 80 MHz
 					CenterFreq = CenterFreq + 80.0
+				Case 4, 5 ' GSM_450, GSM_480 = 10 MHz
+					CenterFreq = CenterFreq + 10.0
 				Case Else
 					CenterFreq = CenterFreq + 45.0
 			End Select
@@ -1803,14 +1805,14 @@ Public Class clsTestAsstGSM
 		Next
 
 
+		m_UserEquip = 0
+
 		' set frequencies to suit rfchannelnumbers
 		For iChan = 0 To 1
 			' Must run after m_OperBand and both tables are filled, because CalcCarrFreq reads
 			' all of them.
 			CalcCarrFreq(iChan)
 		Next
-
-		m_UserEquip = 0
 	End Sub
 
 	''' <summary>
