@@ -62,9 +62,9 @@ Partial Public Class clsTestAsstWLan
             Dim i As Integer
 
 
-            'the lower band only has 1 band class
-            'm_enumFreqBand= enumUpperBand  & newMode = enumlowerband
-            If m_enumFreqBand = RFFreqBand.UpperBand And Value = RFFreqBand.LowerBand Then
+            'the lower and middle bands only have 1 band class
+            'm_enumFreqBand= enumUpperBand  & newMode <> enumUpperBand
+            If m_enumFreqBand = RFFreqBand.UpperBand And Value <> RFFreqBand.UpperBand Then
 
                 'reset the band classes
                 For i = 0 To 1
@@ -254,7 +254,7 @@ Partial Public Class clsTestAsstWLan
             m_OperBand(iChannel) = -1
             ' Setting a frequency puts the carrier in direct mode by setting its band class to -1.
             ' RFChanNum then reads -1 and drops writes, and UserEquip and RFFreqMode leave this
-            ' value alone. The exception is a change from the upper to the lower band, which
+            ' value alone. The exception is a change from the upper band to another band, which
             ' resets the band class to 0 and recomputes the frequency. iChannel is not range
             ' checked here, so outside 0 to 1 the array access throws IndexOutOfRangeException
             ' rather than the ApplicationException used elsewhere.
