@@ -10,7 +10,7 @@ Public Class clsTestAsstWiMAX
     Private Const MAX_BANDCLASS As Integer = 0
     Private Const MAX_USER_EQUIP As Integer = 0
     Private Const MAX_FADING_PROFILE_2004 As Integer = 27
-    Private Const MAX_FADING_PROFILE_E As Integer = 4
+    Private Const MAX_FADING_PROFILE_E As Integer = 3
     ''' <summary>
     ''' Band class of channels 0 and 1. -1 means none, and the carrier frequency is then used
     ''' directly.
