@@ -142,7 +142,11 @@ Public Class clsTestManager
                 ' becomes 1, and WiMAX 5 becomes 2.
                 Select Case Me.m_iTech
                     Case enumUserTechLow.CDMA2000, enumUserTechLow.None, enumUserTechLow.WCDMA, enumUserTechLow.GSM, enumUserTechLow.None
-                        Me.m_iTech = enumUserTechHigh.None
+                        If Me.m_enumFreqBand = RFFreqBand.MidBand AndAlso Me.m_iTech = enumUserTechMid.WiMAX Then
+                            Me.m_iTech = enumUserTechHigh.WiMAX
+                        Else
+                            Me.m_iTech = enumUserTechHigh.None
+                        End If
                     Case enumUserTechLow.WirelessLAN
                         Me.m_iTech = enumUserTechHigh.WirelessLAN
                     Case enumUserTechLow.WiMAX, enumUserTechMid.WiMAX
@@ -153,15 +157,23 @@ Public Class clsTestManager
                     Case enumUserTechMid.None, enumUserTechLow.None
                         Me.m_iTech = enumUserTechLow.None
                     Case enumUserTechMid.WiMAX
-                        Me.m_iTech = enumUserTechLow.WirelessLAN
-                    Case enumUserTechLow.WiMAX, enumUserTechMid.WiMAX
+                        If Me.m_enumFreqBand = RFFreqBand.MidBand Then
+                            Me.m_iTech = enumUserTechLow.WiMAX
+                        Else
+                            Me.m_iTech = enumUserTechLow.WirelessLAN
+                        End If
+                    Case enumUserTechLow.WiMAX, enumUserTechHigh.WiMAX
                         Me.m_iTech = enumUserTechLow.WiMAX
                         Exit Select
                 End Select
             ElseIf Me.m_enumFreqBand <> RFFreqBand.MidBand And Value = RFFreqBand.MidBand Then
                 Select Case Me.m_iTech
-                    Case enumUserTechLow.CDMA2000, enumUserTechLow.None, enumUserTechLow.WCDMA, enumUserTechLow.GSM, enumUserTechLow.None, enumUserTechLow.None
-                        Me.m_iTech = enumUserTechMid.None
+                    Case enumUserTechLow.CDMA2000, enumUserTechLow.None, enumUserTechLow.WCDMA, enumUserTechLow.GSM, enumUserTechLow.WirelessLAN, enumUserTechLow.None
+                        If Me.m_enumFreqBand = RFFreqBand.UpperBand AndAlso Me.m_iTech = enumUserTechHigh.WiMAX Then
+                            Me.m_iTech = enumUserTechMid.WiMAX
+                        Else
+                            Me.m_iTech = enumUserTechMid.None
+                        End If
                     Case enumUserTechLow.WiMAX, enumUserTechHigh.WiMAX
                         Me.m_iTech = enumUserTechMid.WiMAX
                 End Select
@@ -1284,7 +1296,11 @@ Public Class clsTestManager
         If Me.m_enumFreqBand <> RFFreqBand.UpperBand AndAlso enumNewBand = RFFreqBand.UpperBand Then
             Select Case Me.m_iTech
                 Case enumUserTechLow.CDMA2000, enumUserTechLow.None, enumUserTechLow.WCDMA, enumUserTechLow.GSM, enumUserTechLow.None
-                    Me.m_iTech = enumUserTechHigh.None
+                    If Me.m_enumFreqBand = RFFreqBand.MidBand AndAlso Me.m_iTech = enumUserTechMid.WiMAX Then
+                        Me.m_iTech = enumUserTechHigh.WiMAX
+                    Else
+                        Me.m_iTech = enumUserTechHigh.None
+                    End If
                 Case enumUserTechLow.WirelessLAN
                     Me.m_iTech = enumUserTechHigh.WirelessLAN
                 Case enumUserTechLow.WiMAX, enumUserTechMid.WiMAX
@@ -1297,7 +1313,11 @@ Public Class clsTestManager
                 Case enumUserTechMid.None, enumUserTechLow.None
                     Me.m_iTech = enumUserTechLow.None
                 Case enumUserTechMid.WiMAX
-                    Me.m_iTech = enumUserTechLow.WirelessLAN
+                    If Me.m_enumFreqBand = RFFreqBand.MidBand Then
+                        Me.m_iTech = enumUserTechLow.WiMAX
+                    Else
+                        Me.m_iTech = enumUserTechLow.WirelessLAN
+                    End If
                 Case enumUserTechHigh.WiMAX, enumUserTechMid.WiMAX
                     Me.m_iTech = enumUserTechLow.WiMAX
                 Case Else
@@ -1309,7 +1329,12 @@ Public Class clsTestManager
                 Case enumUserTechLow.None, enumUserTechLow.None
                     Me.m_iTech = enumUserTechMid.None
                 Case enumUserTechHigh.WiMAX, enumUserTechLow.WiMAX
-                    Me.m_iTech = enumUserTechMid.WiMAX
+                    If (Me.m_enumFreqBand = RFFreqBand.UpperBand AndAlso Me.m_iTech = enumUserTechHigh.WiMAX) OrElse _
+                       (Me.m_enumFreqBand <> RFFreqBand.UpperBand AndAlso Me.m_iTech = enumUserTechLow.WiMAX) Then
+                        Me.m_iTech = enumUserTechMid.WiMAX
+                    Else
+                        Me.m_iTech = enumUserTechMid.None
+                    End If
                 Case Else
                     Me.m_iTech = enumUserTechMid.None
             End Select
