@@ -271,9 +271,9 @@ Public Class frmAdjustCarrier
 			Try
 				dValue = CDbl(sValue)
 			Catch ex As Exception
-				' A value that will not convert reports an error and returns False, the function's
-				' default.
-				Utilities.MiroriaErrorMessage(m_iUnitNum, ex.Message, False, "", "")
+				' A value that will not convert returns False, the function's default, and reports
+				' an error only when messages are asked for.
+				If bDispMsg Then Utilities.MiroriaErrorMessage(m_iUnitNum, ex.Message, False, "", "")
 				Exit Function
 			End Try
             MainMod.APIInterface.GetChannelParameterRanges("ChanCarrierFreq", m_iChanIndex, dLow, dHi, -1)
@@ -532,7 +532,7 @@ Public Class frmAdjustCarrier
 			' The decimal point is allowed only in the frequency box, and only once.
 			Case Asc(DecimalChar)
 				If sender Is txtChan Then eventArgs.Handled = True
-				If txtFreq.Text.IndexOf(".") <> -1 Then eventArgs.Handled = True
+				If txtFreq.Text.IndexOf(DecimalChar) <> -1 Then eventArgs.Handled = True
 			Case 13
 				tmp_str = CType(sender, System.Windows.Forms.TextBox).Text
 				ValidateTextbox(sender)
@@ -562,7 +562,7 @@ Public Class frmAdjustCarrier
 		tmpTxtInitMouseDown = False
 	End Sub
 	
-	Private Sub TextBox_TextChanged(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles txtChan.TextChanged
+	Private Sub TextBox_TextChanged(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles txtChan.TextChanged, txtFreq.TextChanged
 		EnableOKButton()
 	End Sub
 	
