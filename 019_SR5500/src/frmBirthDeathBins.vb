@@ -350,6 +350,7 @@ Public Class frmBirthDeathBins
             Next
 
         End If
+        wizBirthDeath.Dispose()
     End Sub
 
 
