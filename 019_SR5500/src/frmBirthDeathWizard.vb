@@ -173,9 +173,13 @@ Public Class frmBirthDeathWizard
                 Or ((m_dInitDel + ((iNewNumBins - 1) * m_dDelRes)) < 0) Then
 
             dNumBinsLowLimit = 2
-            ' This is the most bins that fit under 2000 us. For example, 0 us initial delay and
-            ' 100 us resolution give 21 bins.
-            dNumBinsHiLimit = Math.Floor((2000 - (m_dInitDel)) / (m_dDelRes)) + 1
+            ' This is the most bins that fit under 2000 us, or at or above 0 us when the resolution
+            ' is negative. For example, 0 us initial delay and 100 us resolution give 21 bins.
+            If m_dDelRes < 0 Then
+                dNumBinsHiLimit = Math.Floor((m_dInitDel) / (-m_dDelRes)) + 1
+            Else
+                dNumBinsHiLimit = Math.Floor((2000 - (m_dInitDel)) / (m_dDelRes)) + 1
+            End If
 
             MsgBox("The value: " & e.NewValue & " is out of range.  The range is restricted to " & _
                 dNumBinsLowLimit.ToString("0") & " to " & _
