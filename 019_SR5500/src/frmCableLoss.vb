@@ -35,7 +35,7 @@ Public Class frmCableLoss
         ckbEnChXCbL.Text = "Enable Channel " + (m_iChanIndex + 1).ToString & " Cable Loss Correction"
         txtb5500ChXCbL.Text = m_CbLchXHolder
         txtb5500ChXCbL.ParmID = "ChanCableLoss"
-        txtb5500ChXCbL.ParmName = "Channel 1 Cable Loss"
+        txtb5500ChXCbL.ParmName = "Channel " & (m_iChanIndex + 1).ToString & " Cable Loss"
 
         Dim MaxVals() As Double
         Dim MinVals() As Double
