@@ -430,6 +430,7 @@ Partial Public Class frmCorCoefBetweenUnits
 
         ' Two channels per unit is the most the form lays out, whatever the current mode.
         m_MaxNumOfChannelsSupportedInFrm = m_MaxNumOfUnitsSupprtedInFrm * 2
+        m_NumOfChannels = Math.Min(m_NumOfChannels, m_pnlChx.GetUpperBound(0))
 
         ' Shows the range panel and panels 1 to m_NumOfChannels.
         For i = 0 To m_NumOfChannels
@@ -474,9 +475,9 @@ Partial Public Class frmCorCoefBetweenUnits
                 Next iCh08
             End If
         End If
-        ' Unused panels are hidden only when fewer units than the form's maximum are present. At
-        ' or above it, only a message is shown and nothing is hidden.
-        If m_NumOfUnits < m_MaxNumOfUnitsSupprtedInFrm Then
+        ' Unused panels are hidden only when no more units than the form's maximum are present.
+        ' Above it, only a message is shown and nothing is hidden.
+        If m_NumOfUnits <= m_MaxNumOfUnitsSupprtedInFrm Then
             ' Starts at i, which the For loop above left at m_NumOfChannels + 1, so the first
             ' panel hidden is the one after the last shown. For example, 6 channels shows panels 0
             ' to 6 and hides from 7 on. Nothing may change i in between.
