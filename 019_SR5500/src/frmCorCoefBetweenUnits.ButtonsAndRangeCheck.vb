@@ -22,7 +22,7 @@ Partial Public Class frmCorCoefBetweenUnits
         Dim iIndex As Integer
         ' Finds the last box of the leading visible run. The array gets exactly that many values,
         ' with box i going to element i-1.
-        For iIndex = ciSingleChMinIndex To m_txtbcCorrCoef.Length
+        For iIndex = ciSingleChMinIndex To m_txtbcCorrCoef.Length - 1
             If m_txtbcCorrCoef(iIndex).Visible = False Then
                 Exit For
             End If
@@ -37,6 +37,7 @@ Partial Public Class frmCorCoefBetweenUnits
                 dArrCorrCoef(iIndex - 1) = CDbl(m_txtbcCorrCoef(iIndex).Text)
             Catch ex As Exception
                 Dim objCorrCoefChInfo As CorrCoefChUnitInfo = getCorrCoefUnitChInfo(iIndex)
+                m_bOKbntClicked = False
                 Me.Enabled = True
                 sCorrCoef = "Correlation coefficient value between Unit" & objCorrCoefChInfo.sUnitX & " " & _
                         "Ch" & objCorrCoefChInfo.sChUnitX & " and " & "Unit" & objCorrCoefChInfo.sUnitY & " " & _
@@ -208,7 +209,7 @@ Partial Public Class frmCorCoefBetweenUnits
         Dim dArrCorrCoef() As Double
         Dim bIsReadOnly As Boolean = False
         Try
-            For iTextBoxIndex As Integer = 1 To m_txtbcCorrCoef.Length()
+            For iTextBoxIndex As Integer = 1 To m_txtbcCorrCoef.Length() - 1
                 ' Visible boxes must form an unbroken run from index 1, since the first hidden one
                 ' ends the walk.
                 If m_txtbcCorrCoef(iTextBoxIndex).Visible = False Then
