@@ -85,10 +85,10 @@ Public Class frmDEECompile
         Dim iNumberOfUnits As Integer
         Dim bStartThreadAnotherUnit As Boolean = False
 
-        ' This banner is written only while m_currDEENum is 0. Later units get their banner just
+        ' This banner is written only while the log is still empty. Later units get their banner just
         ' before StartCompile below.
         If e.ToString.IndexOf("Starting Compile") <> -1 Then
-            If m_currDEENum = 0 Then
+            If rtbErrors.TextLength = 0 Then
                 rtbErrors.AppendText("Unit " + (m_currDEENum + 1).ToString + " : " + _
                 "Start Compiling" + vbCrLf + vbCrLf)
             End If
@@ -171,6 +171,7 @@ Public Class frmDEECompile
                     rtbErrors.AppendText(vbCrLf + vbCrLf + "Unit " + (m_currDEENum + 1).ToString + " : " + _
                     "Start Compiling" + vbCrLf + vbCrLf)
                     ' m_currDEE already points at this unit, so Cancel aborts the one now running.
+                    m_bCompileComplete = False
                     m_DEE_Ux(m_currDEENum).StartCompile(False)
                 End If
             End If
@@ -273,7 +274,7 @@ Public Class frmDEECompile
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        If Not m_bCompileComplete Then
+        If Not m_bCompileComplete AndAlso m_currDEE IsNot Nothing Then
             m_currDEE.AbortCompile()
         End If
         ' close the dialog
@@ -287,10 +288,16 @@ Public Class frmDEECompile
             ' log.
             rtbErrors.SaveFile(System.IO.Directory.GetCurrentDirectory & "\CompileLog.wri", RichTextBoxStreamType.RichText)
 
-            rtbErrors.EndInvoke(m_AsyncResult)
+            If m_AsyncResult IsNot Nothing Then
+                rtbErrors.EndInvoke(m_AsyncResult)
+            End If
         Catch ex As Exception
             MsgBox("An error occurred while saving the compiler log: " & ex.Message)
         End Try
+        m_DEE_U0 = Nothing
+        m_DEE_U1 = Nothing
+        m_DEE_U2 = Nothing
+        m_DEE_U3 = Nothing
 
     End Sub
 
