@@ -32,7 +32,7 @@ Partial Public Class frmIF_RFSetup
                 ' setParams already ran, so this formatted value replaces the text that setParams
                 ' wrote into the box.
                 m_txtbRFFrqChXUY(iLoopCh, iLoopUnit).Text = _
-                Format(CDbl(m_APIInterface.ChannelParameter("ChanCarrierFreq", iLoopCh, -1)), APIConst.GetFormatString("ChanCarrierFreq"))
+                Format(CDbl(m_APIInterface.ChannelParameter("ChanCarrierFreq", iLoopCh, iLoopUnit)), APIConst.GetFormatString("ChanCarrierFreq"))
 
                 m_txtbIFFrqChXUY(iLoopCh, iLoopUnit).ParmID = "ChanIFFreq"
                 m_txtbIFFrqChXUY(iLoopCh, iLoopUnit).ParmName = "IF Frequency"
@@ -43,7 +43,7 @@ Partial Public Class frmIF_RFSetup
                 m_txtbIFFrqChXUY(iLoopCh, iLoopUnit).MinVals = if_min
                 m_txtbIFFrqChXUY(iLoopCh, iLoopUnit).MaxVals = if_max
                 m_txtbIFFrqChXUY(iLoopCh, iLoopUnit).Text = _
-                Format(CDbl(m_APIInterface.ChannelParameter("ChanIFFreq", iLoopCh, -1)), APIConst.GetFormatString("ChanIFFreq"))
+                Format(CDbl(m_APIInterface.ChannelParameter("ChanIFFreq", iLoopCh, iLoopUnit)), APIConst.GetFormatString("ChanIFFreq"))
 
                 ' setParams first checked RF on every channel. Only a source equal to the IF1
                 ' string switches the channel to IF here, and any other source keeps RF.
