@@ -92,11 +92,11 @@ Handles MyBase.Load
         Dim i As Integer
 
         For i = 0 To sIPAddress.Length - 1
-            sCalcSub1 = sCalcSub1 & CStr(CInt(sIPAddress(i)) And CInt(sSubnet(i)))
+            sCalcSub1 = sCalcSub1 & CStr(CInt(sIPAddress(i)) And CInt(sSubnet(i))) & "."
             If ipSubnet.IPAddress.Replace("."c, Chr(0)) = "0000" Then
                 sCalcSub2 = sCalcSub1
             Else
-                sCalcSub2 = sCalcSub2 & CStr(CInt(sGateway(i)) And CInt(sSubnet(i)))
+                sCalcSub2 = sCalcSub2 & CStr(CInt(sGateway(i)) And CInt(sSubnet(i))) & "."
             End If
         Next
 
