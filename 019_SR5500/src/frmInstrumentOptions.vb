@@ -60,8 +60,8 @@ Public Class frmInstrumentOptions
     ''' </summary>
     Private Sub frmInstrumentOptions_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If Not m_GatherInfoCompeleted Then
-            Call gatherInformation()
             m_GatherInfoCompeleted = True
+            Call gatherInformation()
         End If
     End Sub
 
