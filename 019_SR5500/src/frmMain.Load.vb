@@ -228,7 +228,6 @@ Partial Public Class frmMain
 
         'Update the debug menu
         refreshDebugMenu()
-        TimerUILock.Stop()
 
     End Sub
 #Region "GUI Option 2"
