@@ -211,6 +211,7 @@ Partial Public Class frmMain
         ' Modal, so the carrier frame and the view are refreshed only after the dialog closes and
         ' pick up whatever it changed.
         frmShowCh1.ShowDialog()
+        frmShowCh1.Dispose()
         refreshCh1CarrierFrame()
         MainForm.RefreshView()
     End Sub
@@ -221,6 +222,7 @@ Partial Public Class frmMain
         ' Channel 2 uses index 1; otherwise the same as channel 1.
         Dim frmShowCh2 As New SR5500.frmAdjustCarrier(1, m_HardwareManager, m_APIInterface.UnitNum)
         frmShowCh2.ShowDialog()
+        frmShowCh2.Dispose()
         refreshCh2CarrierFrame()
         MainForm.RefreshView()
     End Sub
