@@ -256,13 +256,12 @@ Partial Public Class frmMain
                 ' The title shows the file name in brackets; for setup.stk it ends in "TestKit[
                 ' setup.stk ] ".
                 Me.Text = Application.ProductName & " TestKit" & "[ " & m_objFile.FileName & " ] "
-                APIInterface.IsDirty = False
+                If m_objFile.FileName.Length > 0 Then APIInterface.IsDirty = False
 
             Case "MenuFileSaveAs"
                 'Always call SaveAs
                 m_objFile.SaveAs(fdlgSaveSettings)
                 Me.Text = Application.ProductName & " TestKit" & "[ " & m_objFile.FileName & " ] "
-                APIInterface.IsDirty = False
             Case "MenuFileUpgrade"
                 Dim objUpgrade As New frmUpgrade(m_HardwareManager)
                 objUpgrade.ShowDialog(Me)
@@ -362,6 +361,7 @@ Partial Public Class frmMain
                         RefreshView()
                     End If
                 Catch ex As Exception
+                    Me.Enabled = True
                     MessageBox.Show(ex.ToString)
                 End Try
 
