@@ -300,14 +300,11 @@ Partial Public Class frmMain
             ' ends as on completion, which enables the main window again.
             m_ProgressBar.DialogResult = DialogResult.OK
         End Try
-        If m_ProgressBar.DialogResult = DialogResult.OK Then
-            m_ProgressBar.Dispose()
-            ' The value is reset only after an OK close, so the next run's increasing-only check
-            ' in setProgressbarParam starts from zero again. After any other result the old value
-            ' stays and can block lower steps.
-            ProgressbarVal = 0
-            ProgressbarLabel = ""
-        End If
+        m_ProgressBar.Dispose()
+        ' The value is reset after every close, so the next run's increasing-only check
+        ' in setProgressbarParam starts from zero again.
+        ProgressbarVal = 0
+        ProgressbarLabel = ""
     End Sub
 
     Private Sub startProgressBar()
@@ -318,24 +315,24 @@ Partial Public Class frmMain
             setProgressbarParam(5, "Setup ...")
         End If
     End Sub
+    Private ReadOnly m_ProgressParamLock As New Object()
     Private Sub setProgressbarParam(ByVal val As Integer, ByVal lbl As String)
-        If Not m_ProgressBarThread.IsAlive Then
+        If (m_ProgressBarThread.ThreadState And System.Threading.ThreadState.Unstarted) <> 0 Then
             m_ProgressBarThread.Start()
-            ' This nested call finds the thread already alive, so the recursion ends after one
+            ' This nested call finds the thread already started, so the recursion ends after one
             ' level and just records the first step.
             setProgressbarParam(5, "Setup ...")
         End If
 
-        ' The progress thread is held while value and label are written, so it never reads one
-        ' without the other.
-        m_ProgressBarThread.Suspend()
+        ' Value and label are written together under a lock.
+        SyncLock m_ProgressParamLock
         ' Values only ever go up. A call with 40 after 60 is dropped along with its label, so a
         ' later step cannot be overwritten by an earlier one.
         If ProgressbarVal < val Then ' not to override the next thread setting
             ProgressbarVal = val
             ProgressbarLabel = lbl
         End If
-        m_ProgressBarThread.Resume()
+        End SyncLock
     End Sub
 
     Private Sub finishProgressBar()
@@ -437,9 +434,9 @@ Partial Public Class frmMain
             ' every channel 2 label unchanged.
             If CType(m_APIInterface.RealTimeNeededeParamers("NumberOfChannels", 0, -1), Integer) >= 1 Then
                 If m_APIInterface.RealTimeNeededeParamers("ChanMeasType", 0, -1) = APIConv.MeasTypeToString(Miroria.WirelessChEmulator.MeasurementModeType.Continuous) Then
-                    m_ResponseToMeasVal.bIsMeasModeTriggered(0) = True
-                Else
                     m_ResponseToMeasVal.bIsMeasModeTriggered(0) = False
+                Else
+                    m_ResponseToMeasVal.bIsMeasModeTriggered(0) = True
                 End If
                 If m_APIInterface.RealTimeNeededeParamers("InterfMode", 0, -1) = APIConv.InterfModeToString(Miroria.WirelessChEmulator.InterfererModeType.Noise) Then
                     m_ResponseToMeasVal.bIsNoiseOn(0) = True
@@ -468,9 +465,9 @@ Partial Public Class frmMain
 
                     If CType(m_APIInterface.RealTimeNeededeParamers("NumberOfChannels", 0, -1), Integer) >= 2 Then
                         If m_APIInterface.RealTimeNeededeParamers("ChanMeasType", 1, -1) = APIConv.MeasTypeToString(Miroria.WirelessChEmulator.MeasurementModeType.Continuous) Then
-                            m_ResponseToMeasVal.bIsMeasModeTriggered(1) = True
-                        Else
                             m_ResponseToMeasVal.bIsMeasModeTriggered(1) = False
+                        Else
+                            m_ResponseToMeasVal.bIsMeasModeTriggered(1) = True
                         End If
 
                         ' In Tx diversity configuration the channel 2 interferer fields are not
