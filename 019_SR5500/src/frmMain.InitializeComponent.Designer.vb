@@ -218,7 +218,7 @@ Partial Public Class frmMain
 		'
 		'fdlgSaveSettings
 		'
-		Me.fdlgSaveSettings.DefaultExt = "xml"
+		Me.fdlgSaveSettings.DefaultExt = "wce"
 		Me.fdlgSaveSettings.Filter = "Wireless Channel Emulator Files|*.wce|All Files|*.*"
 		'
 		'UltraStatusBar1
