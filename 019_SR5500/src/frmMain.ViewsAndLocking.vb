@@ -112,6 +112,7 @@ Partial Public Class frmMain
                     m_ChildView.Show()
                     m_CurrView = ViewTypes.SystemsSummaryView
                 Case ViewTypes.SecretView
+                    m_CurrView = ViewTypes.SecretView
                 Case ViewTypes.None
                     m_ChildView = Nothing
                     m_CurrView = ViewTypes.None
