@@ -75,7 +75,7 @@ Partial Public Class frmMain
                 txtCh2SetOutput.Enabled = False
                 cmdCh2InputDown.Enabled = True
                 cmdCh2InputUp.Enabled = True
-                txtCh2SetOutput.Enabled = False
+                cmdCh2OutputUp.Enabled = False
                 cmdCh2OutputDown.Enabled = False
                 cmdNRBCh2CableLoss.Enabled = False
                 cmdCh2Autoset.Enabled = True
@@ -323,10 +323,11 @@ Partial Public Class frmMain
         Else
             SetPlayerMode(PlayerMode.None)
         End If
-        ' These two lines run whatever bResult is, so PlayerState ends as Playing even after
-        ' SetPlayerMode(None) has set it to None.
-        SetDEEAnimation(frmViewDEE.DEEAnimationStates.Playing)
-        PlayerState = PlayerMode.Playing
+        ' These two lines run only on success, so a failed play leaves PlayerState as None.
+        If bResult = True Then
+            SetDEEAnimation(frmViewDEE.DEEAnimationStates.Playing)
+            PlayerState = PlayerMode.Playing
+        End If
         Return bResult
     End Function
 
@@ -373,12 +374,14 @@ Partial Public Class frmMain
             btnPause.Checked = True
             btnStop.Checked = False
         Else
-            ' As in PlayerPlay, the animation and PlayerState below are set to Paused on both
-            ' outcomes.
+            ' As in PlayerPlay, the animation and PlayerState below are set to Paused only on
+            ' success.
             SetPlayerMode(PlayerMode.None)
         End If
-        MainMod.MainForm.SetDEEAnimation(frmViewDEE.DEEAnimationStates.Paused)
-        PlayerState = PlayerMode.Paused
+        If bResult = True Then
+            MainMod.MainForm.SetDEEAnimation(frmViewDEE.DEEAnimationStates.Paused)
+            PlayerState = PlayerMode.Paused
+        End If
 
         Return bResult
     End Function
