@@ -107,7 +107,7 @@ Public Class frmMessage
 		Dim sNormalizedMessage As String
 		' m_sMessage must not be Nothing; Replace on Nothing throws before any layout is done.
 		sNormalizedMessage = m_sMessage.Replace(vbCrLf, vbLf)
-		sNormalizedMessage = m_sMessage.Replace(vbCr, vbLf)
+		sNormalizedMessage = sNormalizedMessage.Replace(vbCr, vbLf)
 		MessageLines = sNormalizedMessage.Split(CChar(vbLf))
 		
 		' Get some stats on the incoming message text.
@@ -117,7 +117,9 @@ Public Class frmMessage
 		For i = 0 To MessageLineCount - 1
 			' Each line is measured in the label's own font, so the widest line sets the label
 			' width. The floor of 408 below is the label's width in the designer.
-			fNextWidth = lblMessage.CreateGraphics.MeasureString(MessageLines(i), lblMessage.Font).Width
+			Using g As Graphics = lblMessage.CreateGraphics
+				fNextWidth = g.MeasureString(MessageLines(i), lblMessage.Font).Width
+			End Using
 			If fNextWidth > fMaxWidth Then
 				fMaxWidth = fNextWidth
 				iLoc = i
@@ -136,12 +138,9 @@ Public Class frmMessage
 		
 		' Make some adjustments for our simple boundary conditions.
 		If MessageLineCount <= 4 Then
-			' At least four lines of height are reserved. Above four, two fewer lines than counted
-			' are reserved. For example, 3 lines get the height of 4, and 10 lines get the height
-			' of 8.
+			' At least four lines of height are reserved. For example, 3 lines get the height of 4,
+			' and 10 lines the height of 10.
 			MessageLineCount = 4
-		Else
-			MessageLineCount = MessageLineCount - 2
 		End If
 		
         ' Set the size of the message label.
