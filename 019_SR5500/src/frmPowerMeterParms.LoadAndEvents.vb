@@ -160,9 +160,10 @@ Partial Public Class frmPowerMeterParms
 
             For iChanIndex = 0 To 1
                 For iUnitNum = 0 To m_iNumOfAvailableUnits  'V2.12
-                    ' When the panel opens, debug buttons on both channels are enabled only for
-                    ' units in dual-channel mode. When it closes, they are always disabled.
-                    If m_APIInterface.Parameter("FaderChanConfig", iUnitNum) <> APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.DualChannel) Then
+                    ' When the panel opens, channel 1 debug buttons are enabled, and channel 2
+                    ' debug buttons only for units in dual-channel mode. When it closes, they are
+                    ' always disabled.
+                    If iChanIndex = 1 AndAlso m_APIInterface.Parameter("FaderChanConfig", iUnitNum) <> APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.DualChannel) Then
                         m_cmdChxDebugClearUy(iChanIndex, iUnitNum).Enabled = False
                         m_cmdChxDebugRefreshUy(iChanIndex, iUnitNum).Enabled = False
                     Else
@@ -236,17 +237,19 @@ Partial Public Class frmPowerMeterParms
         If e.Index = -1 Then Return
         With CType(CType(sender, TestKitComboBox).Items(e.Index), String)
             iPos = .IndexOf("=>")
-            If iPos <> -1 Then
-                ' For items containing "=>", the left part drops the character just before "=>".
-                ' The right part, starting at "=>", is drawn PIXEL_POS pixels in, which gives two
-                ' aligned columns.
-                strLeft = .Substring(0, iPos - 1)
-                strRight = .Substring(iPos)
-                e.Graphics.DrawString(strLeft, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left, e.Bounds.Top)
-                e.Graphics.DrawString(strRight, e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left + PIXEL_POS, e.Bounds.Top)
-            Else
-                e.Graphics.DrawString(CType(CType(sender, TestKitComboBox).Items(e.Index), String), e.Font, New SolidBrush(e.ForeColor), e.Bounds.Left, e.Bounds.Top)
-            End If
+            Using brFore As New SolidBrush(e.ForeColor)
+                If iPos <> -1 Then
+                    ' For items containing "=>", the left part drops the character just before "=>".
+                    ' The right part, starting at "=>", is drawn PIXEL_POS pixels in, which gives two
+                    ' aligned columns.
+                    strLeft = .Substring(0, iPos - 1)
+                    strRight = .Substring(iPos)
+                    e.Graphics.DrawString(strLeft, e.Font, brFore, e.Bounds.Left, e.Bounds.Top)
+                    e.Graphics.DrawString(strRight, e.Font, brFore, e.Bounds.Left + PIXEL_POS, e.Bounds.Top)
+                Else
+                    e.Graphics.DrawString(CType(CType(sender, TestKitComboBox).Items(e.Index), String), e.Font, brFore, e.Bounds.Left, e.Bounds.Top)
+                End If
+            End Using
         End With
     End Sub
 
