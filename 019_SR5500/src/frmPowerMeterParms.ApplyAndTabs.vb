@@ -52,7 +52,7 @@ Partial Public Class frmPowerMeterParms
     End Sub
 
 
-    Private Sub cmbTypOutpCh_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbTypOutpCh2U1.SelectedIndexChanged, cmbTypOutpCh1U1.SelectedIndexChanged, cmbTypOutpCh2U2.SelectedIndexChanged, cmbTypOutpCh1U2.SelectedIndexChanged, cmbTypOutpCh2U3.SelectedIndexChanged, cmbTypOutpCh1U3.SelectedIndexChanged, cmbTypOutpCh2U4.SelectedIndexChanged
+    Private Sub cmbTypOutpCh_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbTypOutpCh2U1.SelectedIndexChanged, cmbTypOutpCh1U1.SelectedIndexChanged, cmbTypOutpCh2U2.SelectedIndexChanged, cmbTypOutpCh1U2.SelectedIndexChanged, cmbTypOutpCh2U3.SelectedIndexChanged, cmbTypOutpCh1U3.SelectedIndexChanged, cmbTypOutpCh2U4.SelectedIndexChanged, cmbTypOutpCh1U4.SelectedIndexChanged
         Dim iChNum As Integer
         Dim iUnitNum As Integer
         Try
