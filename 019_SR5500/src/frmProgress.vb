@@ -80,7 +80,7 @@ Public Class frmProgress
 			End If
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString() & vbCrLf & ex.StackTrace)
-			Me.Close()
+			CloseForm()
 		End Try
 	End Sub
 #End Region
