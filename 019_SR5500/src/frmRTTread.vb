@@ -129,7 +129,7 @@ Public Class frmRTTread
         chbEnableSleepAbortRT.Enabled = True
         chbEnableSleepRestartRT.Enabled = True
         chbIgnorAbortRestartRT.Enabled = True
-        chbIgnorAbortRestartRTAPI.Enabled = True
+        chbIgnorAbortRestartRTAPI.Enabled = Not (chbIgnorAbortRestartRT.Checked)
     End Sub
 
     'With radiobutton we select to receive or not the PDP reporting from fader
