@@ -122,9 +122,9 @@ Partial Public Class frmSystemConfig
             ' hidden otherwise.
             If m_APIInterface.Parameter("FaderChanConfig", i) = APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.DualChannel) Then
                 setTxtbChxCrestFacUy(1, i)
-                ' CInt rounds before the compare. A stored "14.6" becomes 15 and is kept as is,
-                ' while "14.4" or "14.5" become 14 and are shown as 15.0.
-                If CInt(m_APIInterface.ChannelParameter("ChanCrestFactor", 1, i)) < 15 Then
+                ' The stored value is compared without rounding, so any value below 15, such as
+                ' "14.6", is shown as 15.0.
+                If CDbl(m_APIInterface.ChannelParameter("ChanCrestFactor", 1, i)) < 15 Then
                     m_txtbcChxCrestFacUy(1, i).Text = "15.0"
                 Else
                     m_txtbcChxCrestFacUy(1, i).Text = m_APIInterface.ChannelParameter("ChanCrestFactor", 1, i)
