@@ -207,13 +207,11 @@ Partial Public Class frmSystemConfig
         m_ProgressBar = New frmProgressBar_Friend(1000, 4 - Me.m_iNumOfUnits)
         ' ShowDialog blocks the calling thread until the progress form closes.
         m_ProgressBar.ShowDialog()
-        ' The shared values are reset only on OK. After any other result they keep their last
-        ' value, so later lower values are ignored by setProgressbarParam.
-        If m_ProgressBar.DialogResult = Windows.Forms.DialogResult.OK Then
-            m_ProgressBar.Dispose()
-            MainMod.ProgressbarVal = 0
-            MainMod.ProgressbarLabel = ""
-        End If
+        ' The form is disposed and the shared values are reset whatever the result, so a later
+        ' run starts from 0.
+        m_ProgressBar.Dispose()
+        MainMod.ProgressbarVal = 0
+        MainMod.ProgressbarLabel = ""
     End Sub
 
     Private Sub startProgressBar()
