@@ -53,13 +53,13 @@ Public Class frmTableModParms
         ' Edits go to this scratch suite so range checks and recalculated values never touch the
         ' live configuration until OK.
         localSuite = New SR5500Suite
-        ' The clone below addresses unit m_APIInterface.UnitNum inside the scratch suite, so that
+        ' The clone below addresses unit m_CurrUnitNum inside the scratch suite, so that
         ' many units must exist here first.
         For iIndex = 0 To 3
             localSuite.AddUnit()
         Next iIndex
 
-        FileManager.CloneFader_NoOverhead(localSuite.Unit(m_APIInterface.UnitNum), m_APIInterface.UnitNum)
+        FileManager.CloneFader_NoOverhead(localSuite.Unit(m_CurrUnitNum), m_CurrUnitNum)
 
         ' The scratch interface shares the live hardware manager but reads and writes only the
         ' scratch suite.
@@ -189,7 +189,7 @@ Public Class frmTableModParms
                         txtBox.Text = "-" & lastValue
 
                         ' restore the caret to end of string
-                        txtBox.Select(Me.Text.Length, 0)
+                        txtBox.Select(txtBox.Text.Length, 0)
                         e.Handled = True
                     End If
                 End If
