@@ -132,7 +132,7 @@ Public Class frmTableSlidingDelayParms
                             ' caret. In an empty box the key is left to type it normally.
                             If original.Length <> 0 Then
                                 textBox.Text = "-" & original
-                                textBox.Select(Text.Length, 0)
+                                textBox.Select(textBox.Text.Length, 0)
                                 e.Handled = True
                             End If
                         End If 'if not in text
