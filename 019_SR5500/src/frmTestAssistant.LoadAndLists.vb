@@ -625,9 +625,14 @@ Partial Public Class frmTestAssistant
             Exit Sub
         End Try
 
-        m_objTestManager(iUnitNum).UserEquip = m_cmbUUTU(iUnitNum).SelectedIndex
-        RefreshForm(iUnitNum)
-        optSelect(iUnitNum)
+        If m_cmbUUTU(iUnitNum).Items(0).ToString() = "Unknown" And (m_cmbUUTU(iUnitNum).SelectedIndex <> 0) Then
+            m_cmbUUTU(iUnitNum).Items.RemoveAt(0)
+        End If
+        If m_cmbUUTU(iUnitNum).SelectedItem.ToString() <> "Unknown" Then
+            m_objTestManager(iUnitNum).UserEquip = m_cmbUUTU(iUnitNum).SelectedIndex
+            RefreshForm(iUnitNum)
+            optSelect(iUnitNum)
+        End If
 
 
     End Sub
