@@ -24,8 +24,8 @@ Partial Public Class frmTestAssistant
             Return
         End Try
         If e.KeyCode <> Keys.Enter Then
-            ' Any key other than Enter opens m_cmbBCU of the same unit.
-            m_cmbBCU(iUnitNum).DroppedDown = True
+            ' Any key other than Enter opens m_cmbChanNumU of the same unit.
+            m_cmbChanNumU(iUnitNum).DroppedDown = True
         End If
 
     End Sub
@@ -111,8 +111,8 @@ Partial Public Class frmTestAssistant
             ' whole OK.
             If objAPI.IsDirty Then
                 For iUnitNum = 0 To m_iNumOfAvailableUnits
-                    If m_ConfigUsingThisProfile(0) Then
-                        If TreeViewU1.SelectedNode.Tag IsNot Nothing Then
+                    If m_ConfigUsingThisProfile(iUnitNum) Then
+                        If m_TreeViewU(iUnitNum).SelectedNode.Tag IsNot Nothing Then
                             If MsgBox("Recalling a fading profile will overwrite all channel editor settings that have not been saved. Do you want to proceed?", _
                               MsgBoxStyle.YesNo) <> MsgBoxResult.No Then
                                 Exit For
@@ -243,8 +243,8 @@ Partial Public Class frmTestAssistant
 
                     Utilities.Trace(iUnitNum, True, "GUI: frmTestAssistant.Click: Calling EnableParamDownload", Utilities.TraceLevels.Medium)
                     objAPI.EnableParamDownload(iUnitNum)
-                    ' For example, with m_iNumOfAvailableUnits = 3 this is 8 + CInt(84 / 4) = 29.
-                    setProgressbarParam(8 + CInt(84 / (m_iNumOfAvailableUnits + 1)), "setup the channel configuration")
+                    ' For example, with m_iNumOfAvailableUnits = 3 the first unit gives 8 + CInt(84 * 1 / 4) = 29.
+                    setProgressbarParam(8 + CInt(84 * (iUnitNum + 1) / (m_iNumOfAvailableUnits + 1)), "setup the channel configuration")
                 Next
 
 
@@ -426,7 +426,9 @@ Partial Public Class frmTestAssistant
                         If m_txtChanNumU(iUnitNum).Visible = True Then
                             m_txtChanNumU(iUnitNum).Text = "Unknown"
                         Else
-                            m_cmbChanNumU(iUnitNum).Items.Insert(0, "Unknown")
+                            If Not m_cmbChanNumU(iUnitNum).Items.Contains("Unknown") Then
+                                m_cmbChanNumU(iUnitNum).Items.Insert(0, "Unknown")
+                            End If
                             m_cmbChanNumU(iUnitNum).SelectedIndex = 0
                         End If
                     End If
