@@ -96,13 +96,11 @@ Partial Public Class frmTestAssistant
         ' ShowDialog blocks this thread until the progress window closes.
         m_ProgressBar.ShowDialog()
 
-        If m_ProgressBar.DialogResult = Windows.Forms.DialogResult.OK Then
-            m_ProgressBar.Dispose()
-            ' The shared value and label are cleared only on an OK result. A later run starts from
-            ' 0 only after that.
-            ProgressbarVal = 0
-            ProgressbarLabel = ""
-        End If
+        m_ProgressBar.Dispose()
+        ' The shared value and label are cleared on every result. A later run starts from 0
+        ' after that.
+        ProgressbarVal = 0
+        ProgressbarLabel = ""
 
     End Sub
     Private Sub startProgressBar()
