@@ -135,6 +135,7 @@ Public Class frmTrace
 	End Sub
 
 	Private Sub frmTrace_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+		RemoveHandler m_APIInterface.API.Unit(m_iUnitNum).OnCoupledParamChange, AddressOf Handle_OnCoupledParamChange
 		Me.Dispose(False)
 	End Sub
 End Class
