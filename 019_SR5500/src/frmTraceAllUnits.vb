@@ -163,6 +163,9 @@ Public Class frmTraceAllUnits
 #Region " Disposing the form permanently "
 
     Private Sub frmTraceAllUnits_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        For nFaderNum As Integer = 0 To 3
+            RemoveHandler m_Fader.Unit(nFaderNum).OnCoupledParamChange, AddressOf Handle_OnCoupledParamChange
+        Next nFaderNum
         Me.Dispose(False)
 
     End Sub
