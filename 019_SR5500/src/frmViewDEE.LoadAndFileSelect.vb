@@ -33,7 +33,9 @@ Partial Public Class frmViewDEE
                     Me.cmdDebugRunAnimation.Text = "Debug: Run Animation"
                     ' CreateGraphics draws straight onto the control, so this black fill lasts
                     ' only until the next repaint.
-                    Me.picAnimation.CreateGraphics.Clear(Drawing.Color.Black)
+                    Using gAnim As Drawing.Graphics = Me.picAnimation.CreateGraphics
+                        gAnim.Clear(Drawing.Color.Black)
+                    End Using
                 Case DEEAnimationStates.Stopped
                     Timer1.Enabled = False
                     Me.cmdDebugRunAnimation.Text = "Debug: Run Animation"
