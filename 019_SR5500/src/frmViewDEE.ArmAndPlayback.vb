@@ -45,9 +45,9 @@ Partial Public Class frmViewDEE
 
         'If the DEE Compile is needed, give user the option to recompile (no merge), recompile+merge, or cancel the recompile.
         '20080811 Iteratie for Unit DEE
-        If m_HardwareManager.Fader.Unit(iu).DEE.GetNeedsCompilation() Then
-            ' The compile dialog opens only if the selected unit needs compilation. Otherwise
-            ' nothing is compiled.
+        If bForceRecompile(iu) OrElse m_HardwareManager.Fader.Unit(iu).DEE.GetNeedsCompilation() Then
+            ' The compile dialog opens for the selected unit, which is flagged above for a
+            ' forced recompile.
             m_CompileForm = New frmDEECompile(m_HardwareManager.Fader, bForceRecompile, m_iNumOfAvailableUnits)
             m_CompileForm.ShowDialog()
             If m_CompileForm.DialogResult = DialogResult.OK Then
@@ -243,11 +243,14 @@ Partial Public Class frmViewDEE
                 MsgBox("The IP Address that is set for this PC is not on the list of valid IP Addresses " & _
                     "for this PC.  Please go to Configuration -> System/Communication Setup... and select a valid " & _
                     "IP Address for this PC in the Communications window.")
+                bLockViewUpdate = False
+                Me.m_HardwareManager.APIInterface.SuiteParamete("SuiteRenumberSystem") = 0I
                 Exit Sub
             End If
 
             If bLockViewUpdate Then
                 Dim iIndex As Integer
+                Dim bDEEArmed As Boolean = False
                 Try
                     Dim userAborted As Boolean
                     userAborted = False
@@ -278,6 +281,7 @@ Partial Public Class frmViewDEE
                         Next iIndex
 
                         m_HardwareManager.Fader.SuiteDEE.SuiteEnableDEE()                       'for unified SuiteDEE ARM command
+                        bDEEArmed = True
 
                     Catch exFirstFTPRecompile As Exception
                         userAborted = True
@@ -286,8 +290,8 @@ Partial Public Class frmViewDEE
 
                     ' This path is reached only when StopRTThreads or SuiteEnableDEE throws; a
                     ' failed res:ftp:host exits instead. It repeats the host command, player stop
-                    ' and enable once for each address of this machine, swallowing a failure for
-                    ' one address and going on to the next.
+                    ' and enable for each address of this machine in turn, swallowing a failure for
+                    ' one address and going on to the next, and stops at the first that succeeds.
                     If userAborted Then
                         Dim iMyIndex As Integer
                         For iMyIndex = 0 To asIPOfThisMachine.Length - 1
@@ -312,6 +316,8 @@ Partial Public Class frmViewDEE
                                     End If
                                 Next iIndex
                                 m_HardwareManager.Fader.SuiteDEE.SuiteEnableDEE()               'for unified SuiteDEE ARM command
+                                bDEEArmed = True
+                                Exit For
                             Catch exBackupFTPRecompile As Exception
                                 If IsMainFormOpen Then MainForm.updateStatusBarConnectionMessage()
                             End Try
@@ -323,7 +329,7 @@ Partial Public Class frmViewDEE
                     If IsMainFormOpen Then MainForm.updateStatusBarConnectionMessage()
                 Finally
                     MainForm.ControlBox = True
-                    IsDEEEnabled = bLockViewUpdate
+                    IsDEEEnabled = bDEEArmed
 
                     If IsMainFormOpen Then
                         For iIndex = 0 To m_iNumOfAvailableUnits
