@@ -13,7 +13,8 @@ Partial Public Class frmViewDEE
             xlApp = New Excel.ApplicationClass
 
             ' Each pass retries Workbooks.Add. Only a "could not be found" error leads to the
-            ' browse prompt; any other error leaves the loop.
+            ' browse prompt; any other error is reported and ends the launch with the buttons
+            ' enabled again.
             While True 'The Excel Macro (Beep_Macro) may change this excel file name (when user press on 'Create New DEE' button
 
                 Try
@@ -31,14 +32,20 @@ Partial Public Class frmViewDEE
                                 ' its folder.
                                 MainMod.PathToDEETemplate = System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName)
                             Else
+                                xlApp.Quit()
                                 Exit Sub
                             End If
                         Else
                             MsgBox("The following error occurred while trying to launch the DEE Template file in Excel: " & ex.Message)
+                            xlApp.Quit()
                             Exit Sub
                         End If
                     Else
-                        Exit While
+                        MsgBox("The following error occurred while trying to launch the DEE Template file in Excel: " & ex.Message)
+                        xlApp.Quit()
+                        UpdateOpenBtn(cmdNew, True)
+                        UpdateOpenBtn(Nothing, True)
+                        Exit Sub
                     End If
                 End Try
             End While
@@ -281,7 +288,7 @@ Partial Public Class frmViewDEE
     ''' </summary>
     Private Sub rbtMultiInsSync_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtPrimeMultiInsSync.CheckedChanged, rbtSecMultiInsSync.CheckedChanged
         MainMod.isMultiInsSyncPrimary = rbtPrimeMultiInsSync.Checked
-        If rbtSecMultiInsSync.Checked Then
+        If rbtSecMultiInsSync.Checked AndAlso chkbMultiInsSync.Checked Then
             chbLastGroup.Enabled = True
 
         Else

@@ -12,6 +12,7 @@ namespace Microsoft.Office.Interop.Excel
         Workbooks Workbooks { get; }
         bool Visible { get; set; }
         object Run(object Macro, object Arg1);
+        void Quit();
     }
 
     [ProgId("Excel.Application")]
@@ -28,6 +29,9 @@ namespace Microsoft.Office.Interop.Excel
         {
             throw new NotSupportedException("Excel is not available on this machine, so the macro " + Macro + " could not be run.");
         }
+
+        /// <summary>There is no Excel process to end.</summary>
+        public void Quit() { }
     }
 
     public class Workbooks
