@@ -195,12 +195,12 @@ Public Class frmViewPlayer
 
         setTabs()
 
-        ' The display update is raised before the purge, so no queued sample is plotted under the
+        ' The purge is raised before the display update, so no queued sample is plotted under the
         ' new selection.
-        RaiseEvent UpdateActivePDPDisplay(tabChannels.TabSel, cmbChartType.SelectedIndex)
-
         'Empty the PDPSamplesQueue so it contents cannot be plotted on the wrong display
         RaiseEvent PurgePDPSamplesQueue()
+
+        RaiseEvent UpdateActivePDPDisplay(tabChannels.TabSel, cmbChartType.SelectedIndex)
 
     End Sub
 
