@@ -749,12 +749,14 @@ Public Class frmViewTable
     Private Sub cmdBirthDeathCh1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBirthDeathCh1.Click
         Dim b As New SR5500.frmBirthDeathBins(m_APIInterface, 0)
         b.ShowDialog()
+        b.Dispose()
 
     End Sub
 
     Private Sub cmdBirthDeathCh2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBirthDeathCh2.Click
         Dim b As New SR5500.frmBirthDeathBins(m_APIInterface, 1)
         b.ShowDialog()
+        b.Dispose()
     End Sub
 
     ''' <summary>
