@@ -230,6 +230,8 @@ namespace Infragistics.Shared
 			this.OnItemRemoved(item);
 		}
 
+		public void InternalRemove(int index) { this.InternalRemoveAt(index); }
+
 		public virtual void InternalRemoveAt(int index)
 		{
 			object item = this.List[index];
