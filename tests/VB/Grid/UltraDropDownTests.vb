@@ -36,6 +36,35 @@ Namespace Grid
             End Try
         End Sub
 
+        <Fact>
+        Public Sub RemovingTwoSummariesDropsBothValues()
+            Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            Try
+                Dim table As New System.Data.DataTable()
+                table.Columns.Add("Amount", GetType(Decimal))
+                table.Rows.Add(1.5D)
+                table.Rows.Add(2D)
+
+                Using dropDown As New UltraDropDown()
+                    dropDown.BindingContext = New BindingContext()
+                    dropDown.DataSource = table
+
+                    Dim band As UltraGridBand = dropDown.DisplayLayout.Bands(0)
+                    Dim sum As SummarySettings = band.Summaries.Add(SummaryType.Sum, band.Columns("Amount"))
+                    Dim count As SummarySettings = band.Summaries.Add(SummaryType.Count, band.Columns("Amount"))
+                    band.Summaries.Add(SummaryType.Maximum, band.Columns("Amount"))
+                    Assert.Equal(3, dropDown.Rows.SummaryValues.Count)
+
+                    band.Summaries.Remove(sum)
+                    band.Summaries.Remove(count)
+                    Assert.Equal(1, dropDown.Rows.SummaryValues.Count)
+                    Assert.Equal(2D, dropDown.Rows.SummaryValues(0).Value)
+                End Using
+            Finally
+                Infragistics.Shared.UltraLicenseProvider.GrantedForTests = False
+            End Try
+        End Sub
+
     End Class
 
 End Namespace
