@@ -364,13 +364,13 @@ Partial Public Class clsCalcChParam
         ' Log10 of a negative argument yields NaN. If one ceiling is NaN, the other is used alone.
         ' If both are NaN, a message is shown and False is returned, so the entry is not marked
         ' out of range.
-        If (dC1Max1.ToString() = "NaN" AndAlso dC1Max2.ToString() = "NaN") Then
+        If (Double.IsNaN(dC1Max1) AndAlso Double.IsNaN(dC1Max2)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf (dC1Max1.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dC1Max1)) Then
             m_maxVal(0) = dC1Max2
-        ElseIf (dC1Max2.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dC1Max2)) Then
             m_maxVal(0) = dC1Max1
         Else
             ' When both ceilings are valid, the stricter one applies.
@@ -506,13 +506,13 @@ Partial Public Class clsCalcChParam
         dN1_Min = OutPowLimits.AveMin
 
 
-        If dN1Max1.ToString() = "NaN" AndAlso dN1Max2.ToString() = "NaN" Then
+        If Double.IsNaN(dN1Max1) AndAlso Double.IsNaN(dN1Max2) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf dN1Max1.ToString() = "NaN" Then
+        ElseIf Double.IsNaN(dN1Max1) Then
             dN1_Max = dN1Max2
-        ElseIf (dN1Max2.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dN1Max2)) Then
             dN1_Max = dN1Max1
         Else
             dN1_Max = Math.Min(dN1Max1, dN1Max2)
