@@ -151,7 +151,7 @@ Partial Public Class clsCalcChParam
 
 
         ' With both limits NaN there is no upper bound, and this path returns False.
-        If crestUpperLimit.ToString = "NaN" AndAlso actUpperLimit.ToString = "NaN" Then
+        If Double.IsNaN(crestUpperLimit) AndAlso Double.IsNaN(actUpperLimit) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." + vbCrLf + "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
@@ -159,16 +159,16 @@ Partial Public Class clsCalcChParam
 
         ' Whichever limit could be computed is used. When both exist the lower one applies, so
         ' neither the peak nor the average maximum is exceeded.
-        If crestUpperLimit.ToString = "NaN" Then
+        If Double.IsNaN(crestUpperLimit) Then
             maxTrigLimitTot = actUpperLimit
-        ElseIf actUpperLimit.ToString = "NaN" Then
+        ElseIf Double.IsNaN(actUpperLimit) Then
             maxTrigLimitTot = crestUpperLimit
         Else
             maxTrigLimitTot = Math.Min(crestUpperLimit, actUpperLimit)
         End If
 
         ' Check whether the upper limit is negative infinity
-        If CStr(maxTrigLimitTot) = "-Infinity" Then
+        If Double.IsNegativeInfinity(maxTrigLimitTot) Then
             MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
         End If
@@ -202,7 +202,7 @@ Partial Public Class clsCalcChParam
         ' reaches that total.
         maxC2 = 10.0 * Math.Log10((10 ^ (newMaxTriggerLimit / 10.0)) - (10 ^ (c1 / 10.0)))
 
-        If maxC2.ToString = "NaN" Then
+        If Double.IsNaN(maxC2) Then
             ' c1 - -30.0 is c1 + 30, so C2 is never allowed more than 30 dB above C1, also as the
             ' fallback for NaN.
             maxC2 = c1 - -30.0
@@ -529,15 +529,15 @@ Partial Public Class clsCalcChParam
             actUpperLimit = 10.0 * Math.Log10(10 ^ (ranges.AveMax / 10.0) - 10 ^ (maxTriggerLimitStep1 / 10.0))
 
 
-            If crestUpperLimit.ToString = "NaN" AndAlso actUpperLimit.ToString = "NaN" Then
+            If Double.IsNaN(crestUpperLimit) AndAlso Double.IsNaN(actUpperLimit) Then
                 MessageBox.Show("We can not calculate the required value(s) based on negative log." + vbCrLf + "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_IsOutOfRange = False
                 Return m_IsOutOfRange
             End If
 
-            If crestUpperLimit.ToString = "NaN" Then
+            If Double.IsNaN(crestUpperLimit) Then
                 maxTrigLimitTot = actUpperLimit
-            ElseIf actUpperLimit.ToString = "NaN" Then
+            ElseIf Double.IsNaN(actUpperLimit) Then
                 maxTrigLimitTot = crestUpperLimit
             Else
                 maxTrigLimitTot = Math.Min(crestUpperLimit, actUpperLimit)
@@ -545,7 +545,7 @@ Partial Public Class clsCalcChParam
 
 
             ' Check whether the upper limit is negative infinity
-            If CStr(maxTrigLimitTot) = "-Infinity" Then
+            If Double.IsNegativeInfinity(maxTrigLimitTot) Then
                 MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return True
             End If
@@ -579,7 +579,7 @@ Partial Public Class clsCalcChParam
             ' C2. When C2 alone reaches the total the result is NaN, and the cap is used instead.
             m_maxVal(0) = 10.0 * Math.Log10((10 ^ (newMaxTriggerLimit / 10.0)) - (10 ^ (c2 / 10.0)))
 
-            If m_maxVal(0).ToString = "NaN" Then
+            If Double.IsNaN(m_maxVal(0)) Then
                 m_maxVal(0) = c2 + 30.0
             Else
                 m_maxVal(0) = Math.Min(m_maxVal(0), c2 + 30.0)
