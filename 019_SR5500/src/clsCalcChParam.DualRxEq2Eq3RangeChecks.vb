@@ -132,14 +132,14 @@ Partial Public Class clsCalcChParam
 
         ' A negative log argument gives NaN. If only one limit is NaN, the other one is used. If
         ' both are valid, the smaller and tighter limit wins.
-        If (P_Carrier1.ToString = "NaN") AndAlso (P_Carrier2.ToString = "NaN") Then
+        If (Double.IsNaN(P_Carrier1)) AndAlso (Double.IsNaN(P_Carrier2)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf P_Carrier1.ToString = "NaN" Then
+        ElseIf Double.IsNaN(P_Carrier1) Then
             P_Inter = P_Carrier2
-        ElseIf P_Carrier2.ToString = "NaN" Then
+        ElseIf Double.IsNaN(P_Carrier2) Then
             P_Inter = P_Carrier1
         Else
             P_Inter = Math.Min(P_Carrier1, P_Carrier2)
@@ -318,14 +318,14 @@ Partial Public Class clsCalcChParam
         P_carrier_inter = 10.0 * Math.Log10((10.0 ^ (ChOutputLim.AveMax / 10.0)) - (10.0 ^ (TempN2 / 10.0)))
 
         ' error issues for -Infinity 
-        If (P_carrier1.ToString = "NaN") AndAlso (P_carrier_inter.ToString = "NaN") Then
+        If (Double.IsNaN(P_carrier1)) AndAlso (Double.IsNaN(P_carrier_inter)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf P_carrier1.ToString = "NaN" Then
+        ElseIf Double.IsNaN(P_carrier1) Then
             Max_avail_Pow_Inter = P_carrier_inter
-        ElseIf P_carrier_inter.ToString = "NaN" Then
+        ElseIf Double.IsNaN(P_carrier_inter) Then
             Max_avail_Pow_Inter = P_carrier1
         Else
             Max_avail_Pow_Inter = Math.Min(P_carrier1, P_carrier_inter)
@@ -333,7 +333,7 @@ Partial Public Class clsCalcChParam
 
         ' Log10 of zero is -Infinity. That happens when the noise term uses up exactly the whole
         ' peak or average budget, and the entry is then rejected.
-        If CStr(Max_avail_Pow_Inter) = "-Infinity" Then
+        If Double.IsNegativeInfinity(Max_avail_Pow_Inter) Then
             MessageBox.Show("Noise can not be enabled with the entered value", _
             "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return True
@@ -555,21 +555,21 @@ Partial Public Class clsCalcChParam
 
             P_carrier_inter = 10.0 * Math.Log10((10.0 ^ (ChOutputLim.AveMax / 10.0)) - (10.0 ^ (TempN2 / 10.0)))
 
-            If (P_carrier1.ToString = "NaN") AndAlso (P_carrier_inter.ToString = "NaN") Then
+            If (Double.IsNaN(P_carrier1)) AndAlso (Double.IsNaN(P_carrier_inter)) Then
                 MessageBox.Show("We can not calculate the required value(s) based on negative log." & vbCrLf & _
                 "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 m_IsOutOfRange = False
 
                 Return m_IsOutOfRange
-            ElseIf P_carrier1.ToString = "NaN" Then
+            ElseIf Double.IsNaN(P_carrier1) Then
                 P_carr_max = P_carrier_inter
-            ElseIf P_carrier_inter.ToString = "NaN" Then
+            ElseIf Double.IsNaN(P_carrier_inter) Then
                 P_carr_max = P_carrier1
             Else
                 P_carr_max = Math.Min(P_carrier1, P_carrier_inter)
             End If
 
-            If CStr(P_carr_max) = "-Infinity" Then
+            If Double.IsNegativeInfinity(P_carr_max) Then
                 MessageBox.Show("Noise can not be enabled with the entered value", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
                 Return True
