@@ -155,17 +155,17 @@ Partial Public Class clsCalcChParam
         ReDim m_maxVal(0)
         ReDim m_minVal(0)
 
-        If (dblMaxAvePower.ToString() = "NaN" AndAlso dblMinAvePower.ToString() = "NaN") Then
+        If (Double.IsNaN(dblMaxAvePower) AndAlso Double.IsNaN(dblMinAvePower)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & ControlChars.NewLine & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf (dblMaxAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMaxAvePower)) Then
             ' Math.Min returns NaN if either argument is NaN, so a single NaN candidate is dropped
             ' here and the other one becomes the upper bound.
             m_maxVal(0) = dblMinAvePower
-        ElseIf (dblMinAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMinAvePower)) Then
             m_maxVal(0) = dblMaxAvePower
         Else
             m_maxVal(0) = Min(dblMaxAvePower, dblMinAvePower)
@@ -441,15 +441,15 @@ Partial Public Class clsCalcChParam
         ReDim m_maxVal(0)
         ReDim m_minVal(0)
 
-        If (dblMaxAvePower.ToString() = "NaN" AndAlso dblMinAvePower.ToString() = "NaN") Then
+        If (Double.IsNaN(dblMaxAvePower) AndAlso Double.IsNaN(dblMinAvePower)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & ControlChars.NewLine & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf (dblMaxAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMaxAvePower)) Then
             m_maxVal(0) = dblMinAvePower
-        ElseIf (dblMinAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMinAvePower)) Then
             m_maxVal(0) = dblMaxAvePower
         Else
             m_maxVal(0) = Min(dblMaxAvePower, dblMinAvePower)
@@ -668,15 +668,15 @@ Partial Public Class clsCalcChParam
         'Find the Max C1 Value that doesn't exceed the average value of the primary carrier
         dblMinAvePower = 10 * Log10(((10 ^ (outputPowerLimits.AveMax / 10)) / ((m_PowerFactor / (10 ^ ((dblN1_CNR_Val) / 10))) + 1)))
 
-        If (dblMaxAvePower.ToString() = "NaN" AndAlso dblMinAvePower.ToString() = "NaN") Then
+        If (Double.IsNaN(dblMaxAvePower) AndAlso Double.IsNaN(dblMinAvePower)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & ControlChars.NewLine & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf (dblMaxAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMaxAvePower)) Then
             dblC1_maxVal = dblMinAvePower
-        ElseIf (dblMinAvePower.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMinAvePower)) Then
             dblC1_maxVal = dblMaxAvePower
         Else
             dblC1_maxVal = Min(dblMaxAvePower, dblMinAvePower)
@@ -930,22 +930,22 @@ Partial Public Class clsCalcChParam
         dblMaxAveOutput2 = 10 * Log10(((10 ^ (outputPowerLimits.AveMax / 10)) - (10 ^ (dblMaxNoise / 10))))
 
         'Issue# 3006, 3013 and 3029 - Code Changes Start
-        If (dblMaxAveOutput1.ToString() = "NaN" AndAlso dblMaxAveOutput2.ToString() = "NaN") Then
+        If (Double.IsNaN(dblMaxAveOutput1) AndAlso Double.IsNaN(dblMaxAveOutput2)) Then
             MessageBox.Show("We can not calculate the required value(s) based on negative log." & ControlChars.NewLine & _
             "Please change the value by +/- 0.01.", "Calculation Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             m_IsOutOfRange = False
             Return m_IsOutOfRange
-        ElseIf (dblMaxAveOutput1.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMaxAveOutput1)) Then
             dblC1_tempMax = dblMaxAveOutput2
-        ElseIf (dblMaxAveOutput2.ToString() = "NaN") Then
+        ElseIf (Double.IsNaN(dblMaxAveOutput2)) Then
             dblC1_tempMax = dblMaxAveOutput1
         Else
             dblC1_tempMax = Min(dblMaxAveOutput1, dblMaxAveOutput2)
         End If
         'Issue# 3006, 3013 and 3029 - Code Changes End
 
-        If (CStr(dblC1_tempMax) = "-Infinity") Then
+        If (Double.IsNegativeInfinity(dblC1_tempMax)) Then
             ' This case arises when noise sits exactly on a limit. The checks above reject only
             ' noise strictly above the peak or average limit, so an equal value can make a Log10
             ' argument zero. The bound then becomes -Infinity, and Min keeps it. Example: AveMax 8
