@@ -311,9 +311,9 @@ Public Class PDPRefreshThread
             End Try
         Catch ex As Exception
             Utilities.Trace(m_iUnitNum, True, "GUI: PDPRefreshThread.ThreadBody:  Fatal error occurred in PDPRefreshThread: " & ex.Message, Utilities.TraceLevels.Medium)
-            ' Abort is recognised by the exception message text, so only that exact text takes the
-            ' quiet path. Any other error shows a message box and breaks into the debugger.
-            If ex.Message = "Thread was being aborted." Then
+            ' Abort is recognised by the exception type and takes the quiet path. Any other error
+            ' shows a message box and breaks into the debugger.
+            If TypeOf ex Is ThreadAbortException Then
                 Utilities.Trace(m_iUnitNum, True, "!!! - > PDP Refresh Thread was being aborted." & vbNewLine & ex.ToString, Utilities.TraceLevels.Medium)
             Else
                 ' Display the error stack trace for the error
