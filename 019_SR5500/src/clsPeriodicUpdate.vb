@@ -269,9 +269,8 @@ Public Class clsPeriodicUpdate
             Finally
             End Try
         Catch ex As Exception
-            ' Matches by message text, so only this English abort message is kept out of the
-            ' trace.
-            If ex.Message.IndexOf("Thread was being aborted") = -1 Then
+            ' An abort is recognised by its exception type and kept out of the trace.
+            If Not TypeOf ex Is System.Threading.ThreadAbortException Then
                 Trace(m_iUnitNum, True, "GUI: PeriodicUpdateThread.ThreadBody:  Fatal error occurred in " & _
                       "PeriodicUpdateThread: " & ex.ToString(), TraceLevels.Medium)
             End If
