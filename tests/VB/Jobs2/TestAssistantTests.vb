@@ -49,6 +49,18 @@ Namespace Jobs2
             End Using
         End Sub
 
+        ''' <summary>WiMAX, the only technology of the mid band, stays chosen when the band moves up and back.</summary>
+        <Fact>
+        Public Sub WiMAXStaysChosenAcrossBands()
+            Dim manager As New clsTestManager
+            manager.RFFreqMode = clsTestAsstBase.RFFreqBand.MidBand
+            manager.Technology = clsTestManager.enumUserTechMid.WiMAX
+            manager.RFFreqMode = clsTestAsstBase.RFFreqBand.UpperBand
+            Assert.Equal(CInt(clsTestManager.enumUserTechHigh.WiMAX), manager.Technology)
+            manager.RFFreqMode = clsTestAsstBase.RFFreqBand.MidBand
+            Assert.Equal(CInt(clsTestManager.enumUserTechMid.WiMAX), manager.Technology)
+        End Sub
+
     End Class
 
 End Namespace

@@ -56,4 +56,24 @@ Public Class APIInterfaceTests
         Assert.Equal(Miroria.WirelessChEmulator.CorrModeType.Component, api.API.Unit(0).Correlation.RayleighCorrMode)
     End Sub
 
+    ''' <summary>A Doppler frequency entered while velocities are shown in mi/h reads back as entered.</summary>
+    <Fact>
+    Public Sub ADopplerFrequencyKeepsItsValueInAnyVelocityUnit()
+        Dim api As New APIInterface
+        MainMod.APIInterface = api
+        api.VelocityUnit = "mi/h"
+        api.PathParameter("PathFadingDoppFreq", 0, 0, 0) = "100"
+        Assert.Equal(100.0, CDbl(api.PathParameter("PathFadingDoppFreq", 0, 0, 0)), 0)
+    End Sub
+
+    ''' <summary>The number of averages reads back as the entry of the list it was chosen from, its time in ms.</summary>
+    <Fact>
+    Public Sub TheNumberOfAveragesReadsBackAsItsListEntry()
+        Dim api As New APIInterface
+        MainMod.APIInterface = api
+        Dim entry As String = APIList.MeasNumInputAveragesList()(9)
+        api.ChannelParameter("ChanMeasNumAvgs", 0, 0) = entry
+        Assert.Equal(entry, api.ChannelParameter("ChanMeasNumAvgs", 0, 0))
+    End Sub
+
 End Class
