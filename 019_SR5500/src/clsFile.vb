@@ -88,6 +88,7 @@ Public Class clsFile
 
         UpdateRecentFileList()
         RaiseEvent RefreshRecentFileList()
+        APIInterface.IsDirty = False
     End Sub
 
     ' Save the current setting to the XML file
