@@ -1087,15 +1087,10 @@ Public Class clsFile
         ' running.
         m_ProgressBar.ShowDialog()
 
-        ' The form is disposed and the shared progress values reset only when the dialog closes
-        ' with OK.
-        If m_ProgressBar.DialogResult = DialogResult.OK Then
-
-            m_ProgressBar.Dispose()
-            ProgressbarVal = 0
-            ProgressbarLabel = ""
-
-        End If
+        ' The form is disposed and the shared progress values reset however the dialog closes.
+        m_ProgressBar.Dispose()
+        ProgressbarVal = 0
+        ProgressbarLabel = ""
 
     End Sub
     Private Sub startProgressBar()
@@ -1105,20 +1100,20 @@ Public Class clsFile
             setProgressbarParam(5, "Setup ...")
         End If
     End Sub
+    Private ReadOnly m_ProgressParamLock As New Object()
     Private Sub setProgressbarParam(ByVal val As Integer, ByVal lbl As String)
-        If Not (m_ProgressBarThread.IsAlive) Then
+        If (m_ProgressBarThread.ThreadState And System.Threading.ThreadState.Unstarted) <> 0 Then
             m_ProgressBarThread.Start()
             setProgressbarParam(5, "Setup ...")
         End If
-        ' The progress thread is paused while the shared value and label change together. The
-        ' value only ever increases: a request for 10 after 80 is ignored, and the label then
-        ' stays as it was.
-        m_ProgressBarThread.Suspend()
+        ' The shared value and label change together under a lock. The value only ever
+        ' increases: a request for 10 after 80 is ignored, and the label then stays as it was.
+        SyncLock m_ProgressParamLock
         If ProgressbarVal < val Then
             ProgressbarVal = val
             ProgressbarLabel = lbl
         End If
-        m_ProgressBarThread.Resume()
+        End SyncLock
     End Sub
     Private Sub finishProgressBar()
         If m_ProgressBarThread.IsAlive Then
