@@ -51,6 +51,21 @@ Namespace Jobs2
             End Using
         End Sub
 
+        ''' <summary>Each unit's tab shows that unit's frequency, which OK writes back.</summary>
+        <Fact>
+        Public Sub IF_RFSetupShowsEachUnitsOwnFrequency()
+            Using unit1 As New StandIn("127.0.1.70"), unit2 As New StandIn("127.0.1.71"), program As New MainProgram(New String() {"127.0.1.70", "127.0.1.71"}, "DEBUG")
+                Dim api As APIInterface = MainMod.APIInterface
+                program.Connect()
+                api.ChannelParameter("ChanCarrierFreq", 0, 0) = "1850"
+                api.ChannelParameter("ChanCarrierFreq", 0, 1) = "1900"
+                program.Click("MenuDebugIF_RFSetup")
+                Dim ifRf As frmIF_RFSetup = program.WaitForForm(Of frmIF_RFSetup)()
+                Assert.Equal({1850.0, 1900.0}, program.Run(Function() {CDbl(ifRf.txtbRFFrqCh1U1.Text), CDbl(ifRf.txtbRFFrqCh1U2.Text)}))
+                program.Press(ifRf.btnCancel)
+            End Using
+        End Sub
+
         ''' <summary>
         ''' The unit's LAN settings are read and written over the serial line: a pseudo-terminal pair
         ''' made by socat stands for the cable, one end the unit's serial device, the other COM1.
