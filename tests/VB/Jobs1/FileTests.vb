@@ -25,6 +25,15 @@ Namespace Jobs1
             Program.WaitFor(Function() Not program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
         End Sub
 
+        ''' <summary>Cancels the program's open or save dialog.</summary>
+        Private Shared Sub Cancel(ByVal program As Program, ByVal dialog As FileDialog)
+            Dim field As FieldInfo = GetType(FileDialog).GetField("form", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Program.WaitFor(Function() program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
+            program.Post(Sub() CType(field.GetValue(dialog), Form).CancelButton.PerformClick())
+            Program.WaitFor(Function() Not program.Run(Function() CType(field.GetValue(dialog), Form).Visible), 30)
+            program.Run(Sub() Return)
+        End Sub
+
         Private Shared Function OutputLevel() As Double
             Return CDbl(MainMod.APIInterface.ChannelParameter("ChanSetOutputLevel", 0, -1))
         End Function
@@ -67,6 +76,20 @@ Namespace Jobs1
             Finally
                 System.IO.File.Delete(file)
             End Try
+        End Sub
+
+        <Fact>
+        Public Sub CancelledSavesLeaveTheChangesUnsaved()
+            Using unit As New StandIn("127.0.1.72"), program As New Program("127.0.1.72")
+                program.Connect()
+                program.Type(program.Form.txtCh1SetOutput, "-45")
+                Program.WaitFor(Function() unit.Query("chan1:pow?") = "-45", 10)
+                For Each key As String In New String() {"MenuFileSave", "MenuFileSaveAs"}
+                    program.Click(key)
+                    Cancel(program, program.Form.fdlgSaveSettings)
+                    Assert.True(MainMod.APIInterface.IsDirty, key)
+                Next
+            End Using
         End Sub
     End Class
 End Namespace
