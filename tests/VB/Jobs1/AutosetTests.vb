@@ -21,6 +21,8 @@ Namespace Jobs1
                 Assert.Equal(-17.0, CDbl(MainMod.APIInterface.ChannelParameter("ChanSetInputLevel", 0, 0)))
                 Assert.Equal("-17.00", program.Run(Function() program.Form.txtCh1SetInput.Text))
                 Program.WaitFor(Function() program.Run(Function() program.Form.lblCh1MeasInput.Text).EndsWith("-17.00"), 20)
+                ' Measured continuously: no trigger mark before the level.
+                Assert.Equal("-17.00", program.Run(Function() program.Form.lblCh1MeasInput.Text))
                 Assert.Equal("-60.00", program.Run(Function() program.Form.lblCh1MeasOutput.Text))
             End Using
         End Sub
