@@ -96,6 +96,20 @@ Namespace App
             End Using
         End Sub
 
+        <Fact>
+        Public Sub AMessageOfSixLinesIsShownSixLinesHigh()
+            Using app As New MainApp()
+                Dim lines As Double = 0
+                app.ModalHandler = Function(f)
+                                       Dim message As frmMessage = TryCast(f, frmMessage)
+                                       If message IsNot Nothing Then lines = message.lblMessage.Height / message.lblMessage.Font.GetHeight()
+                                       Return False
+                                   End Function
+                app.Ui(Sub() Utilities.MiroriaErrorMessage(-1, String.Join(vbCrLf, {"1", "2", "3", "4", "5", "6"}), True))
+                Assert.Equal(6, lines, 1)
+            End Using
+        End Sub
+
         Private Shared Function FindBox(ByVal parent As Control) As RichTextBox
             For Each child As Control In parent.Controls
                 If TypeOf child Is RichTextBox Then Return CType(child, RichTextBox)
