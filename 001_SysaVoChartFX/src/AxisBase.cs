@@ -1539,7 +1539,7 @@ namespace SysaVo.ChartFX
                     this.StyleFlags |= AxisStyle.AutoScale;
                 }
 				if ( Chart.OwnerChart.akt)
-					Chart.OwnerChart.rf.Refresh( BorderEdges.DeleteAxis );
+					Chart.OwnerChart.data.Refresh( BorderEdges.DeleteAxis );
                 AxisBase abY = IsYAxis ? Chart.OwnerChart.sq : Chart.OwnerChart.sp;
                 // The other axis's flags are refreshed too, because a new range can reverse this
                 // axis and flip the other axis's label side.
@@ -1579,7 +1579,7 @@ namespace SysaVo.ChartFX
                     this.StyleFlags |= AxisStyle.AutoScale;
                 }
 				if ( Chart.OwnerChart.akt)
-					Chart.OwnerChart.rf.Refresh( BorderEdges.DeleteAxis );
+					Chart.OwnerChart.data.Refresh( BorderEdges.DeleteAxis );
 				AxisBase abY = IsYAxis ? Chart.OwnerChart.sq : Chart.OwnerChart.sp;
                 abY.UpdatePendingFlags(true);
                 Chart.NotifySetProp(this.PendingUpdateFlags | abY.PendingUpdateFlags | SetPropFlag.GetInfo | SetPropFlag.RedrawChart);

@@ -688,7 +688,7 @@ namespace SysaVo.ChartFX
 		{
 			bool result = false;
 
-			if (this != OwnerChart.re)
+			if (this != OwnerChart.data)
 			{
 				result = false;
 			}

@@ -90,7 +90,7 @@ namespace SysaVo.ChartFX {
 
 		   void IRequiresDisplayInfo.SetDisplayInfo(IDisplayInfo info) {
 			  ChartHost = (ChartDisplayInfo)info;
-			  Data = ChartHost.OwnerChart.rf;
+			  Data = ChartHost.OwnerChart.data;
 		   }
 
 		   /// <summary>
@@ -1513,7 +1513,7 @@ namespace SysaVo.ChartFX {
 				 return;
 			  }
 
-			  Data = ChartHost.OwnerChart.rf;
+			  Data = ChartHost.OwnerChart.data;
 
 			  bool ownsGraphics, truncated; Size extent; string sample; int gapY, gapX, series, points;
 
@@ -1540,7 +1540,7 @@ namespace SysaVo.ChartFX {
 				 ownsGraphics = false;
 			  }
 
-			  series = showHiddenSeries ? chart.rf.seriesCount : ChartHost.m_nVisibleSeries;
+			  series = showHiddenSeries ? chart.data.seriesCount : ChartHost.m_nVisibleSeries;
 			  points = Data.pointCount;
 
 			  lastPointCount = points;
@@ -1646,7 +1646,7 @@ namespace SysaVo.ChartFX {
 			  // Auto fit aligns columns with the chart's bars. It needs the chart's own data, no
 			  // alignment, no X data, a non-floating, non-transposed, non-horizontal dock, and a
 			  // row header that fits left of the plot area.
-			  if (Data != ChartHost.OwnerChart.re) {
+			  if (Data != ChartHost.OwnerChart.data) {
 				 AutoFitEnabled = false;
 			  }
 			  else if (alignment == ToolAlignment.None && ((int)ChartHost.m_dwTypeProp & 4096) != 0 && !ChartHost.m_bUseXData) {

@@ -232,10 +232,10 @@ namespace SysaVo.ChartFX
 			// The offset stores how far the click was from the point's value, so the point does
 			// not jump to the cursor. On a log axis (LogBase2 != 0) the offset is always 0,
 			// because a linear difference would be wrong there.
-			this.yOffset = ((this.axisY.LogBase2 == 0.0) ? (num2 - ((IDataArray)this.chart.rf.Values)[this.seriesIndex, this.pointIndex]) : 0.0);
+			this.yOffset = ((this.axisY.LogBase2 == 0.0) ? (num2 - ((IDataArray)this.chart.data.Values)[this.seriesIndex, this.pointIndex]) : 0.0);
 			if (this.displayInfo.m_bUseXData)
 			{
-				this.xOffset = ((this.chart.sq.LogBase2 == 0.0) ? (num - ((IDataArray)this.chart.rf.XValues)[this.seriesIndex, this.pointIndex]) : 0.0);
+				this.xOffset = ((this.chart.sq.LogBase2 == 0.0) ? (num - ((IDataArray)this.chart.data.XValues)[this.seriesIndex, this.pointIndex]) : 0.0);
 			}
 			if (!this.displayInfo.m_bUseXData)
 			{
@@ -265,7 +265,7 @@ namespace SysaVo.ChartFX
 			// repaint are then skipped unless the X value was written.
 			if (!pointLabelEventArgs.isHandled)
 			{
-				((IDataArray)this.chart.rf.Values)[this.seriesIndex, this.pointIndex] = num2;
+				((IDataArray)this.chart.data.Values)[this.seriesIndex, this.pointIndex] = num2;
 				flag = true;
 			}
 			if (this.displayInfo.m_bUseXData)
@@ -274,7 +274,7 @@ namespace SysaVo.ChartFX
 				this.chart.OnDataChangedByUser(pointLabelEventArgs);
 				if (!pointLabelEventArgs.isHandled)
 				{
-					((IDataArray)this.chart.rf.XValues)[this.seriesIndex, this.pointIndex] = num;
+					((IDataArray)this.chart.data.XValues)[this.seriesIndex, this.pointIndex] = num;
 					flag = true;
 				}
 			}

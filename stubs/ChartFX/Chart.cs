@@ -53,9 +53,7 @@ namespace SysaVo.ChartFX
 		}
 
 		/// <summary>The chart's data: the same object under the names 001 uses.</summary>
-		internal ChartData rf { get { return data; } }
 		internal ChartData dataGrid { get { return data; } }
-		internal ChartData re { get { return data; } }
 		internal Axis sq { get { return axisX; } }
 		internal Axis sp { get { return axisY; } }
 		internal Axis m_rgAxisY { get { return axisY; } }
