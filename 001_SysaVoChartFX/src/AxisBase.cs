@@ -804,7 +804,7 @@ namespace SysaVo.ChartFX
             {
                 PendingUpdateFlags = bStep ? SetPropFlag.EqualsStepGen : SetPropFlag.EqualsValGen;
             }
-			if (b) Chart.OwnerChart.sr.DM();
+			if (b) Chart.OwnerChart.Axes.DM();
         }
         internal void RequestRedraw(bool b)
         {
@@ -1264,11 +1264,11 @@ namespace SysaVo.ChartFX
             AxisBase ab;
             if (this.IsYAxis)
             {
-                ab = this.Chart.OwnerChart.sq;
+                ab = this.Chart.OwnerChart.AxisX;
             }
             else
             {
-                ab = this.Chart.OwnerChart.sp;
+                ab = this.Chart.OwnerChart.AxisY;
             }
             if ( (this.StyleFlags & AxisStyle.HideAxis) == 0 && ab.IsReversed() )
                 bCont = !bCont;
@@ -1540,7 +1540,7 @@ namespace SysaVo.ChartFX
                 }
 				if ( Chart.OwnerChart.akt)
 					Chart.OwnerChart.data.Refresh( BorderEdges.DeleteAxis );
-                AxisBase abY = IsYAxis ? Chart.OwnerChart.sq : Chart.OwnerChart.sp;
+                AxisBase abY = IsYAxis ? Chart.OwnerChart.AxisX : Chart.OwnerChart.AxisY;
                 // The other axis's flags are refreshed too, because a new range can reverse this
                 // axis and flip the other axis's label side.
                 abY.UpdatePendingFlags(true);
@@ -1580,7 +1580,7 @@ namespace SysaVo.ChartFX
                 }
 				if ( Chart.OwnerChart.akt)
 					Chart.OwnerChart.data.Refresh( BorderEdges.DeleteAxis );
-				AxisBase abY = IsYAxis ? Chart.OwnerChart.sq : Chart.OwnerChart.sp;
+				AxisBase abY = IsYAxis ? Chart.OwnerChart.AxisX : Chart.OwnerChart.AxisY;
                 abY.UpdatePendingFlags(true);
                 Chart.NotifySetProp(this.PendingUpdateFlags | abY.PendingUpdateFlags | SetPropFlag.GetInfo | SetPropFlag.RedrawChart);
             }

@@ -36,12 +36,12 @@ internal partial class ChartCommandController
 		CommandID commandID;
 		if (horiz)
 		{
-			axis = this.chart.sp;
+			axis = this.chart.AxisY;
 			commandID = CommandID.AxisXGridlines;
 		}
 		else
 		{
-			axis = this.chart.sq;
+			axis = this.chart.AxisX;
 			commandID = CommandID.AxisYGridlines;
 		}
 		bool flag = horiz;
@@ -167,7 +167,7 @@ internal partial class ChartCommandController
 				bool checked2;
 				if (UseSecondaryLabels())
 				{
-					labelList = this.chart.sq.Labels;
+					labelList = this.chart.AxisX.Labels;
 					checked2 = flag3;
 				}
 				else

@@ -275,9 +275,9 @@ namespace SysaVo.ChartFX
 			{
 				iDataArrayEx.ClearData();
 			}
-			if ((dataFlags & (TextFlags.KeepScale | TextFlags.Cleared)) == 0 && OwnerChart.sp.AutoScale)
+			if ((dataFlags & (TextFlags.KeepScale | TextFlags.Cleared)) == 0 && OwnerChart.AxisY.AutoScale)
 			{
-				OwnerChart.sp.ResetScale();
+				OwnerChart.AxisY.ResetScale();
 			}
 			// In real-time mode the storage is always bufferSize points wide; num3 tracks how many
 			// points are actually valid.
@@ -419,7 +419,7 @@ namespace SysaVo.ChartFX
 						bufferHead = (bufferHead + bufferSize - addedPoints) % bufferSize;
 					}
 				}
-				Axis sq = OwnerChart.sq;
+				Axis sq = OwnerChart.AxisX;
 				if ((cOD & ChannelFlags.AroundScrolling) != 0 && (sq.MajorTickCount != 0 || flag))
 				{
 					updateAxis = false;
@@ -464,7 +464,7 @@ namespace SysaVo.ChartFX
 			}
 			if ((dwFlags & (ScaleFlag)16) != 0)
 			{
-				OwnerChart.sr.DI(true, true);
+				OwnerChart.Axes.DI(true, true);
 				updateAxis = (scaleChanged = true);
 			}
 			SetPropFlag setPropFlag = (SetPropFlag)64;
@@ -640,7 +640,7 @@ namespace SysaVo.ChartFX
 
 		public void FitNewValue(int nSeries, int nPoint, bool bYAxis, double dValue)
 		{
-			Axis axis = bYAxis ? OwnerChart.E7(null, nSeries) : OwnerChart.sq;
+			Axis axis = bYAxis ? OwnerChart.E7(null, nSeries) : OwnerChart.AxisX;
 			axis.ExpandScale(dValue);
 		}
 
@@ -729,7 +729,7 @@ namespace SysaVo.ChartFX
 			// For this type-property bit the scale runs from 0 to the largest series absolute sum.
 			if (((int)scaleInfo.m_dwTypeProp & 0x200000) != 0)
 			{
-				Axis sp = OwnerChart.sp;
+				Axis sp = OwnerChart.AxisY;
 				sp.BaseMin = (sp.ScaleMin = 0.0);
 				sp.BaseMax = (sp.ScaleMax = MaxSeriesAbsSum(-1));
 				sp.ViewMin = sp.ScaleMin;
@@ -739,15 +739,15 @@ namespace SysaVo.ChartFX
 			// Percentage stacking uses a fixed 0..1 or 0..100 range depending on the label format.
 			if (OwnerChart.ss.m_nStacked == (Stacked)2)
 			{
-				Axis sp2 = OwnerChart.sp;
+				Axis sp2 = OwnerChart.AxisY;
 				sp2.BaseMin = (sp2.ScaleMin = 0.0);
 				sp2.BaseMax = (sp2.ScaleMax = ((sp2.LabelsFormat.Format == (AxisFormat)4) ? 1 : 100));
 				sp2.ViewMin = sp2.ScaleMin;
 				sp2.ViewMax = sp2.ScaleMax;
 				return;
 			}
-			OwnerChart.sr.DF(xValues.HasData);
-			Axis sq = OwnerChart.sq;
+			OwnerChart.Axes.DF(xValues.HasData);
+			Axis sq = OwnerChart.AxisX;
 			for (int i = 0; i < pointCount; i++)
 			{
 				double minSum = 0.0;
@@ -796,12 +796,12 @@ namespace SysaVo.ChartFX
 					if (xValues.HasData)
 					{
 						num11 = xValues[dataIndex];
-						if (num11 < OwnerChart.sq.ScaleMin)
+						if (num11 < OwnerChart.AxisX.ScaleMin)
 						{
 							sq.BaseMin = (sq.ScaleMin = num11);
 							sq.ViewMin = num11;
 						}
-						if (num11 > OwnerChart.sq.ScaleMax)
+						if (num11 > OwnerChart.AxisX.ScaleMax)
 						{
 							sq.BaseMax = (sq.ScaleMax = num11);
 							sq.ViewMax = num11;
@@ -809,7 +809,7 @@ namespace SysaVo.ChartFX
 					}
 				}
 			}
-			OwnerChart.sr.DI(true, xValues.HasData);
+			OwnerChart.Axes.DI(true, xValues.HasData);
 		}
 
 		/// <summary>
@@ -900,14 +900,14 @@ namespace SysaVo.ChartFX
 			}
 			// This option bit forces a fixed seed so previews are repeatable.
 			Random random = ((((int)OwnerChart.rj) & 0x10000) != 0) ? new Random(0) : new Random();
-			double savedMin = OwnerChart.sp.Min;
-			double savedMax = OwnerChart.sp.Max;
+			double savedMin = OwnerChart.AxisY.Min;
+			double savedMax = OwnerChart.AxisY.Max;
 			double num = savedMin;
 			double num2 = savedMax;
 			bool keepScale;
 			// An unset or forced-auto scale falls back to 0..100, and the caller's scale is not
 			// restored afterwards.
-			if (((int)OwnerChart.sp.StyleFlags & 0x1000) != 0 || num == double.MaxValue || num == double.MinValue || num2 == double.MaxValue || num2 == double.MinValue)
+			if (((int)OwnerChart.AxisY.StyleFlags & 0x1000) != 0 || num == double.MaxValue || num == double.MinValue || num2 == double.MaxValue || num2 == double.MinValue)
 			{
 				num2 = 100.0;
 				num = 0.0;
@@ -1042,8 +1042,8 @@ namespace SysaVo.ChartFX
 				if ((e & BorderEdges.NoScaleReset) == 0)
 				{
 					// The saved range is restored unless the caller asked to skip the scale reset.
-					OwnerChart.sp.Min = savedMin;
-					OwnerChart.sp.Max = savedMax;
+					OwnerChart.AxisY.Min = savedMin;
+					OwnerChart.AxisY.Max = savedMax;
 				}
 			}
 			else if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.E4(null, (MultiFlag)262144))

@@ -466,7 +466,7 @@ namespace SysaVo.ChartFX
 			Rectangle[] drawRects = Plot.GetDrawRectangles();
 			if (zones && !cv.IsTypeEx(ChartTypeEx.Pictorial))
 			{
-				targetObj = Owner.sr.DO(cv, gx, drawRects, x, y, ref oExtra);
+				targetObj = Owner.Axes.DO(cv, gx, drawRects, x, y, ref oExtra);
 				if (targetObj != null)
 				{
 					return targetObj;
@@ -929,7 +929,7 @@ namespace SysaVo.ChartFX
 			{
 				DrawHelpers.SwapInts(ref y1, ref y2) ;
 			}
-			foreach( Axis axis in Owner.sr )
+			foreach( Axis axis in Owner.Axes )
 			{
 				if (axis==null)
 				{
@@ -1116,7 +1116,7 @@ namespace SysaVo.ChartFX
 			}
 			// Axis 2 scrolls by repainting when a 3D border, 3D chart or X data prevents a plain
 			// pixel shift. The helper windows are invalidated as well.
-			Axis  axisF = Owner.sr[nAxis];
+			Axis  axisF = Owner.Axes[nAxis];
 
 			// The step is 1 pixel per click, or the minor step in axis units when invert is set.
 			// For example, 3 clicks with a minor step of 0.5 and 20 pixels per unit give -(3 * 0.5

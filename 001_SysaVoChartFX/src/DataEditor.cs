@@ -641,7 +641,7 @@ namespace SysaVo.ChartFX {
 
 				 int index = Math.Max(series, point);
 				 LabelList labels = (series == -1) ?
-					(ChartHost.OwnerChart.sq.KeyLabels != null ? ChartHost.OwnerChart.sq.KeyLabel : ChartHost.OwnerChart.sq.Label) :
+					(ChartHost.OwnerChart.AxisX.KeyLabels != null ? ChartHost.OwnerChart.AxisX.KeyLabel : ChartHost.OwnerChart.AxisX.Label) :
 					(ChartHost.OwnerChart.tf != null ? ChartHost.OwnerChart.SerKey : ChartHost.OwnerChart.SerLeg);
 
 				 // The NoMarkers flag is cleared only while the label is assigned and then put
@@ -1481,12 +1481,12 @@ namespace SysaVo.ChartFX {
 			  }
 
 			  if (showXValues && isXValue) {
-				 axis = ChartHost.OwnerChart.sq;
+				 axis = ChartHost.OwnerChart.AxisX;
 				 return ((IDataArray)Data.xValues)[series, point];
 			  }
 
 			  // Y values are formatted with the axis assigned to their series.
-			  axis = ChartHost.OwnerChart.sr[(int)ChartHost.OwnerChart.E5(null, series, MultiFlag.YAxis).YAxis];
+			  axis = ChartHost.OwnerChart.Axes[(int)ChartHost.OwnerChart.E5(null, series, MultiFlag.YAxis).YAxis];
 			  return ((IDataArray)Data.values)[series, point];
 		   }
 
@@ -1589,7 +1589,7 @@ namespace SysaVo.ChartFX {
 			  }
 
 			  rowLabels = chart.tf != null && chart.tf.Count != 0 ? chart.tf : chart.te;
-			  headerLabels = chart.sq.KeyLabels != null && chart.sq.KeyLabels.Count != 0 ? chart.sq.KeyLabels : chart.sq.Labels;
+			  headerLabels = chart.AxisX.KeyLabels != null && chart.AxisX.KeyLabels.Count != 0 ? chart.AxisX.KeyLabels : chart.AxisX.Labels;
 
 			  if (rowLabels == null)
 				 rowLabels = LabelList.HY();

@@ -227,7 +227,7 @@ namespace SysaVo.ChartFX
 				DrawHelpers.SwapInts(ref x, ref y);
 			}
 			double num = this.chart.AxisX.PixelToValue(x);
-			this.axisY = this.chart.sr[(short?)this.GetAttribute(AttributeCode.AxisY) ?? 0];
+			this.axisY = this.chart.Axes[(short?)this.GetAttribute(AttributeCode.AxisY) ?? 0];
 			double num2 = this.axisY.PixelToValue(y);
 			// The offset stores how far the click was from the point's value, so the point does
 			// not jump to the cursor. On a log axis (LogBase2 != 0) the offset is always 0,
@@ -235,7 +235,7 @@ namespace SysaVo.ChartFX
 			this.yOffset = ((this.axisY.LogBase2 == 0.0) ? (num2 - ((IDataArray)this.chart.data.Values)[this.seriesIndex, this.pointIndex]) : 0.0);
 			if (this.displayInfo.m_bUseXData)
 			{
-				this.xOffset = ((this.chart.sq.LogBase2 == 0.0) ? (num - ((IDataArray)this.chart.data.XValues)[this.seriesIndex, this.pointIndex]) : 0.0);
+				this.xOffset = ((this.chart.AxisX.LogBase2 == 0.0) ? (num - ((IDataArray)this.chart.data.XValues)[this.seriesIndex, this.pointIndex]) : 0.0);
 			}
 			if (!this.displayInfo.m_bUseXData)
 			{
@@ -270,7 +270,7 @@ namespace SysaVo.ChartFX
 			}
 			if (this.displayInfo.m_bUseXData)
 			{
-				pointLabelEventArgs = new PointLabelEventArgs(num.ToString(this.chart.sh), this.seriesIndex, this.pointIndex, this.chart.sq);
+				pointLabelEventArgs = new PointLabelEventArgs(num.ToString(this.chart.sh), this.seriesIndex, this.pointIndex, this.chart.AxisX);
 				this.chart.OnDataChangedByUser(pointLabelEventArgs);
 				if (!pointLabelEventArgs.isHandled)
 				{
@@ -290,7 +290,7 @@ namespace SysaVo.ChartFX
 					CultureInfo sh = this.chart.sh;
 					object[] args = new object[2]
 					{
-						this.chart.sq.SelectValueFormat(true).FormatNumber(num),
+						this.chart.AxisX.SelectValueFormat(true).FormatNumber(num),
 						this.axisY.SelectValueFormat(true).FormatNumber(num2)
 					};
 					text = string.Format(sh, "{0},{1}", args);

@@ -112,8 +112,8 @@ namespace SysaVo.ChartFX
 		{
 			if (valuesMode)
 			{
-				W1 = W4.OwnerChart.sq.Labels;
-				W2 = W4.OwnerChart.sq.KeyLabels;
+				W1 = W4.OwnerChart.AxisX.Labels;
+				W2 = W4.OwnerChart.AxisX.KeyLabels;
 			}
 			else
 			{
@@ -534,7 +534,7 @@ namespace SysaVo.ChartFX
 			SeriesAttributes sa;
 			Color cStart, cEnd, c1, cBright, c3, cDark;
 
-			Axis my = W4.OwnerChart.sp;
+			Axis my = W4.OwnerChart.AxisY;
 			m_items.Clear();
 			W1.Clear();
 			W2.Clear();
@@ -604,7 +604,7 @@ namespace SysaVo.ChartFX
 
 			// Labels are rebuilt only when the step has changed; SizeToFit resets tickStep to 0 to
 			// force a rebuild.
-			if (m_autoContourLabels && Math.Abs(W4.OwnerChart.sp.StepSize) != tickStep)
+			if (m_autoContourLabels && Math.Abs(W4.OwnerChart.AxisY.StepSize) != tickStep)
 			{
 				ChartTypeEx dwType = W4.OwnerChart.rj;
 				// Contour labels are switched on only while labels are generated, and the chart's

@@ -94,7 +94,7 @@ namespace SysaVo.ChartFX
 			DisplayInfo = (ChartDisplayInfo)capi;
 			if (_sURL != null)
 				DisplayInfo.OwnerChart.rz |= ElementFlags.HTTP_URL;
-			AxisRef = DisplayInfo.OwnerChart.sr[AxisIndex];
+			AxisRef = DisplayInfo.OwnerChart.Axes[AxisIndex];
 		}
 
 		void System.IDisposable.Dispose() {
@@ -234,7 +234,7 @@ namespace SysaVo.ChartFX
 		[DefaultValueAttribute(AxisItem.XAxis)]     
 		public AxisItem Axis { get { return (AxisItem)AxisIndex; } set { AxisIndex = (int)value;
 			if (DisplayInfo != null) {
-				SysaVo.ChartFX.Axis ax = DisplayInfo.OwnerChart.sr.DG((int)value);
+				SysaVo.ChartFX.Axis ax = DisplayInfo.OwnerChart.Axes.DG((int)value);
 				if (ax != null) {
 					AxisRef = ax;
 					Changed();

@@ -23,7 +23,7 @@ namespace SysaVo.ChartFX
 		internal ChartData data;
 		internal Axis axisX;
 		internal Axis axisY;
-		internal AxisCollection sr;
+		internal AxisCollection axes;
 		private SeriesAttributes[] series = new SeriesAttributes[0];
 		private LabelList serLeg;
 		private LabelList serKey;
@@ -42,7 +42,7 @@ namespace SysaVo.ChartFX
 			ss = new ChartSeriesSet(this);
 			axisX = new Axis(false);
 			axisY = new Axis(true);
-			sr = new AxisCollection(sm, axisX, axisY);
+			axes = new AxisCollection(sm, axisX, axisY);
 			data = new ChartData(this);
 			points = new PointAttributesList(this);
 			serLeg = new LabelList(sm);
@@ -54,12 +54,10 @@ namespace SysaVo.ChartFX
 
 		/// <summary>The chart's data: the same object under the names 001 uses.</summary>
 		internal ChartData dataGrid { get { return data; } }
-		internal Axis sq { get { return axisX; } }
-		internal Axis sp { get { return axisY; } }
 		internal Axis m_rgAxisY { get { return axisY; } }
-		internal AxisCollection m_rgAxisX { get { return sr; } }
-		internal AxisCollection Axes { get { return sr; } }
-		internal AxisCollection m_pAxes { get { return sr; } }
+		internal AxisCollection m_rgAxisX { get { return axes; } }
+		internal AxisCollection Axes { get { return axes; } }
+		internal AxisCollection m_pAxes { get { return axes; } }
 		internal ChartDisplayInfo scaleInfo { get { return sm; } }
 		internal ChartDisplayInfo m_rDisplay { get { return sm; } }
 		internal Chart Borders { get { return this; } }
@@ -82,7 +80,7 @@ namespace SysaVo.ChartFX
 
 		public PointAttributesList Point { get { return points; } }
 
-		public AxisCollection Axis { get { return sr; } }
+		public AxisCollection Axis { get { return axes; } }
 
 		public Axis AxisX { get { return axisX; } }
 
@@ -245,7 +243,7 @@ namespace SysaVo.ChartFX
 		internal Axis E7(PaintMarkBase pms, int nSeries)
 		{
 			object y = nSeries >= 0 && nSeries < series.Length ? series[nSeries].GetAttribute(AttributeCode.YAxis) : null;
-			return y == null ? axisY : sr[(short)y];
+			return y == null ? axisY : axes[(short)y];
 		}
 
 		internal Axis GetAxis(PaintMarkBase pms, int nSeries)

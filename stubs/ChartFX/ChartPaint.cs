@@ -55,7 +55,7 @@ namespace SysaVo.ChartFX
 					return;
 				List<Axis> vertical = new List<Axis>();
 				List<Axis> horizontal = new List<Axis>();
-				foreach (Axis axis in sr)
+				foreach (Axis axis in axes)
 				{
 					if (axis != null && axis.Visible)
 						(axis.IsYAxis ? vertical : horizontal).Add(axis);
