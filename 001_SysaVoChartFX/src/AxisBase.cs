@@ -685,7 +685,7 @@ namespace SysaVo.ChartFX
             get
             {
                 if (this.CustomFont != null) return this.CustomFont;
-                return ((ChartDisplayInfo) this.Chart).OwnerChart.td;
+                return ((ChartDisplayInfo) this.Chart).OwnerChart.Font;
             }
         }
 

@@ -45,7 +45,7 @@ internal partial class ChartCommandController
 			commandID = CommandID.AxisYGridlines;
 		}
 		bool flag = horiz;
-		if (this.chart.sm.m_bHorizontal)
+		if (this.chart.m_rDisplay.m_bHorizontal)
 		{
 			flag = !flag;
 		}

@@ -74,7 +74,7 @@ namespace SysaVo.ChartFX
 		internal ChartData(Chart chart)
 		{
 			OwnerChart = chart;
-			scaleInfo = chart.sm;
+			scaleInfo = chart.m_rDisplay;
 			BlockSize = 10;
 			values = new DataArray(this, isValues: true, null);
 			valuesObj = new ChartDataObj(values);
@@ -673,7 +673,7 @@ namespace SysaVo.ChartFX
 				{
 					dataFlags &= ~TextFlags.KeepScale;
 				}
-				OwnerChart.sm.ApplyAxisBounds();
+				OwnerChart.m_rDisplay.ApplyAxisBounds();
 				PendingSeries = (PendingPoints = 0);
 				pendingEdges = (BorderEdges)0;
 			}
@@ -1109,7 +1109,7 @@ namespace SysaVo.ChartFX
 			{
 				if (chart.rv == null)
 				{
-					chart.rv = new Line(chart.sm, (ElementColor)6);
+					chart.rv = new Line(chart.m_rDisplay, (ElementColor)6);
 				}
 				return chart.rv;
 			}

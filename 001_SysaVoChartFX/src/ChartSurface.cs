@@ -53,7 +53,7 @@ namespace SysaVo.ChartFX
 		public ChartSurface(Chart chart)
 		{
 			Owner        = chart ;
-			Plot         = Owner.sm ;
+			Plot         = Owner.m_rDisplay ;
 			Tips         = new ToolTipManager(this) ;
 			Tips.TipHelper.AutoPopDelay = 30000 ;
             mouseHandledByExtension = false;
@@ -110,7 +110,7 @@ namespace SysaVo.ChartFX
 
 			if (zoomOverlay != null)
 			{				
-				Owner.sm.DrawWatermark(gx, 0.4f);
+				Owner.m_rDisplay.DrawWatermark(gx, 0.4f);
 				zoomOverlay.GR(e.Graphics);				
 			}						
 		}

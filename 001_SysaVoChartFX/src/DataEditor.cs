@@ -1519,7 +1519,7 @@ namespace SysaVo.ChartFX {
 
 			  Docked docked = ((IBarClient)bar).Docked;
 			  Chart chart = ChartHost.OwnerChart;
-			  CultureInfo culture = chart.sh;
+			  CultureInfo culture = chart.Culture;
 			  Font textFont = CurrentFont;
 
 			  layoutDirty = false;
@@ -1764,7 +1764,7 @@ namespace SysaVo.ChartFX {
 					}
 
 					if (ChartHost != null) {
-						return ChartHost.OwnerChart.td;
+						return ChartHost.OwnerChart.Font;
 					}
 
 					return DrawHelpers.CreateDefaultFont();

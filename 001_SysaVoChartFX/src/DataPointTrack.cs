@@ -39,7 +39,7 @@ namespace SysaVo.ChartFX
 		public DataPointTrack(Chart chart, int nSeries, int nPoint)
 		{
 			this.chart = chart;
-			this.displayInfo = chart.sm;
+			this.displayInfo = chart.m_rDisplay;
 			this.seriesIndex = nSeries;
 			this.pointIndex = nPoint;
 			this.hitType = HitType.Point;
@@ -259,7 +259,7 @@ namespace SysaVo.ChartFX
 			double num = this.chart.AxisX.PixelToValue(x) - this.xOffset;
 			double num2 = this.axisY.PixelToValue(y) - this.yOffset;
 			bool flag = false;
-			PointLabelEventArgs pointLabelEventArgs = new PointLabelEventArgs(num2.ToString(this.chart.sh), this.seriesIndex, this.pointIndex, this.axisY);
+			PointLabelEventArgs pointLabelEventArgs = new PointLabelEventArgs(num2.ToString(this.chart.Culture), this.seriesIndex, this.pointIndex, this.axisY);
 			this.chart.OnDataChangedByUser(pointLabelEventArgs);
 			// A handler that sets isHandled stops the value from being written; the tooltip and
 			// repaint are then skipped unless the X value was written.
@@ -270,7 +270,7 @@ namespace SysaVo.ChartFX
 			}
 			if (this.displayInfo.m_bUseXData)
 			{
-				pointLabelEventArgs = new PointLabelEventArgs(num.ToString(this.chart.sh), this.seriesIndex, this.pointIndex, this.chart.AxisX);
+				pointLabelEventArgs = new PointLabelEventArgs(num.ToString(this.chart.Culture), this.seriesIndex, this.pointIndex, this.chart.AxisX);
 				this.chart.OnDataChangedByUser(pointLabelEventArgs);
 				if (!pointLabelEventArgs.isHandled)
 				{
@@ -287,7 +287,7 @@ namespace SysaVo.ChartFX
 				string text;
 				if (this.displayInfo.m_bUseXData)
 				{
-					CultureInfo sh = this.chart.sh;
+					CultureInfo sh = this.chart.Culture;
 					object[] args = new object[2]
 					{
 						this.chart.AxisX.SelectValueFormat(true).FormatNumber(num),

@@ -807,7 +807,7 @@ namespace SysaVo.ChartFX {
 		}
 		internal static void FillFormattedCombo(ComboBox c, Chart e, String f, int g) {
 			int i;
-			CultureInfo j = e.sh;
+			CultureInfo j = e.Culture;
 
 			for (i = 0; i < g; i++) 
 				c.Items.Add(e.EF(String.Format(j, f, i)));

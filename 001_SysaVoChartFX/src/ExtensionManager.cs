@@ -190,7 +190,7 @@ namespace SysaVo.ChartFX
 								pExtension.Attach( container );
 						}
 						if ( ownerChart != null )
-							DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.sm );
+							DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.m_rDisplay );
 						return nGallery;
 					}
 				}
@@ -220,7 +220,7 @@ namespace SysaVo.ChartFX
 					pExtension.Attach( container );
 			}
 			if ( ownerChart != null )
-				DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.sm );
+				DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.m_rDisplay );
 			// Returns 0 except when a gallery replaces another, which returns the first gallery
 			// number it occupies.
 			return 0;
@@ -244,7 +244,7 @@ namespace SysaVo.ChartFX
 			int n = (int)extmapIndex;
 			if ( hash[n] == null )
 				return false;
-			String methodName = methodEnum.ToString( ownerChart.sh );
+			String methodName = methodEnum.ToString( ownerChart.Culture );
 			MethodInfo method;
 			Object target;
 			bool bHandled;
@@ -256,7 +256,7 @@ namespace SysaVo.ChartFX
 				{
 					// Each hook returns a bool; the first that returns true stops the loop and the
 					// call is reported handled.
-					bHandled = (bool)method.Invoke( target, BindingFlags.Default, null, parameters, ownerChart.sh );
+					bHandled = (bool)method.Invoke( target, BindingFlags.Default, null, parameters, ownerChart.Culture );
 					if ( bHandled )
 						return true;
 				}
@@ -276,7 +276,7 @@ namespace SysaVo.ChartFX
 				if ( pExtension != null )
 				{
 					if ( ownerChart != null )
-						DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.sm );
+						DrawHelpers.SetDisplayInfoRecursive( obj, ownerChart.m_rDisplay );
 					pExtension.Attach( chart );
 				}
 				IGalleryType pGallery = obj as IGalleryType;

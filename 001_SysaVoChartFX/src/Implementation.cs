@@ -207,7 +207,7 @@ namespace SysaVo.ChartFX
 				if (add)
 					control.tk.PostAdd(bar);
 			}
-			control.sm.NotifySetProp(SetPropFlag.IsLayoutDirty);
+			control.m_rDisplay.NotifySetProp(SetPropFlag.IsLayoutDirty);
 			return bar;
 		}
 

@@ -110,7 +110,7 @@ namespace SysaVo.ChartFX
 			{
 				// With no culture of its own, the chart's culture is used; this needs an owner.
 				if ( ci == null )
-					return owner.Chart.afc.sh;
+					return owner.Chart.OwnerChart.Culture;
 				else
 					return ci;
 			}

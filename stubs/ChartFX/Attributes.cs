@@ -126,12 +126,4 @@ namespace SysaVo.ChartFX
 			return List.IndexOf(item);
 		}
 	}
-
-	internal sealed partial class ChartDisplayInfo
-	{
-		internal Chart afc
-		{
-			get { return OwnerChart; }
-		}
-	}
 }

@@ -18,7 +18,7 @@ namespace SysaVo.ChartFX
 		internal static ResourceSet sk;
 		internal static ColorPalette to;
 
-		internal ChartDisplayInfo sm;
+		internal ChartDisplayInfo m_rDisplay;
 		internal ChartSeriesSet ss;
 		internal ChartData data;
 		internal Axis axisX;
@@ -31,24 +31,23 @@ namespace SysaVo.ChartFX
 		private readonly SeriesAttributesList seriesList;
 		private IBorderAdornment borderObject;
 		private Color insideColor = Color.White;
-		internal CultureInfo sh;
 		internal CultureInfo cultureInfo;
 
 		public Chart()
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
-			sm = new ChartDisplayInfo(this);
+			m_rDisplay = new ChartDisplayInfo(this);
 			styleGeneric = styleChart = new ChartStyleInfo();
 			ss = new ChartSeriesSet(this);
 			axisX = new Axis(false);
 			axisY = new Axis(true);
-			axes = new AxisCollection(sm, axisX, axisY);
+			axes = new AxisCollection(m_rDisplay, axisX, axisY);
 			data = new ChartData(this);
 			points = new PointAttributesList(this);
-			serLeg = new LabelList(sm);
-			serKey = new LabelList(sm);
+			serLeg = new LabelList(m_rDisplay);
+			serKey = new LabelList(m_rDisplay);
 			seriesList = new SeriesAttributesList(this);
-			sh = cultureInfo = CultureInfo.CurrentCulture;
+			cultureInfo = CultureInfo.CurrentCulture;
 			NSeries = 1;
 		}
 
@@ -58,14 +57,12 @@ namespace SysaVo.ChartFX
 		internal AxisCollection m_rgAxisX { get { return axes; } }
 		internal AxisCollection Axes { get { return axes; } }
 		internal AxisCollection m_pAxes { get { return axes; } }
-		internal ChartDisplayInfo scaleInfo { get { return sm; } }
-		internal ChartDisplayInfo m_rDisplay { get { return sm; } }
+		internal ChartDisplayInfo scaleInfo { get { return m_rDisplay; } }
 		internal Chart Borders { get { return this; } }
-		internal Font td { get { return Font; } }
 		internal Font currentFont { get { return Font; } }
-		internal CultureInfo Culture { get { return sh; } }
-		internal CultureInfo CurrentCulture { get { return sh; } }
-		internal CultureInfo ReferentialCulture { get { return sh; } }
+		internal CultureInfo Culture { get { return cultureInfo; } }
+		internal CultureInfo CurrentCulture { get { return cultureInfo; } }
+		internal CultureInfo ReferentialCulture { get { return cultureInfo; } }
 		internal Color backgroundColor { get { return BackColor; } }
 		internal ChartStyleInfo m_SeriesColors { get { return styleGeneric; } }
 
