@@ -640,7 +640,7 @@ namespace SysaVo.ChartFX
 
 		public void FitNewValue(int nSeries, int nPoint, bool bYAxis, double dValue)
 		{
-			Axis axis = bYAxis ? OwnerChart.E7(null, nSeries) : OwnerChart.AxisX;
+			Axis axis = bYAxis ? OwnerChart.GetAxis(null, nSeries) : OwnerChart.AxisX;
 			axis.ExpandScale(dValue);
 		}
 
@@ -754,12 +754,12 @@ namespace SysaVo.ChartFX
 				double maxSum = 0.0;
 				for (int j = 0; j < seriesCount; j++)
 				{
-					if (!OwnerChart.E6(j, (MultiFlag)4194304).Visible)
+					if (!OwnerChart.GetSerieAttributes(j, (MultiFlag)4194304).Visible)
 					{
 						continue;
 					}
 					int dataIndex = GetDataIndex(j, i);
-					Axis axis = OwnerChart.E7(null, j);
+					Axis axis = OwnerChart.GetAxis(null, j);
 					double num11 = values[dataIndex];
 					if (IsHidden(num11))
 					{
@@ -767,7 +767,7 @@ namespace SysaVo.ChartFX
 					}
 					// Stacked series accumulate positives and negatives separately, so the axis
 					// covers both stack extents; unstacked ones use their own value.
-					if (OwnerChart.E6(j, (MultiFlag)262144).Stacked)
+					if (OwnerChart.GetSerieAttributes(j, (MultiFlag)262144).Stacked)
 					{
 						if (num11 >= 0.0)
 						{
@@ -870,7 +870,7 @@ namespace SysaVo.ChartFX
 					object dataSource = OwnerChart.DataSource;
 					OwnerChart.DataSource = new TextProvider(TextData);
 					OwnerChart.DataSource = dataSource;
-					if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.E4(null, (MultiFlag)262144))
+					if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
 					{
 						RecalcScaleRange();
 					}
@@ -933,7 +933,7 @@ namespace SysaVo.ChartFX
 			double num6 = num5 / 2.0;
 			RandomGroup[] array = null;
 			double[] array2 = null;
-			if (!OwnerChart.E4(null, (MultiFlag)1048576))
+			if (!OwnerChart.IsMulti(null, (MultiFlag)1048576))
 			{
 				ChartSeriesSet ss = OwnerChart.ss;
 				IGalleryDesign galleryDesign = (IGalleryDesign)ss.m_pGalleryType.GetAttr(ss.m_nGalleryIndex, (GalleryAttribute)1, 0, null);
@@ -1046,7 +1046,7 @@ namespace SysaVo.ChartFX
 					OwnerChart.AxisY.Max = savedMax;
 				}
 			}
-			else if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.E4(null, (MultiFlag)262144))
+			else if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
 			{
 				RecalcScaleRange();
 			}

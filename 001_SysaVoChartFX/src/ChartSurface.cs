@@ -193,7 +193,7 @@ namespace SysaVo.ChartFX
 						int nSer = 0;
 						while (nSer < nSeries)
 						{
-							SeriesAttributes sa = Owner.E5(cv, nSer, MultiFlag.Series);
+							SeriesAttributes sa = Owner.GetSerieAttributes(cv, nSer, MultiFlag.Series);
 							if ((sa.TypeMask&ChartType.Vector) != 0)
 							{
 								nSer += sa.GetRequiredSeriesCount();

@@ -1062,9 +1062,9 @@ namespace SysaVo.ChartFX {
 
 				 // Skips hidden series so the label index follows the same visible series that
 				 // ToDataIndex counts.
-				 if (!showHiddenSeries && !transposed && chart.E4(null, MultiFlag.VisibleIndex)) {
+				 if (!showHiddenSeries && !transposed && chart.IsMulti(null, MultiFlag.VisibleIndex)) {
 					// device y is chart x
-					while (!chart.E5(null, index, MultiFlag.VisibleIndex).Visible)
+					while (!chart.GetSerieAttributes(null, index, MultiFlag.VisibleIndex).Visible)
 					   ++index;
 				 }
 
@@ -1167,8 +1167,8 @@ namespace SysaVo.ChartFX {
 			  for (int column = firstColumn; column < lastColumn; column++) { // column
 				 cell.Width = dataRect.X + DrawHelpers.MultiplyDivide(column - firstColumn + 1, dataWidth, visibleColumns) - cell.X;
 
-				 if (!showHiddenSeries && transposed && chart.E4(null, MultiFlag.VisibleIndex)) {
-					while (!chart.E5(null, index, MultiFlag.VisibleIndex).Visible)
+				 if (!showHiddenSeries && transposed && chart.IsMulti(null, MultiFlag.VisibleIndex)) {
+					while (!chart.GetSerieAttributes(null, index, MultiFlag.VisibleIndex).Visible)
 					   ++index;
 				 }
 
@@ -1254,10 +1254,10 @@ namespace SysaVo.ChartFX {
 					if (cell.X > clip.Right)
 					   break;
 
-					if (!showHiddenSeries && transposed && chart.E4(null, MultiFlag.VisibleIndex)) {
+					if (!showHiddenSeries && transposed && chart.IsMulti(null, MultiFlag.VisibleIndex)) {
 					   // Advances the column's data index past hidden series, in steps of two when
 					   // X and Y values are paired.
-					   for (int step = showXValues ? 2 : 1; !chart.E5(null, columnIndex / step, MultiFlag.VisibleIndex).Visible; columnIndex += step);
+					   for (int step = showXValues ? 2 : 1; !chart.GetSerieAttributes(null, columnIndex / step, MultiFlag.VisibleIndex).Visible; columnIndex += step);
 					}
 
 					cell.Y = dataRect.Y;
@@ -1274,8 +1274,8 @@ namespace SysaVo.ChartFX {
 						  if (cell.Y > clip.Bottom)
 							 break;
 
-						  if (!showHiddenSeries && !transposed && chart.E4(null, MultiFlag.VisibleIndex)) {
-							 for (int step = showXValues ? 2 : 1; !chart.E5(null, rowIndex / step, MultiFlag.VisibleIndex).Visible; rowIndex += step) ;
+						  if (!showHiddenSeries && !transposed && chart.IsMulti(null, MultiFlag.VisibleIndex)) {
+							 for (int step = showXValues ? 2 : 1; !chart.GetSerieAttributes(null, rowIndex / step, MultiFlag.VisibleIndex).Visible; rowIndex += step) ;
 						  }
 
 						  Axis axis; double value = GetValue(rowIndex, columnIndex, out axis, false);
@@ -1345,7 +1345,7 @@ namespace SysaVo.ChartFX {
 				 return index;
 			  }
 
-			  if (showHiddenSeries || !ChartHost.OwnerChart.E4(null, MultiFlag.VisibleIndex)) {
+			  if (showHiddenSeries || !ChartHost.OwnerChart.IsMulti(null, MultiFlag.VisibleIndex)) {
 				 return index;
 			  }
 
@@ -1355,7 +1355,7 @@ namespace SysaVo.ChartFX {
 			  for (; counted <= index; ) {
 				 ++series;
 
-				 if (ChartHost.OwnerChart.E5(null, series, MultiFlag.VisibleIndex).Visible) {
+				 if (ChartHost.OwnerChart.GetSerieAttributes(null, series, MultiFlag.VisibleIndex).Visible) {
 					counted += step;
 				 }
 			  }
@@ -1486,7 +1486,7 @@ namespace SysaVo.ChartFX {
 			  }
 
 			  // Y values are formatted with the axis assigned to their series.
-			  axis = ChartHost.OwnerChart.Axes[(int)ChartHost.OwnerChart.E5(null, series, MultiFlag.YAxis).YAxis];
+			  axis = ChartHost.OwnerChart.Axes[(int)ChartHost.OwnerChart.GetSerieAttributes(null, series, MultiFlag.YAxis).YAxis];
 			  return ((IDataArray)Data.values)[series, point];
 		   }
 

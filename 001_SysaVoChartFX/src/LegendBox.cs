@@ -80,7 +80,7 @@ namespace SysaVo.ChartFX
 		{
 			// A series hidden through per-series visibility gets no row, and when bit 2 of the
 			// flags is set an empty label is skipped as well.
-			return !valuesMode && pms.IsMulti(MultiFlag.Visibility) && !W4.OwnerChart.E6(item, MultiFlag.Visibility).Visible || 
+			return !valuesMode && pms.IsMulti(MultiFlag.Visibility) && !W4.OwnerChart.GetSerieAttributes(item, MultiFlag.Visibility).Visible || 
 				   ((int)VV & 2) != 0 && text.Length == 0;
 		}
 
@@ -148,7 +148,7 @@ namespace SysaVo.ChartFX
 			else
 				visibleItems = cntItems;
 
-			if (!valuesMode && W4.OwnerChart.E4(null, MultiFlag.Visibility))
+			if (!valuesMode && W4.OwnerChart.IsMulti(null, MultiFlag.Visibility))
 				visibleItems = Math.Min(visibleItems, W4.m_nVisibleSeries);
 
 			return cntItems;
@@ -556,7 +556,7 @@ namespace SysaVo.ChartFX
 
 			nCnt = (int)Math.Ceiling((my.BaseMax - my.BaseMin) / dInterval);
 
-			sa = W4.OwnerChart.E6(0, MultiFlag.SeriesColor | MultiFlag.SeriesColorSet);
+			sa = W4.OwnerChart.GetSerieAttributes(0, MultiFlag.SeriesColor | MultiFlag.SeriesColorSet);
 			cStart = sa.Color;
 			cEnd = sa.AlternateColor;
 			if (cEnd == Color.Empty)

@@ -216,44 +216,35 @@ namespace SysaVo.ChartFX
 		}
 
 		/// <summary>The series attributes 001 asks for, by series index.</summary>
-		internal SeriesAttributes E6(int nSeries, MultiFlag flags)
+		internal SeriesAttributes GetSerieAttributes(int nSeries, MultiFlag flags)
 		{
 			return GetSeries(Math.Max(nSeries, 0));
 		}
 
-		internal SeriesAttributes E5(PaintMarkBase pms, int nSeries, MultiFlag flags)
-		{
-			return E6(nSeries, flags);
-		}
-
 		internal SeriesAttributes GetLocAttr(PaintMarkBase pms, int nSeries, MultiFlag flags)
 		{
-			return E6(nSeries, flags);
+			return GetSerieAttributes(nSeries, flags);
 		}
 
 		internal SeriesAttributes GetSerieAttributes(PaintMarkBase pms, int nSeries, MultiFlag flags)
 		{
-			return E6(nSeries, flags);
+			return GetSerieAttributes(nSeries, flags);
 		}
 
 		/// <summary>The value axis of a series.</summary>
-		internal Axis E7(PaintMarkBase pms, int nSeries)
+		internal Axis GetAxis(PaintMarkBase pms, int nSeries)
 		{
 			object y = nSeries >= 0 && nSeries < series.Length ? series[nSeries].GetAttribute(AttributeCode.YAxis) : null;
 			return y == null ? axisY : axes[(short)y];
 		}
 
-		internal Axis GetAxis(PaintMarkBase pms, int nSeries)
-		{
-			return E7(pms, nSeries);
-		}
-
 		internal IAxisBase GetMultiAxis(PaintMarkBase pms, int nSeries)
 		{
-			return E7(pms, nSeries);
+			return GetAxis(pms, nSeries);
 		}
 
-		internal bool E4(PaintMarkBase pms, MultiFlag flags)
+		/// <summary>Whether the series differ in the attributes that flags names; this stand-in always answers no.</summary>
+		internal bool IsMulti(PaintMarkBase pms, MultiFlag flags)
 		{
 			return false;
 		}

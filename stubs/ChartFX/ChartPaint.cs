@@ -232,7 +232,7 @@ namespace SysaVo.ChartFX
 				return;
 			double minX, maxX, minY, maxY;
 			GetAxisRange(axisX, out minX, out maxX);
-			GetAxisRange(E7(null, s), out minY, out maxY);
+			GetAxisRange(GetAxis(null, s), out minY, out maxY);
 			int depth = chart3D && cluster ? ClusterDepth * s : 0;
 			plot.Offset(depth, -depth);
 			g.SetClip(Rectangle.Inflate(plot, 1, 1));
