@@ -227,7 +227,7 @@ internal partial class ChartCommandController
 	internal void ImportChart()
 	{
 		OpenFileDialog openFileDialog = new OpenFileDialog();
-		openFileDialog.Filter = this.chart.EF("ImportFilter");
+		openFileDialog.Filter = this.chart.GetString("ImportFilter");
 		if (openFileDialog.ShowDialog() == DialogResult.OK)
 		{
 			FileFormat[] array = new FileFormat[3]
@@ -247,7 +247,7 @@ internal partial class ChartCommandController
 	internal void ExportChart()
 	{
 		SaveFileDialog saveFileDialog = new SaveFileDialog();
-		saveFileDialog.Filter = this.chart.EF("ExportFilter");
+		saveFileDialog.Filter = this.chart.GetString("ExportFilter");
 		if (saveFileDialog.ShowDialog() == DialogResult.OK)
 		{
 			FileFormat[] array = new FileFormat[5]
@@ -318,7 +318,7 @@ internal partial class ChartCommandController
 
 	internal void ShowPermissionError(Exception exception)
 	{
-		MessageBox.Show(this.chart.ta, this.chart.EF("NoPermission"), null, MessageBoxButtons.OK, MessageBoxIcon.Hand);
+		MessageBox.Show(this.chart.ta, this.chart.GetString("NoPermission"), null, MessageBoxButtons.OK, MessageBoxIcon.Hand);
 	}
 
 	internal void DrawColorSwatch(DrawItemCmdEventArgs e, CommandID commandID)

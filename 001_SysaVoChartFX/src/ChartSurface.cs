@@ -639,9 +639,9 @@ namespace SysaVo.ChartFX
 		{
 			ChartTabPage[] pages = new ChartTabPage[3];
 			Owner.EE();
-			pages[0]      = new SysaVo.ChartFX.UI.ah(Owner.ED("UI.GeneralPage", typeof(PropertyFrame)));
-			pages[1]      = new SysaVo.ChartFX.UI.ar(Owner.ED("UI.SeriesPage", typeof(PropertyFrame)));
-			pages[2]      = new SysaVo.ChartFX.UI.ag(Owner.ED("UI.AxisPage", typeof(PropertyFrame)));
+			pages[0]      = new SysaVo.ChartFX.UI.ah(Owner.GetResourceSet("UI.GeneralPage", typeof(PropertyFrame)));
+			pages[1]      = new SysaVo.ChartFX.UI.ar(Owner.GetResourceSet("UI.SeriesPage", typeof(PropertyFrame)));
+			pages[2]      = new SysaVo.ChartFX.UI.ag(Owner.GetResourceSet("UI.AxisPage", typeof(PropertyFrame)));
 			return pages;
 		}
 

@@ -200,7 +200,7 @@ namespace SysaVo.ChartFX
 				break;
 			}
 			case CommandID.Properties:
-				PropertyDialogs.lz(this.chart.ta, this.chart, this, this.chart.ED("UI.PropertyFrame", typeof(PropertyFrame)), 1);
+				PropertyDialogs.lz(this.chart.ta, this.chart, this, this.chart.GetResourceSet("UI.PropertyFrame", typeof(PropertyFrame)), 1);
 				break;
 			default:
 				// Commands not handled here are passed on for other handlers.

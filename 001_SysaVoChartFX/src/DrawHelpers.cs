@@ -290,7 +290,7 @@ namespace SysaVo.ChartFX {
 			return date.ToOADate();
 		}
 		internal static object LoadResource(String c, bool e) {
-			return DrawHelpers.GetResourceObject(Chart.sk, c, e);
+			return DrawHelpers.GetResourceObject(Chart.resourceSet, c, e);
 		}
 		internal static object GetResourceObject(ResourceSet c, String e, bool f) {
 			Object g = c.GetObject(e, true);
@@ -810,7 +810,7 @@ namespace SysaVo.ChartFX {
 			CultureInfo j = e.Culture;
 
 			for (i = 0; i < g; i++) 
-				c.Items.Add(e.EF(String.Format(j, f, i)));
+				c.Items.Add(e.GetString(String.Format(j, f, i)));
 			c.MaxDropDownItems = g;
 		}
 		internal static void SerializeCulture(IPersistBase persist, bool storing, ref CultureInfo culture) {

@@ -241,7 +241,7 @@ namespace SysaVo.ChartFX
 
 			InitCommandUI();
 
-			ResourceSet resSet = ctlChart.ED("Tools.Commands", null);
+			ResourceSet resSet = ctlChart.GetResourceSet("Tools.Commands", null);
 
 			if (ctlChart.tl == null)
 				ctlChart.tl = new CommandBar();

@@ -39,7 +39,7 @@ namespace SysaVo.ChartFX
 
 		protected override string LabelMask 
 		{
-			get {return W4.OwnerChart.EF(valuesMode ? "LegMask.Values" : "LegMask.Series");}
+			get {return W4.OwnerChart.GetString(valuesMode ? "LegMask.Values" : "LegMask.Series");}
 		}
 
 		protected override bool DrawMarkers

@@ -15,7 +15,7 @@ namespace SysaVo.ChartFX
 {
 	public partial class Chart : Control, IAdornmentHost, SysaVo.ChartFX.Extensions.IContainerX
 	{
-		internal static ResourceSet sk;
+		internal static ResourceSet resourceSet;
 		internal static ColorPalette to;
 
 		internal ChartDisplayInfo m_rDisplay;
@@ -345,19 +345,14 @@ namespace SysaVo.ChartFX
 			return key;
 		}
 
-		internal string EF(string key)
-		{
-			return key;
-		}
-
 		internal string ExternLocalizeString(string text)
 		{
 			return text;
 		}
 
-		internal ResourceSet ED(string name, Type type)
+		internal ResourceSet GetResourceSet(string name, Type type)
 		{
-			return sk;
+			return resourceSet;
 		}
 
 		/// <summary>Saves or loads the series values as text, one series a line.</summary>
