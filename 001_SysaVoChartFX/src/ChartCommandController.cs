@@ -54,7 +54,7 @@ internal partial class ChartCommandController
 		// logarithmic. For example, AxisXGridlines + 2 is the "visible" command for the X axis.
 		Command commandFromPos = cmdBar.GetCommandFromPos((int)(commandID - 29440));
 		commandFromPos.Checked = axis.ShowGridlines;
-		commandFromPos.Enabled = this.chart.E2(ChartStyle.AxisGridlines);
+		commandFromPos.Enabled = this.chart.HasStyle(ChartStyle.AxisGridlines);
 		commandID++;
 		commandFromPos = cmdBar.GetCommandFromPos((int)(commandID - 29440));
 		commandFromPos.Checked = axis.Interlaced;
@@ -113,17 +113,17 @@ internal partial class ChartCommandController
 		if ((setPropFlag & SetPropFlag.EnableFlags) != 0)
 		{
 			Command commandFromPos = cmdBar.GetCommandFromPos(28);
-			commandFromPos.Enabled = this.chart.E2(ChartStyle.ToolBar);
-			bool enabled = this.chart.E2(ChartStyle.AxesX);
+			commandFromPos.Enabled = this.chart.HasStyle(ChartStyle.ToolBar);
+			bool enabled = this.chart.HasStyle(ChartStyle.AxesX);
 			commandFromPos = cmdBar.GetCommandFromPos(0);
 			commandFromPos.Enabled = enabled;
-			enabled = this.chart.E2(ChartStyle.AxesY);
+			enabled = this.chart.HasStyle(ChartStyle.AxesY);
 			commandFromPos = cmdBar.GetCommandFromPos(1);
 			commandFromPos.Enabled = enabled;
-			enabled = this.chart.E2(ChartStyle.Legend);
+			enabled = this.chart.HasStyle(ChartStyle.Legend);
 			commandFromPos = cmdBar.GetCommandFromPos(20);
 			commandFromPos.Enabled = enabled;
-			enabled = this.chart.E2(ChartStyle.Titles);
+			enabled = this.chart.HasStyle(ChartStyle.Titles);
 			commandFromPos = cmdBar.GetCommandFromPos(2);
 			commandFromPos.Enabled = enabled;
 			commandFromPos = cmdBar.GetCommandFromPos(3);
@@ -184,7 +184,7 @@ internal partial class ChartCommandController
 			// exists.
 			commandFromPos.Enabled = (this.pageStream != null);
 			commandFromPos = cmdBar.GetCommandFromPos(10);
-			commandFromPos.Enabled = this.chart.E2(ChartStyle.Data);
+			commandFromPos.Enabled = this.chart.HasStyle(ChartStyle.Data);
 			commandFromPos = cmdBar.GetCommandFromPos(100);
 			((SysaVo.ChartFX.Base.ICommand)commandFromPos).State = CommandState.Checked | CommandState.Enabled;
 			commandFromPos = cmdBar.GetCommandFromPos(101);
@@ -202,10 +202,10 @@ internal partial class ChartCommandController
 		{
 			Command commandFromPos = cmdBar.GetCommandFromPos(5);
 			commandFromPos.Checked = flag;
-			commandFromPos.Enabled = ((this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D) == 0 && this.chart.E2(ChartStyle.View3D));
+			commandFromPos.Enabled = ((this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D) == 0 && this.chart.HasStyle(ChartStyle.View3D));
 			// Command 84 needs a curve type that allows 3D rotation. Commands 83 and 82 also need
 			// View3D to be on.
-			bool flag5 = flag && this.chart.E2(ChartStyle.Rotated3D) && (this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D3D) == 0;
+			bool flag5 = flag && this.chart.HasStyle(ChartStyle.Rotated3D) && (this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D3D) == 0;
 			commandFromPos = cmdBar.GetCommandFromPos(84);
 			commandFromPos.Enabled = flag5;
 			commandFromPos.Checked = this.chart.View3D;

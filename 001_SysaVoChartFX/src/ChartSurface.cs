@@ -1017,7 +1017,7 @@ namespace SysaVo.ChartFX
 		int IUIObject.GetCommandMenu(object sender, int x, int y)
 		{
 			ICommandBar commands = Plot.OwnerChart.Commands ;
-			commands.GetCommandFromPos((int) ToolId.PrintPreview).Enabled = Owner.E2(ChartStyle.ShowZoomMenu) ;
+			commands.GetCommandFromPos((int) ToolId.PrintPreview).Enabled = Owner.HasStyle(ChartStyle.ShowZoomMenu) ;
 			// 37 is the command menu id that the surface shows for its own context menu.
 			return 37;
 		}

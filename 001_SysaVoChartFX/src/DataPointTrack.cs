@@ -159,7 +159,7 @@ namespace SysaVo.ChartFX
 		public int GetCommandMenu(object objControl, int x, int y)
 		{
 			ICommandBar commands = this.displayInfo.OwnerChart.Commands;
-			commands.GetCommandFromPos(30).Enabled = this.chart.E2(ChartStyle.ChartWithMaps);
+			commands.GetCommandFromPos(30).Enabled = this.chart.HasStyle(ChartStyle.ChartWithMaps);
 			// Enables command 30 only for charts with ChartStyle.ChartWithMaps; 36 is returned as
 			// the menu to show.
 			return 36;

@@ -264,7 +264,7 @@ namespace SysaVo.ChartFX
 			return (m_nChartType & type) != 0;
 		}
 
-		internal bool E2(ChartStyle style)
+		internal bool HasStyle(ChartStyle style)
 		{
 			return (m_nStyle & style) != 0;
 		}
