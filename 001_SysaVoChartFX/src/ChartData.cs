@@ -346,7 +346,7 @@ namespace SysaVo.ChartFX
 					dataFlags = (dataFlags | TextFlags.PointsChanged);
 				}
 			}
-			OwnerChart.E8(dataFlags);
+			OwnerChart.OnDataChanged(dataFlags);
 		}
 
 		public void CloseData(ChannelFlags wChannel)
@@ -380,7 +380,7 @@ namespace SysaVo.ChartFX
 					// actually written.
 					Resize(seriesCount, maxPoint);
 				}
-				OwnerChart.E8(oldFlags);
+				OwnerChart.OnDataChanged(oldFlags);
 				ConvertData(wChannel);
 				scroll = true;
 				break;

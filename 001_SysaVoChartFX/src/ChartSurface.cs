@@ -106,7 +106,7 @@ namespace SysaVo.ChartFX
 			IGraphicsEx        gx = new GraphicsEx(e.Graphics);
 			PaintBar           pb = Owner.tk.fs(gx, ref r, PaintBar.Background|PaintBar.Border|PaintBar.Adorn);
 			Plot.ResizeIfNeeded(gx, false, ref r, 0);			
-			Owner.DR(pb, gx, ref r);
+			Owner.PaintChart(pb, gx, ref r);
 
 			if (zoomOverlay != null)
 			{				

@@ -210,7 +210,8 @@ namespace SysaVo.ChartFX
 			OnSetProp(SetPropFlag.Scale);
 		}
 
-		internal void E8(TextFlags flags)
+		/// <summary>ChartData calls this when it has opened or closed data; flags tell what changed.</summary>
+		internal void OnDataChanged(TextFlags flags)
 		{
 			OnSetProp(SetPropFlag.Data);
 		}

@@ -39,7 +39,7 @@ namespace SysaVo.ChartFX
 			PaintChart(gx.Graphics, bounds);
 		}
 
-		internal void DR(PaintBar what, IGraphicsEx gx, ref Rectangle bounds)
+		internal void PaintChart(PaintBar what, IGraphicsEx gx, ref Rectangle bounds)
 		{
 			PaintChart(gx.Graphics, bounds);
 		}
