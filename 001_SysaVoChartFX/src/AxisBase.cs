@@ -149,8 +149,8 @@ namespace SysaVo.ChartFX
                 if (!b)
                 {
                     // Read-back label lists take their X-data mode from this axis.
-                    if (this.Labels != null) this.Labels.ads = this.UsesXDataLabels();
-                    if (this.KeyLabels != null) this.KeyLabels.ads = this.UsesXDataLabels();
+                    if (this.Labels != null) this.Labels.usesXData = this.UsesXDataLabels();
+                    if (this.KeyLabels != null) this.KeyLabels.usesXData = this.UsesXDataLabels();
                 }
 			}
 
@@ -967,7 +967,7 @@ namespace SysaVo.ChartFX
                     ll = this.Labels;
             }
             if ( ll == null )
-                ll = LabelList.HY();
+                ll = LabelList.GetEmpty();
             iCount = ll.Count;
             return ll;
         }

@@ -1592,10 +1592,10 @@ namespace SysaVo.ChartFX {
 			  headerLabels = chart.AxisX.KeyLabels != null && chart.AxisX.KeyLabels.Count != 0 ? chart.AxisX.KeyLabels : chart.AxisX.Labels;
 
 			  if (rowLabels == null)
-				 rowLabels = LabelList.HY();
+				 rowLabels = LabelList.GetEmpty();
 
 			  if (headerLabels == null)
-				 headerLabels = LabelList.HY();
+				 headerLabels = LabelList.GetEmpty();
 
 			  rowCount = series;
 

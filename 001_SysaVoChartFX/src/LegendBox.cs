@@ -124,9 +124,9 @@ namespace SysaVo.ChartFX
 			// A missing label source is replaced with an empty list so later Count and indexer
 			// calls never meet null.
 			if (W1 == null)
-				W1 = LabelList.HY();
+				W1 = LabelList.GetEmpty();
 			if (W2 == null)
-				W2 = LabelList.HY();
+				W2 = LabelList.GetEmpty();
 		}
 
 		protected override int GetNumItems(out int visibleItems)
@@ -144,7 +144,7 @@ namespace SysaVo.ChartFX
 				cntItems = W4.OwnerChart.data.xb;
 
 			if (((int)VV & (int)LegendBoxFlag.HideEmpty) != 0)
-				visibleItems = Math.Min(cntItems, W1.akz);
+				visibleItems = Math.Min(cntItems, W1.UsedCount);
 			else
 				visibleItems = cntItems;
 

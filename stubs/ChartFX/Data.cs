@@ -116,7 +116,7 @@ namespace SysaVo.ChartFX
 		private static readonly LabelList empty = new LabelList(null, false);
 		private readonly List<string> items = new List<string>();
 		internal ChartDisplayInfo display;
-		internal bool ads;
+		internal bool usesXData;
 		internal int startIndex;
 
 		internal LabelList(ChartDisplayInfo display)
@@ -127,11 +127,11 @@ namespace SysaVo.ChartFX
 		internal LabelList(ChartDisplayInfo display, bool usesXData)
 		{
 			this.display = display;
-			ads = usesXData;
+			this.usesXData = usesXData;
 		}
 
 		/// <summary>An empty list, for callers that have none.</summary>
-		internal static LabelList HY()
+		internal static LabelList GetEmpty()
 		{
 			return empty;
 		}
@@ -155,7 +155,7 @@ namespace SysaVo.ChartFX
 		}
 
 		/// <summary>The number of labels up to the last one set.</summary>
-		internal int akz
+		internal int UsedCount
 		{
 			get
 			{
