@@ -92,7 +92,7 @@ internal partial class ChartCommandController
 		if ((setPropFlag & SetPropFlag.Gallery) != 0)
 		{
 			Command command;
-			Gallery mGallery = this.chart.ss.m_nGallery;
+			Gallery mGallery = this.chart.globalAttributes.m_nGallery;
 			// Galleries up to Pyramid2D have fixed gallery commands. Later ones are looked up by
 			// ID, and -1 means the bar has no such command, so nothing is checked.
 			if (mGallery <= Gallery.Pyramid2D)
@@ -101,7 +101,7 @@ internal partial class ChartCommandController
 			}
 			else
 			{
-				int commandPosFromID = cmdBar.GetCommandPosFromID((int)this.chart.ss.m_nGallery);
+				int commandPosFromID = cmdBar.GetCommandPosFromID((int)this.chart.globalAttributes.m_nGallery);
 				command = ((commandPosFromID != -1) ? cmdBar.GetCommandFromPos(commandPosFromID) : null);
 			}
 			if (command != null)
@@ -109,7 +109,7 @@ internal partial class ChartCommandController
 				command.Checked = true;
 			}
 		}
-		bool flag = this.chart.ss.IsType(ChartType.Curve);
+		bool flag = this.chart.globalAttributes.IsType(ChartType.Curve);
 		if ((setPropFlag & SetPropFlag.EnableFlags) != 0)
 		{
 			Command commandFromPos = cmdBar.GetCommandFromPos(28);
@@ -131,23 +131,23 @@ internal partial class ChartCommandController
 			commandFromPos = cmdBar.GetCommandFromPos(107);
 			commandFromPos.Enabled = enabled;
 			commandFromPos = cmdBar.GetCommandFromPos(7);
-			commandFromPos.Checked = this.chart.ss.IsType(ChartType.Point);
-			commandFromPos.Enabled = ((this.chart.ss.m_dwTypeProp & ChartTypePropFlags.LineX) == 0);
+			commandFromPos.Checked = this.chart.globalAttributes.IsType(ChartType.Point);
+			commandFromPos.Enabled = ((this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.LineX) == 0);
 			// Radio groups: the base position plus the current enum value selects the item to
 			// check. The group items must keep the enum's order.
 			commandFromPos = cmdBar.GetCommandFromPos(64 + (int)this.chart.Stacked);
 			commandFromPos.Checked = true;
 			commandFromPos = cmdBar.GetCommandFromPos(67 + (int)this.chart.ru);
 			commandFromPos.Checked = true;
-			commandFromPos = cmdBar.GetCommandFromPos(71 + (int)this.chart.ss.m_nScheme);
+			commandFromPos = cmdBar.GetCommandFromPos(71 + (int)this.chart.globalAttributes.m_nScheme);
 			commandFromPos.Checked = true;
 			commandFromPos = cmdBar.GetCommandFromPos(80);
-			commandFromPos.Checked = (this.chart.ss.m_nSmoothFlags != SmoothFlags.None);
+			commandFromPos.Checked = (this.chart.globalAttributes.m_nSmoothFlags != SmoothFlags.None);
 			commandFromPos = cmdBar.GetCommandFromPos(8);
-			commandFromPos.Enabled = ((this.chart.ss.m_dwTypeProp & ChartTypePropFlags.Position) != 0 || (this.chart.ss.m_dwTypeProp & ChartTypePropFlags.Bubble) != 0);
+			commandFromPos.Enabled = ((this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.Position) != 0 || (this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.Bubble) != 0);
 			commandFromPos.Checked = this.chart.rm;
 			commandFromPos = cmdBar.GetCommandFromPos(29);
-			commandFromPos.Checked = this.chart.ss.IsType(ChartType.Rotated);
+			commandFromPos.Checked = this.chart.globalAttributes.IsType(ChartType.Rotated);
 			SetBarClientChecked(cmdBar, this.chart.tm, CommandID.ToolbarSerial);
 			bool flag2 = SetBarClientChecked(cmdBar, this.chart.th, CommandID.ToolbarPoints);
 			bool flag3 = SetBarClientChecked(cmdBar, this.chart.tg, CommandID.ToolbarHorizAxis);
@@ -202,10 +202,10 @@ internal partial class ChartCommandController
 		{
 			Command commandFromPos = cmdBar.GetCommandFromPos(5);
 			commandFromPos.Checked = flag;
-			commandFromPos.Enabled = ((this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D) == 0 && this.chart.HasStyle(ChartStyle.View3D));
+			commandFromPos.Enabled = ((this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.View3D) == 0 && this.chart.HasStyle(ChartStyle.View3D));
 			// Command 84 needs a curve type that allows 3D rotation. Commands 83 and 82 also need
 			// View3D to be on.
-			bool flag5 = flag && this.chart.HasStyle(ChartStyle.Rotated3D) && (this.chart.ss.m_dwTypeProp & ChartTypePropFlags.View3D3D) == 0;
+			bool flag5 = flag && this.chart.HasStyle(ChartStyle.Rotated3D) && (this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.View3D3D) == 0;
 			commandFromPos = cmdBar.GetCommandFromPos(84);
 			commandFromPos.Enabled = flag5;
 			commandFromPos.Checked = this.chart.View3D;
@@ -221,7 +221,7 @@ internal partial class ChartCommandController
 
 	internal bool UseSecondaryLabels()
 	{
-		return (this.chart.ss.m_dwTypeProp & ChartTypePropFlags.TransposeLabels) != 0 || this.chart.ss.IsType(ChartType.Stock);
+		return (this.chart.globalAttributes.m_dwTypeProp & ChartTypePropFlags.TransposeLabels) != 0 || this.chart.globalAttributes.IsType(ChartType.Stock);
 	}
 
 	internal void ImportChart()

@@ -433,7 +433,7 @@ namespace SysaVo.ChartFX
 						int num5 = 0;
 						if (((int)scaleInfo.m_dwTypeProp & 64) != 0)
 						{
-							num5 = OwnerChart.ss.m_nMarkerSize + ((OwnerChart.rv == null) ? 1 : OwnerChart.rv.Width);
+							num5 = OwnerChart.globalAttributes.m_nMarkerSize + ((OwnerChart.rv == null) ? 1 : OwnerChart.rv.Width);
 						}
 						OwnerChart.ta.InvalidateMarker(num4, scaleInfo.m_dwTypeProp, true, adjustScale, num5);
 					}
@@ -694,7 +694,7 @@ namespace SysaVo.ChartFX
 			}
 			else
 			{
-				ChartSeriesSet ss = OwnerChart.ss;
+				ChartSeriesSet ss = OwnerChart.globalAttributes;
 				if (OwnerChart.sz != null)
 				{
 					OwnerChart.sz.InvokeExtensionMethod(ViewMode.Data, (IDataXMethod)0, new object[1] { b });
@@ -737,7 +737,7 @@ namespace SysaVo.ChartFX
 				return;
 			}
 			// Percentage stacking uses a fixed 0..1 or 0..100 range depending on the label format.
-			if (OwnerChart.ss.m_nStacked == (Stacked)2)
+			if (OwnerChart.globalAttributes.m_nStacked == (Stacked)2)
 			{
 				Axis sp2 = OwnerChart.AxisY;
 				sp2.BaseMin = (sp2.ScaleMin = 0.0);
@@ -870,7 +870,7 @@ namespace SysaVo.ChartFX
 					object dataSource = OwnerChart.DataSource;
 					OwnerChart.DataSource = new TextProvider(TextData);
 					OwnerChart.DataSource = dataSource;
-					if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
+					if (OwnerChart.globalAttributes.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
 					{
 						RecalcScaleRange();
 					}
@@ -935,7 +935,7 @@ namespace SysaVo.ChartFX
 			double[] array2 = null;
 			if (!OwnerChart.IsMulti(null, (MultiFlag)1048576))
 			{
-				ChartSeriesSet ss = OwnerChart.ss;
+				ChartSeriesSet ss = OwnerChart.globalAttributes;
 				IGalleryDesign galleryDesign = (IGalleryDesign)ss.m_pGalleryType.GetAttr(ss.m_nGalleryIndex, (GalleryAttribute)1, 0, null);
 				if (galleryDesign != null)
 				{
@@ -1046,7 +1046,7 @@ namespace SysaVo.ChartFX
 					OwnerChart.AxisY.Max = savedMax;
 				}
 			}
-			else if (OwnerChart.ss.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
+			else if (OwnerChart.globalAttributes.m_nStacked != 0 || OwnerChart.IsMulti(null, (MultiFlag)262144))
 			{
 				RecalcScaleRange();
 			}

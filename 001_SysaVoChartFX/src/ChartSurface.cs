@@ -583,7 +583,7 @@ namespace SysaVo.ChartFX
 				// Pens are at least 3 pixels wide so that thin borders are easier to hit. This pen
 				// is created here and disposed after the test. The stock pens and brushes must not
 				// be disposed.
-				cv.m_penBorder = new Pen( Color.Black, Math.Max(3, Owner.ss.m_Border.Width) );
+				cv.m_penBorder = new Pen( Color.Black, Math.Max(3, Owner.globalAttributes.m_Border.Width) );
 				cv.m_brushFill = Brushes.Black;
 				cv.m_penMarker = Pens.Black;
 				cv.m_penMarkerLeft = Pens.Black;
@@ -1137,7 +1137,7 @@ namespace SysaVo.ChartFX
 				{
 					Owner.tj.Invalidate();
 				}
-				if( (Owner.ss.m_dwTypeMask & VisualAndStyleMask.Border3D) != 0
+				if( (Owner.globalAttributes.m_dwTypeMask & VisualAndStyleMask.Border3D) != 0
 					|| Owner.Chart3D || Plot.m_bUseXData ) // do not scroll using the gdi in 3D
 				{
 					Invalidate();
@@ -1212,7 +1212,7 @@ namespace SysaVo.ChartFX
 					int nMarkerSize;
 					if ((Plot.m_dwTypeProp&GalleryProp.OriginalMarkerSize) != 0)
 					{
-						nMarkerSize = Owner.ss.m_nMarkerSize;
+						nMarkerSize = Owner.globalAttributes.m_nMarkerSize;
 					}
 					else
 					{

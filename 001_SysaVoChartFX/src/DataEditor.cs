@@ -697,7 +697,7 @@ namespace SysaVo.ChartFX {
 				 Data.CloseData(ChannelFlags.LEFT);
 				 // Stacked charts rescale after a Y edit because a changed value shifts the
 				 // stacked totals.
-				 if ((int)ChartHost.OwnerChart.ss.m_nStacked != 0)
+				 if ((int)ChartHost.OwnerChart.globalAttributes.m_nStacked != 0)
 					ChartHost.OwnerChart.RecalcScale();
 			  }
 			  else {
@@ -962,7 +962,7 @@ namespace SysaVo.ChartFX {
 			  bool printing = (0 != ((int)paintFlags & (0x2 | 0x20)));
 
 			  IGraphicsEx graphics = info.gx;
-			  DrawHelpers.ApplySmoothing(graphics, (SmoothFlags)((int)ChartHost.OwnerChart.ss.m_nSmoothFlags & 4));
+			  DrawHelpers.ApplySmoothing(graphics, (SmoothFlags)((int)ChartHost.OwnerChart.globalAttributes.m_nSmoothFlags & 4));
 
 			  Rectangle client = info.rClient;
 			  if (layoutDirty)
@@ -1432,7 +1432,7 @@ namespace SysaVo.ChartFX {
 		   /// point, others a series. Marker size is a third of the row height.
 		   /// </summary>
 		   private void DrawMarker(SeriesPainter painter, int index, ref Rectangle rect, int size, int gap) {
-			  if (((int)ChartHost.m_dwTypeProp & 1) != 0 || ChartHost.OwnerChart.ss.IsType(ChartType.PointsAndFigures)) {
+			  if (((int)ChartHost.m_dwTypeProp & 1) != 0 || ChartHost.OwnerChart.globalAttributes.IsType(ChartType.PointsAndFigures)) {
 				 painter.m_nCurVal = index;
 
 				 painter.SelectPoint(0, index);
@@ -1575,7 +1575,7 @@ namespace SysaVo.ChartFX {
 			  rowHeight = fontHeight + (gapY * 2) + 1;
 
 			  if (showMarkers) { // display markers?
-				 bool byPoint = ((int)ChartHost.m_dwTypeProp & 1) != 0 || chart.ss.IsType(ChartType.PointsAndFigures);
+				 bool byPoint = ((int)ChartHost.m_dwTypeProp & 1) != 0 || chart.globalAttributes.IsType(ChartType.PointsAndFigures);
 
 				 if (!byPoint) {
 					rowMarkerWidth = rowHeight + gapX; headerMarkerWidth = 0;

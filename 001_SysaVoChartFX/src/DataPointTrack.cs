@@ -43,7 +43,7 @@ namespace SysaVo.ChartFX
 			this.seriesIndex = nSeries;
 			this.pointIndex = nPoint;
 			this.hitType = HitType.Point;
-			bool flag = this.chart.su != null && !this.chart.ss.HN();
+			bool flag = this.chart.su != null && !this.chart.globalAttributes.HN();
 			// Attribute sources go in priority order: the per-point entry, then the entry with
 			// series -1, then the series entry. The array has four slots, but at most three are
 			// filled, and the rest stay null.
@@ -87,13 +87,13 @@ namespace SysaVo.ChartFX
 			switch (b)
 			{
 			case AttributeCode.URL:
-				return this.chart.ss.m_sURL;
+				return this.chart.globalAttributes.m_sURL;
 			case AttributeCode.Color:
 				// In the mode where HN() is true, colours follow the point index instead of the
 				// series index, as they do in SetAttribute.
-				return this.displayInfo.GetSeriesColor((!this.chart.ss.HN()) ? this.seriesIndex : this.pointIndex);
+				return this.displayInfo.GetSeriesColor((!this.chart.globalAttributes.HN()) ? this.seriesIndex : this.pointIndex);
 			case AttributeCode.Postback:
-				return this.chart.ss.m_bPostback;
+				return this.chart.globalAttributes.m_bPostback;
 			default:
 				return null;
 			}
@@ -121,7 +121,7 @@ namespace SysaVo.ChartFX
 			}
 			if (b == AttributeCode.Color)
 			{
-				if (this.chart.ss.HN())
+				if (this.chart.globalAttributes.HN())
 				{
 					this.chart.Point[this.pointIndex].Color = (Color)d;
 				}

@@ -198,12 +198,12 @@ namespace SysaVo.ChartFX
 					legend.Visible = false;
 				bar = null;
 				// Removing a bar also clears its type from the chart's type mask.
-				control.ss.m_dwTypeMask &= ~type;		
+				control.globalAttributes.m_dwTypeMask &= ~type;		
 			}
 
 			if (visible) 
 			{	
-				control.ss.m_dwTypeMask |= type;
+				control.globalAttributes.m_dwTypeMask |= type;
 				if (add)
 					control.tk.PostAdd(bar);
 			}
@@ -254,8 +254,8 @@ namespace SysaVo.ChartFX
 			ctlChart.tb.UpdateCommandStates(SetPropFlag.GfxCommand | SetPropFlag.Dimensionality |
 				SetPropFlag.Stacking| SetPropFlag.Auto3D | SetPropFlag.VertLayout); 
 
-			if (ctlChart.ss.m_pGalleryTypeEx != null)
-				ctlChart.ss.m_pGalleryTypeEx.InitCommands(ctlChart.ss.m_nGalleryIndex);
+			if (ctlChart.globalAttributes.m_pGalleryTypeEx != null)
+				ctlChart.globalAttributes.m_pGalleryTypeEx.InitCommands(ctlChart.globalAttributes.m_nGalleryIndex);
 
 			return ctlChart.tl;
 		}

@@ -47,7 +47,7 @@ namespace SysaVo.ChartFX
 			// Markers are drawn for series, or for values only when the type property's low bit is
 			// set or the chart is a marker-area type, and in every case only while the Markers
 			// flag is clear.
-			get {return (!valuesMode || ((int)W4.m_dwTypeProp & 1) != 0 || W4.OwnerChart.ss.IsType(ChartType.MarkerArea)) && (VV & LegendBoxFlag.Markers) == 0;}
+			get {return (!valuesMode || ((int)W4.m_dwTypeProp & 1) != 0 || W4.OwnerChart.globalAttributes.IsType(ChartType.MarkerArea)) && (VV & LegendBoxFlag.Markers) == 0;}
 		}
 
 		protected override PaintMarkBase BeginPaint(IGraphicsEx gx)

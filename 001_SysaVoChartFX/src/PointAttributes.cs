@@ -98,7 +98,7 @@ namespace SysaVo.ChartFX
 		//
 		// Constructs a new PointAttributes object
 		//
-		public PointAttributes(Chart chart) : this(chart.ss)
+		public PointAttributes(Chart chart) : this(chart.globalAttributes)
 		{
 			// Empty constructor!
 		}
@@ -149,7 +149,7 @@ namespace SysaVo.ChartFX
 			// Throws InvalidCastException unless di is a ChartDisplayInfo.
 			ChartDisplayInfo pSource = (ChartDisplayInfo) di;
 
-			Globals = pSource.OwnerChart.ss;
+			Globals = pSource.OwnerChart.globalAttributes;
 			if (Attributes != null)
 			{
 				// Assign default Dirty types

@@ -19,7 +19,7 @@ namespace SysaVo.ChartFX
 		internal static ColorPalette to;
 
 		internal ChartDisplayInfo m_rDisplay;
-		internal ChartSeriesSet ss;
+		internal ChartSeriesSet globalAttributes;
 		internal ChartData data;
 		internal Axis axisX;
 		internal Axis axisY;
@@ -38,7 +38,7 @@ namespace SysaVo.ChartFX
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			m_rDisplay = new ChartDisplayInfo(this);
 			styleGeneric = styleChart = new ChartStyleInfo();
-			ss = new ChartSeriesSet(this);
+			globalAttributes = new ChartSeriesSet(this);
 			axisX = new Axis(false);
 			axisY = new Axis(true);
 			axes = new AxisCollection(m_rDisplay, axisX, axisY);
@@ -101,7 +101,7 @@ namespace SysaVo.ChartFX
 		public bool View3D { get { return chart3D; } set { Chart3D = value; } }
 		public bool MultipleColors { get { return multipleColors; } set { multipleColors = value; OnSetProp(SetPropFlag.Plot); } }
 		private bool multipleColors;
-		public Scheme Scheme { get { return ss.m_nScheme; } set { ss.m_nScheme = value; OnSetProp(SetPropFlag.Plot); } }
+		public Scheme Scheme { get { return globalAttributes.m_nScheme; } set { globalAttributes.m_nScheme = value; OnSetProp(SetPropFlag.Plot); } }
 
 		public Color InsideColor
 		{
@@ -124,7 +124,7 @@ namespace SysaVo.ChartFX
 				int old = series.Length;
 				Array.Resize(ref series, Math.Max(value, 0));
 				for (int i = old; i < series.Length; i++)
-					series[i] = new SeriesAttributes(ss, i);
+					series[i] = new SeriesAttributes(globalAttributes, i);
 				OnSetProp(SetPropFlag.Data);
 			}
 		}

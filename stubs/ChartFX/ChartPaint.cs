@@ -20,8 +20,8 @@ namespace SysaVo.ChartFX
 		/// <summary>The gallery of every series that sets none of its own.</summary>
 		public Gallery Gallery
 		{
-			get { return ss.m_nGallery; }
-			set { ss.m_nGallery = value; OnSetProp(SetPropFlag.Gallery); }
+			get { return globalAttributes.m_nGallery; }
+			set { globalAttributes.m_nGallery = value; OnSetProp(SetPropFlag.Gallery); }
 		}
 
 		protected override void OnPaint(PaintEventArgs e)
@@ -88,7 +88,7 @@ namespace SysaVo.ChartFX
 				for (int s = data.seriesCount - 1; s >= 0; s--)
 					PaintSeries(g, plot, s);
 				g.Clip = clip;
-				using (Pen frame = new Pen(ss.ChartReference.styleGeneric.GetElementColor(ElementColor.Axis, Color.Empty)))
+				using (Pen frame = new Pen(globalAttributes.ChartReference.styleGeneric.GetElementColor(ElementColor.Axis, Color.Empty)))
 					g.DrawRectangle(frame, plot);
 				PaintLegend(g, plot);
 				DefaultBorder border = borderObject as DefaultBorder;
