@@ -695,10 +695,10 @@ namespace SysaVo.ChartFX {
 				if (schemeNames == null) {
 					ArrayList names = new ArrayList();
 						
-						Chart.to.ListPaletteNames("Default", names);
-						Chart.to.ListPaletteNames("ChartFX5", names);
-						Chart.to.ListPaletteNames("DarkPastels", names);
-						Chart.to.ListPaletteNames("HighContrast", names);
+						Chart.sharedPalette.ListPaletteNames("Default", names);
+						Chart.sharedPalette.ListPaletteNames("ChartFX5", names);
+						Chart.sharedPalette.ListPaletteNames("DarkPastels", names);
+						Chart.sharedPalette.ListPaletteNames("HighContrast", names);
 
 					schemeNames = (String[])names.ToArray(typeof(String));
 				}

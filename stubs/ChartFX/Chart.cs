@@ -16,7 +16,7 @@ namespace SysaVo.ChartFX
 	public partial class Chart : Control, IAdornmentHost, SysaVo.ChartFX.Extensions.IContainerX
 	{
 		internal static ResourceSet resourceSet;
-		internal static ColorPalette to;
+		internal static ColorPalette sharedPalette;
 
 		internal ChartDisplayInfo m_rDisplay;
 		internal ChartSeriesSet globalAttributes;
