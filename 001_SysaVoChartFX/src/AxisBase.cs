@@ -262,7 +262,7 @@ namespace SysaVo.ChartFX
 		#region IUIObjPaint Members
         void IUIObjPaint.GetPaintLocation(out object o, out Rectangle r)
         {
-            o = this.Chart.OwnerChart.ta;
+            o = this.Chart.OwnerChart.surface;
 			r = PaintLocation;
 		}
 		#endregion

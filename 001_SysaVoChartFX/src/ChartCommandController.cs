@@ -83,7 +83,7 @@ internal partial class ChartCommandController
 
 	internal void UpdateCommandStates(SetPropFlag setPropFlag)
 	{
-		CommandBar commandBar = this.chart.tl;
+		CommandBar commandBar = this.chart.commandBar;
 		if (commandBar == null)
 		{
 			return;
@@ -152,11 +152,11 @@ internal partial class ChartCommandController
 			bool flag2 = SetBarClientChecked(cmdBar, this.chart.th, CommandID.ToolbarPoints);
 			bool flag3 = SetBarClientChecked(cmdBar, this.chart.tg, CommandID.ToolbarHorizAxis);
 			SetBarClientChecked(cmdBar, this.chart.tn, CommandID.ToolbarTitles);
-			bool flag4 = SetBarClientChecked(cmdBar, this.chart.ti, CommandID.ToolbarLegend);
+			bool flag4 = SetBarClientChecked(cmdBar, this.chart.userLegendBox, CommandID.ToolbarLegend);
 			commandFromPos = cmdBar.GetCommandFromPos(19);
 			// A legend with items makes this command follow the legend bar. Otherwise it follows
 			// the label source, and it is disabled when there are no labels.
-			if (this.chart.ti != null && !this.chart.ti.IsEmpty)
+			if (this.chart.userLegendBox != null && !this.chart.userLegendBox.IsEmpty)
 			{
 				commandFromPos.Enabled = true;
 				commandFromPos.Checked = flag4;
@@ -318,7 +318,7 @@ internal partial class ChartCommandController
 
 	internal void ShowPermissionError(Exception exception)
 	{
-		MessageBox.Show(this.chart.ta, this.chart.GetString("NoPermission"), null, MessageBoxButtons.OK, MessageBoxIcon.Hand);
+		MessageBox.Show(this.chart.surface, this.chart.GetString("NoPermission"), null, MessageBoxButtons.OK, MessageBoxIcon.Hand);
 	}
 
 	internal void DrawColorSwatch(DrawItemCmdEventArgs e, CommandID commandID)
@@ -327,8 +327,8 @@ internal partial class ChartCommandController
 		int subIndex = e.SubIndex;
 		// A negative sub-index falls back to palette entry 0. Line 324 may then replace that color
 		// with the packed ARGB in Param.
-		Color color = this.chart.rt.alb[(subIndex >= 0) ? subIndex : 0];
-		IUIObject iUIObject = (this.chart.ta.yo != null) ? this.chart.ta.yo : this.chart.ta;
+		Color color = this.chart.chartColors.alb[(subIndex >= 0) ? subIndex : 0];
+		IUIObject iUIObject = (this.chart.surface.yo != null) ? this.chart.surface.yo : this.chart.surface;
 		if (commandID != CommandID.ColorCustomColor)
 		{
 			// Every swatch is square except the custom color item, which keeps its full width.
@@ -421,7 +421,7 @@ internal partial class ChartCommandController
 		}
 		// The snapshot is taken only when AutoSave is set and no snapshot exists yet. Refreshing
 		// the enable flags then enables the restore command.
-		if ((this.chart.sb & PersonalizedFlags.AutoSave) != 0 && this.pageStream == null)
+		if ((this.chart.personalizedFlags & PersonalizedFlags.AutoSave) != 0 && this.pageStream == null)
 		{
 			this.pageStream = new MemoryStream();
 			this.chart.Export(FileFormat.BinaryTemplate, this.pageStream);
@@ -496,20 +496,20 @@ internal partial class ChartCommandController
 			IsolatedStorageFileStream isolatedStorageFileStream = new IsolatedStorageFileStream(GetStorageFileName(chart), FileMode.Open, userStoreForDomain);
 			if (personalize)
 			{
-				// Creates the command bar if needed, so that chart.tb exists before it is used
+				// Creates the command bar if needed, so that chart.commandController exists before it is used
 				// below.
 				ChartToolHelper.GetCommandBar(chart, false);
 				if (!silent)
 				{
-					chart.tb.MarkChangedByUser();
+					chart.commandController.MarkChangedByUser();
 				}
 				chart.OnSetProp(SetPropFlag.EnableFlags);
 			}
 			// The personalization flags are kept across the import, so the stored template cannot
 			// change them.
-			PersonalizedFlags result2 = chart.sb;
+			PersonalizedFlags result2 = chart.personalizedFlags;
 			chart.Import(FileFormat.BinaryTemplate, isolatedStorageFileStream);
-			chart.sb = result2;
+			chart.personalizedFlags = result2;
 			isolatedStorageFileStream.Close();
 		}
 		catch (IsolatedStorageException)

@@ -435,19 +435,19 @@ namespace SysaVo.ChartFX
 						{
 							num5 = OwnerChart.globalAttributes.m_nMarkerSize + ((OwnerChart.rv == null) ? 1 : OwnerChart.rv.Width);
 						}
-						OwnerChart.ta.InvalidateMarker(num4, scaleInfo.m_dwTypeProp, true, adjustScale, num5);
+						OwnerChart.surface.InvalidateMarker(num4, scaleInfo.m_dwTypeProp, true, adjustScale, num5);
 					}
 					else if (flag)
 					{
 						if (flag3)
 						{
 							dataOffset++;
-							OwnerChart.ta.ScrollBy(2, addedPoints, adjustScale, false);
+							OwnerChart.surface.ScrollBy(2, addedPoints, adjustScale, false);
 						}
 						else if (flag2)
 						{
 							dataOffset++;
-							OwnerChart.ta.ScrollBy(2, -addedPoints, adjustScale, false);
+							OwnerChart.surface.ScrollBy(2, -addedPoints, adjustScale, false);
 						}
 						if (adjustScale)
 						{
@@ -695,9 +695,9 @@ namespace SysaVo.ChartFX
 			else
 			{
 				ChartSeriesSet ss = OwnerChart.globalAttributes;
-				if (OwnerChart.sz != null)
+				if (OwnerChart.extensionManager != null)
 				{
-					OwnerChart.sz.InvokeExtensionMethod(ViewMode.Data, (IDataXMethod)0, new object[1] { b });
+					OwnerChart.extensionManager.InvokeExtensionMethod(ViewMode.Data, (IDataXMethod)0, new object[1] { b });
 				}
 				if (ss.m_pGalleryTypeEx != null)
 				{

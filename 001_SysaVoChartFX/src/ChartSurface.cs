@@ -104,7 +104,7 @@ namespace SysaVo.ChartFX
 		{
 			Rectangle          r  = ClientRectangle;
 			IGraphicsEx        gx = new GraphicsEx(e.Graphics);
-			PaintBar           pb = Owner.tk.fs(gx, ref r, PaintBar.Background|PaintBar.Border|PaintBar.Adorn);
+			PaintBar           pb = Owner.frame.fs(gx, ref r, PaintBar.Background|PaintBar.Border|PaintBar.Adorn);
 			Plot.ResizeIfNeeded(gx, false, ref r, 0);			
 			Owner.PaintChart(pb, gx, ref r);
 
@@ -128,7 +128,7 @@ namespace SysaVo.ChartFX
 			base.OnResize(e) ;
 
 			DisplayBounds = ClientRectangle ;
-			IFrame frame = Owner.tk ;
+			IFrame frame = Owner.frame ;
 			if( !frame.FullBorder )
 			{
 				IAdornment adornment = frame.Adornment ;
@@ -628,7 +628,7 @@ namespace SysaVo.ChartFX
 			else if (e.Clicks == 2 && ((ModifierKeys & (Keys.Shift | Keys.Control | Keys.Alt)) == (Keys.Shift | Keys.Control | Keys.Alt)))
 			{
 				SetStyle(ControlStyles.DoubleBuffer, true);
-				zoomOverlay = new ZoomOverlay(this, Owner.rt, 2);
+				zoomOverlay = new ZoomOverlay(this, Owner.chartColors, 2);
 				return false;
 			}
 
@@ -681,12 +681,12 @@ namespace SysaVo.ChartFX
 				if( neighbours )
 				{
 					cv.m_nCurVal = Plot.m_nNumMark+Plot.m_nScrollPos-1;
-					Owner.ta.TestMarkerHit(cv, new Point(0, 0), true, out r, rcControl);
+					Owner.surface.TestMarkerHit(cv, new Point(0, 0), true, out r, rcControl);
 					if (padding != 0 )
 					{
 						r.Inflate(padding, padding);
 					}
-					Owner.ta.Invalidate(r);
+					Owner.surface.Invalidate(r);
 				}
 			}
 			cv.Restore();
@@ -706,7 +706,7 @@ namespace SysaVo.ChartFX
 				return;
 			}
 
-			if (Owner.sz != null && Owner.sz.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseDown, new object[] { e }))
+			if (Owner.extensionManager != null && Owner.extensionManager.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseDown, new object[] { e }))
 			{
 				return;
 			}
@@ -780,7 +780,7 @@ namespace SysaVo.ChartFX
 				return;
 			}
 			
-			if (Owner.sz != null && Owner.sz.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseUp, new object[] { e }))
+			if (Owner.extensionManager != null && Owner.extensionManager.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseUp, new object[] { e }))
 			{
 				return;
 			}
@@ -837,7 +837,7 @@ namespace SysaVo.ChartFX
 		protected override void OnMouseMove(MouseEventArgs e)
 		{
 			Tips.OnMouseMoved (e) ;
-			if (Owner.sz != null && Owner.sz.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseMove, new object[] { e }))
+			if (Owner.extensionManager != null && Owner.extensionManager.InvokeExtensionMethod(ViewMode.MouseX, IMouseXMethod.MouseMove, new object[] { e }))
 			{
 				// This flag stops hover tips while an extension owns the mouse.
 				mouseHandledByExtension = true ;
@@ -992,7 +992,7 @@ namespace SysaVo.ChartFX
 				return ;
 			}
 
-			if( !Owner.tb.im(e) )
+			if( !Owner.commandController.im(e) )
 			{ 
 				return ;
 			}
@@ -1007,7 +1007,7 @@ namespace SysaVo.ChartFX
 					target.OnCommandEvent(sender, e) ;
 					if (e.bContinue)
 					{
-						Owner.tb.iq((ICommand) null, e ) ;
+						Owner.commandController.iq((ICommand) null, e ) ;
 					}
 				}
 			}

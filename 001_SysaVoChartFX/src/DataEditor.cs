@@ -870,7 +870,7 @@ namespace SysaVo.ChartFX {
 		   /// reach the switch.
 		   /// </summary>
 		   private void OnContextCommand(object sender, CommandsEventArgs args) {
-			  if (!ChartHost.OwnerChart.tb.io(args, HitType.DataEditor, this))
+			  if (!ChartHost.OwnerChart.commandController.io(args, HitType.DataEditor, this))
 				 return;
 
 			  CommandID command = (CommandID)args.nID;
@@ -883,7 +883,7 @@ namespace SysaVo.ChartFX {
 					DrawHelpers.SetDocked(this.bar, args.nID2);
 					break;
 				 default:
-					ChartHost.OwnerChart.tb.iq(sender, args);
+					ChartHost.OwnerChart.commandController.iq(sender, args);
 					break;
 			  }
 

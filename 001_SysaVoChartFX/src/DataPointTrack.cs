@@ -195,12 +195,12 @@ namespace SysaVo.ChartFX
 			{
 				Color color = (Color)this.GetAttribute(AttributeCode.Color);
 				// Keeps the current alpha and takes only the RGB from the palette entry.
-				Color color2 = Color.FromArgb(color.A, this.chart.rt.alb[d.nID2]);
+				Color color2 = Color.FromArgb(color.A, this.chart.chartColors.alb[d.nID2]);
 				this.SetAttribute(AttributeCode.Color, color2);
 				break;
 			}
 			case CommandID.Properties:
-				PropertyDialogs.lz(this.chart.ta, this.chart, this, this.chart.GetResourceSet("UI.PropertyFrame", typeof(PropertyFrame)), 1);
+				PropertyDialogs.lz(this.chart.surface, this.chart, this, this.chart.GetResourceSet("UI.PropertyFrame", typeof(PropertyFrame)), 1);
 				break;
 			default:
 				// Commands not handled here are passed on for other handlers.
@@ -299,15 +299,15 @@ namespace SysaVo.ChartFX
 				{
 					text = this.axisY.SelectValueFormat(true).FormatNumber(num2);
 				}
-				this.chart.ta.yu.eu(text);
+				this.chart.surface.yu.eu(text);
 			}
 			if (this.displayInfo.m_bUseXData)
 			{
-				this.chart.ta.Invalidate();
+				this.chart.surface.Invalidate();
 				return;
 			}
 			// Without X data, only this point's gallery region is repainted, not the whole chart.
-			this.chart.ta.GJ(this.pointIndex, this.galleryFlags, (this.galleryFlags & GalleryProp.Broken) != 0 && this.pointIndex != this.displayInfo.m_nScrollPos, bDown: false, ((this.galleryFlags & GalleryProp.Head) != 0) ? this.galleryIndex : 0);
+			this.chart.surface.GJ(this.pointIndex, this.galleryFlags, (this.galleryFlags & GalleryProp.Broken) != 0 && this.pointIndex != this.displayInfo.m_nScrollPos, bDown: false, ((this.galleryFlags & GalleryProp.Head) != 0) ? this.galleryIndex : 0);
 			if (this.chart.DataEditor)
 			{
 				this.chart.tj.Invalidate();
@@ -320,7 +320,7 @@ namespace SysaVo.ChartFX
 			this.bounds = Rectangle.Empty;
 			if (this.chart.ShowTips)
 			{
-				this.chart.ta.yu.eu(string.Empty);
+				this.chart.surface.yu.eu(string.Empty);
 			}
 		}
 	}

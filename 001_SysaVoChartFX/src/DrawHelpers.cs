@@ -732,7 +732,7 @@ namespace SysaVo.ChartFX {
 			ICommandBar commands = chart.Commands;
 
 			if (!clientRect.Contains(point)) {
-				IUIObject uiObject = chart.ta;
+				IUIObject uiObject = chart.surface;
 				int menu;
 				menu = uiObject.GetCommandMenu(null, point.X, point.Y);
 				commands.ShowCommandMenu(null, menu, bar.Control, point, null, (CommandMenuFlags)1, uiObject);

@@ -143,7 +143,7 @@ namespace SysaVo.ChartFX
 					legend = control.tj = new DataEditor();
 					break;
 				case ChartType.UserLegend:
-					legend = control.ti = new UserLegendBox();
+					legend = control.userLegendBox = new UserLegendBox();
 					break;
 				default:
 					return null;
@@ -157,7 +157,7 @@ namespace SysaVo.ChartFX
 
 		internal static void AddBar(Chart control, IBar bar, bool add)
 		{
-			control.tk.Add(bar, add, control.akt);
+			control.frame.Add(bar, add, control.akt);
 			// When bit 2 of the chart's rj is clear, the bar is told its docking changed.
 			if (((int)control.rj & 2) == 0)
 				((IBarClient)bar).BarEvent(BarEvent.DockChanged, false);
@@ -205,7 +205,7 @@ namespace SysaVo.ChartFX
 			{	
 				control.globalAttributes.m_dwTypeMask |= type;
 				if (add)
-					control.tk.PostAdd(bar);
+					control.frame.PostAdd(bar);
 			}
 			control.m_rDisplay.NotifySetProp(SetPropFlag.IsLayoutDirty);
 			return bar;
@@ -236,28 +236,28 @@ namespace SysaVo.ChartFX
 		internal static CommandBar GetCommandBar(Chart ctlChart, bool transition)
 		{
 			// The cached command bar is reused unless a transition forces it to be reinitialized.
-			if (!transition && ctlChart.tl != null)
-				return ctlChart.tl; 
+			if (!transition && ctlChart.commandBar != null)
+				return ctlChart.commandBar; 
 
 			InitCommandUI();
 
 			ResourceSet resSet = ctlChart.GetResourceSet("Tools.Commands", null);
 
-			if (ctlChart.tl == null)
-				ctlChart.tl = new CommandBar();
-			CommandBar bar = ctlChart.tl;
+			if (ctlChart.commandBar == null)
+				ctlChart.commandBar = new CommandBar();
+			CommandBar bar = ctlChart.commandBar;
 
-			if (ctlChart.tb == null)
-				ctlChart.tb = new ChartCommandController(ctlChart);
+			if (ctlChart.commandController == null)
+				ctlChart.commandController = new ChartCommandController(ctlChart);
 			((ICommandBar)bar).Init(resSet, 16, 29440, 30207, 29952);
 
-			ctlChart.tb.UpdateCommandStates(SetPropFlag.GfxCommand | SetPropFlag.Dimensionality |
+			ctlChart.commandController.UpdateCommandStates(SetPropFlag.GfxCommand | SetPropFlag.Dimensionality |
 				SetPropFlag.Stacking| SetPropFlag.Auto3D | SetPropFlag.VertLayout); 
 
 			if (ctlChart.globalAttributes.m_pGalleryTypeEx != null)
 				ctlChart.globalAttributes.m_pGalleryTypeEx.InitCommands(ctlChart.globalAttributes.m_nGalleryIndex);
 
-			return ctlChart.tl;
+			return ctlChart.commandBar;
 		}
 
 		/// <summary>
@@ -266,7 +266,7 @@ namespace SysaVo.ChartFX
 		/// <param name="legend"></param>
 		private static void FillToolBar(Chart ctlChart, ToolBar legend, ChartType type)
 		{
-			// Ensures ctlChart.tl exists before the toolbar is attached to it.
+			// Ensures ctlChart.commandBar exists before the toolbar is attached to it.
 			GetCommandBar(ctlChart, false);
 			int [] commands;
 			switch (type)
@@ -288,7 +288,7 @@ namespace SysaVo.ChartFX
 					commands = null;
 					break;
 			}
-			legend.Commands = ctlChart.tl;
+			legend.Commands = ctlChart.commandBar;
 			((IToolBar)legend).Init(commands);
 		}
 
@@ -326,7 +326,7 @@ namespace SysaVo.ChartFX
 				command.Text = itemText[i];
 
 				galleryPopup.SubCommandID[startPos++] = itemID;
-				ctlChart.sz.HC(itemID, gtype, i);
+				ctlChart.extensionManager.HC(itemID, gtype, i);
 			}
 
 			cb2.IgnoreDirty = ignoreDirty;

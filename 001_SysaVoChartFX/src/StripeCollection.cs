@@ -134,7 +134,7 @@ namespace SysaVo.ChartFX
 		void IUIObject.OnCommandEvent(object sender, CommandsEventArgs e) {
 			switch ((CommandID)e.nID) {
 				case CommandID.Stripe: {
-					Color = System.Drawing.Color.FromArgb(Color.A, DisplayInfo.OwnerChart.rt.alb[e.nID2]);
+					Color = System.Drawing.Color.FromArgb(Color.A, DisplayInfo.OwnerChart.chartColors.alb[e.nID2]);
 					break;
 				}
 				default:
