@@ -780,15 +780,6 @@ namespace SysaVo.ChartFX {
 			}
 		}
 
-		/// <summary>
-		/// Returns null for indices beyond the array. Callers that need growth go through the
-		/// indexer, which grows Count first.
-		/// </summary>
-		internal Axis DG(int index)
-		{
-			return GetOrCreateAxis(index);
-		}
-
 		/// <summary>The axis in a slot, or null when the slot is empty or past the end.</summary>
 		internal Axis Find(short index)
 		{
@@ -800,26 +791,10 @@ namespace SysaVo.ChartFX {
 			return this[index];
 		}
 
-		internal void DF(bool bForce)
-		{
-			ResetAutoScales(bForce);
-		}
-
-		internal void DI(bool bUpdateScale, bool bForce)
-		{
-			CommitAxisFlags(bUpdateScale, bForce);
-		}
-
-		internal void DM()
-		{
-			UpdateScaleFlags();
-		}
-
-		internal IUIObject DO(SeriesPainter painter, IGraphicsEx g, Rectangle[] rcItem, int nX, int nY, ref object objValue)
-		{
-			return HitTestAxes(painter, g, rcItem, nX, nY, ref objValue);
-		}
-
+		/// <summary>
+		/// Returns null for indices beyond the array. Callers that need growth go through the
+		/// indexer, which grows Count first.
+		/// </summary>
 		internal Axis GetOrCreateAxis(int index)
 		{
 			if (index>=Axes.Length) return null;

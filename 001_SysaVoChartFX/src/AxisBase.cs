@@ -804,7 +804,7 @@ namespace SysaVo.ChartFX
             {
                 PendingUpdateFlags = bStep ? SetPropFlag.EqualsStepGen : SetPropFlag.EqualsValGen;
             }
-			if (b) Chart.OwnerChart.Axes.DM();
+			if (b) Chart.OwnerChart.Axes.UpdateScaleFlags();
         }
         internal void RequestRedraw(bool b)
         {

@@ -464,7 +464,7 @@ namespace SysaVo.ChartFX
 			}
 			if ((dwFlags & (ScaleFlag)16) != 0)
 			{
-				OwnerChart.Axes.DI(true, true);
+				OwnerChart.Axes.CommitAxisFlags(true, true);
 				updateAxis = (scaleChanged = true);
 			}
 			SetPropFlag setPropFlag = (SetPropFlag)64;
@@ -746,7 +746,7 @@ namespace SysaVo.ChartFX
 				sp2.ViewMax = sp2.ScaleMax;
 				return;
 			}
-			OwnerChart.Axes.DF(xValues.HasData);
+			OwnerChart.Axes.ResetAutoScales(xValues.HasData);
 			Axis sq = OwnerChart.AxisX;
 			for (int i = 0; i < pointCount; i++)
 			{
@@ -809,7 +809,7 @@ namespace SysaVo.ChartFX
 					}
 				}
 			}
-			OwnerChart.Axes.DI(true, xValues.HasData);
+			OwnerChart.Axes.CommitAxisFlags(true, xValues.HasData);
 		}
 
 		/// <summary>

@@ -466,7 +466,7 @@ namespace SysaVo.ChartFX
 			Rectangle[] drawRects = Plot.GetDrawRectangles();
 			if (zones && !cv.IsTypeEx(ChartTypeEx.Pictorial))
 			{
-				targetObj = Owner.Axes.DO(cv, gx, drawRects, x, y, ref oExtra);
+				targetObj = Owner.Axes.HitTestAxes(cv, gx, drawRects, x, y, ref oExtra);
 				if (targetObj != null)
 				{
 					return targetObj;

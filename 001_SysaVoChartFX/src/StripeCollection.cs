@@ -234,7 +234,7 @@ namespace SysaVo.ChartFX
 		[DefaultValueAttribute(AxisItem.XAxis)]     
 		public AxisItem Axis { get { return (AxisItem)AxisIndex; } set { AxisIndex = (int)value;
 			if (DisplayInfo != null) {
-				SysaVo.ChartFX.Axis ax = DisplayInfo.OwnerChart.Axes.DG((int)value);
+				SysaVo.ChartFX.Axis ax = DisplayInfo.OwnerChart.Axes.GetOrCreateAxis((int)value);
 				if (ax != null) {
 					AxisRef = ax;
 					Changed();
