@@ -187,11 +187,6 @@ namespace SysaVo.ChartFX
 			}
 		}
 
-		internal int xb
-		{
-			get { return seriesCount; }
-		}
-
 		public int Points
 		{
 			get

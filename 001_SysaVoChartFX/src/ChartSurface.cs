@@ -163,7 +163,7 @@ namespace SysaVo.ChartFX
 				return this;
 			}			
 
-			int nSeries = Owner.data.xb;
+			int nSeries = Owner.data.Series;
 			if( Plot.m_nDepth>1 ) // more than one dimension (z)
 			{
 				if( (Plot.m_dwTypeProp&GalleryProp.OriginalMarkerWidth) != 0 || cv.IsMulti(MultiFlag.Series) )

@@ -911,11 +911,6 @@ namespace SysaVo.ChartFX
 			}
 		}
 
-		internal void eu(string toolTipInfo)
-		{
-			SetTipText(toolTipInfo);
-		}
-
 		public void SetTipText(string toolTipInfo)
 		{
 			m_timerReset = true;

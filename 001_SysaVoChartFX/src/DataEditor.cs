@@ -338,7 +338,7 @@ namespace SysaVo.ChartFX {
 			  }
 
 			  if (!ChartData.IsHidden(value = GetValue(showHeader ? (editRow - 1) : editRow, editColumn - 1, out axis, true)))
-				 return axis.SelectValueFormat(true).HF(value / axis.ScaleUnit2);
+				 return axis.SelectValueFormat(true).FormatValue(value / axis.ScaleUnit2);
 
 			  return string.Empty;
 		   }
@@ -566,7 +566,7 @@ namespace SysaVo.ChartFX {
 				 DrawHelpers.GetDarkShades(BackColorData, out shade, out darkShade);
 				 // Value cells follow the right-to-left setting of the axis value format; the
 				 // row-header column inherits.
-				 box.RightToLeft = (editColumn > 0 && axis.SelectValueFormat(true).aky) ? RightToLeft.Yes : RightToLeft.Inherit;
+				 box.RightToLeft = (editColumn > 0 && axis.SelectValueFormat(true).IsNumericFormat) ? RightToLeft.Yes : RightToLeft.Inherit;
 			  }
 
 			  box.CausesValidation = false;
@@ -677,7 +677,7 @@ namespace SysaVo.ChartFX {
 			  }
 			  else {
 				 try {
-					newValue = axis.SelectValueFormat(true).HG(text);
+					newValue = axis.SelectValueFormat(true).ParseValue(text);
 
 					if (newValue == oldValue) // unchanged
 					   return;
@@ -721,14 +721,14 @@ namespace SysaVo.ChartFX {
 
 			  if (clicks == 1) { // start drag
 				 if (horizontalSlider != null && horizontalSlider.HitTest(x, y)) { // move left 
-					horizontalSlider.km(x, y);
+					horizontalSlider.BeginTrack(x, y);
 					dragSlider = horizontalSlider;
 					((Control)bar.Control).Cursor = Cursors.NoMoveHoriz;
 				 }
 				 else
 				 if (verticalSlider != null && verticalSlider.HitTest(x, y)) // move top
 				 {
-					verticalSlider.km(x, y);
+					verticalSlider.BeginTrack(x, y);
 					dragSlider = verticalSlider;
 					((Control)bar.Control).Cursor = Cursors.NoMoveVert;
 				 }

@@ -299,7 +299,7 @@ namespace SysaVo.ChartFX
 				{
 					text = this.axisY.SelectValueFormat(true).FormatNumber(num2);
 				}
-				this.chart.surface.yu.eu(text);
+				this.chart.surface.yu.SetTipText(text);
 			}
 			if (this.displayInfo.m_bUseXData)
 			{
@@ -320,7 +320,7 @@ namespace SysaVo.ChartFX
 			this.bounds = Rectangle.Empty;
 			if (this.chart.ShowTips)
 			{
-				this.chart.surface.yu.eu(string.Empty);
+				this.chart.surface.yu.SetTipText(string.Empty);
 			}
 		}
 	}

@@ -233,11 +233,6 @@ namespace SysaVo.ChartFX
 			galleryMap[nGallery] = new GalleryEntry( gt, nOffset );
 		}
 
-		internal void HC( int nGallery, IGalleryType gt, int nOffset )
-		{
-			MapGalleryIndex( nGallery, gt, nOffset );
-		}
-
 		internal bool InvokeExtensionMethod( ViewMode extmapIndex, Enum methodEnum, params Object[] parameters )
 		{
 			// The view mode value is used directly as an index into hash and mapToType.

@@ -54,11 +54,6 @@ namespace SysaVo.ChartFX
 			legendPos = nArrowDown;
 		}
 
-		internal void km(int x, int y)
-		{
-			BeginTrack(x, y);
-		}
-
 		internal bool Track(int x, int y)
 		{
 			return UpdatePosition(x, y);
@@ -326,7 +321,7 @@ namespace SysaVo.ChartFX
 				command.Text = itemText[i];
 
 				galleryPopup.SubCommandID[startPos++] = itemID;
-				ctlChart.extensionManager.HC(itemID, gtype, i);
+				ctlChart.extensionManager.MapGalleryIndex(itemID, gtype, i);
 			}
 
 			cb2.IgnoreDirty = ignoreDirty;

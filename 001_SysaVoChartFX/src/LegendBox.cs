@@ -141,7 +141,7 @@ namespace SysaVo.ChartFX
 					cntItems = W4.m_nNumMark;
 			}
 			else if (cntItems == 0)
-				cntItems = W4.OwnerChart.data.xb;
+				cntItems = W4.OwnerChart.data.Series;
 
 			if (((int)VV & (int)LegendBoxFlag.HideEmpty) != 0)
 				visibleItems = Math.Min(cntItems, W1.UsedCount);

@@ -174,21 +174,6 @@ namespace SysaVo.ChartFX
 			return ret;
 		}
 
-		internal String HF( double v )
-		{
-			return FormatValue( v );
-		}
-
-		internal double HG( String str )
-		{
-			return ParseValue( str );
-		}
-
-		internal bool aky
-		{
-			get { return IsNumericFormat; }
-		}
-
 		internal double ParseValue( String str )
 		{
 			switch ( format )

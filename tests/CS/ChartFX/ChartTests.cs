@@ -136,13 +136,13 @@ namespace SR5500.Tests.CS.ChartFX
 		[Fact]
 		public void PercentValueShownInTheDataEditorParsesBack()
 		{
-			// The data editor shows a cell with HF and reads the edited text back with HG.
+			// The data editor shows a cell with FormatValue and reads the edited text back with ParseValue.
 			ValueFormat format = NewChart().AxisY.SelectValueFormat(true);
 			format.Format = AxisFormat.Percent;
 			format.Culture = System.Globalization.CultureInfo.InvariantCulture;
-			string text = format.HF(0.3);
+			string text = format.FormatValue(0.3);
 			Assert.Equal("30%", text);
-			Assert.Equal(0.3, format.HG(text), 10);
+			Assert.Equal(0.3, format.ParseValue(text), 10);
 		}
 
 		[Fact]
