@@ -88,7 +88,7 @@ namespace SysaVo.ChartFX
 				for (int s = data.seriesCount - 1; s >= 0; s--)
 					PaintSeries(g, plot, s);
 				g.Clip = clip;
-				using (Pen frame = new Pen(globalAttributes.ChartReference.styleGeneric.GetElementColor(ElementColor.Axis, Color.Empty)))
+				using (Pen frame = new Pen(styleGeneric.GetElementColor(ElementColor.Axis, Color.Empty)))
 					g.DrawRectangle(frame, plot);
 				PaintLegend(g, plot);
 				DefaultBorder border = borderObject as DefaultBorder;
