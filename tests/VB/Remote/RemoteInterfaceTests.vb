@@ -18,13 +18,18 @@ Namespace Remote
         Public ReadOnly StandIn As New StandIn("127.0.1.2")
         Public ReadOnly Form As frmRemoteInterface
         Private ReadOnly m_main As Thread
-        Private ReadOnly m_client As TcpClient
-        Private ReadOnly m_stream As NetworkStream
+        Private m_client As TcpClient
+        Private m_stream As NetworkStream
 
         Public Sub New()
             m_main = New Thread(Sub() frmRemoteInterface.Main(New String() {"-ip:" & StandIn.Address, "-port:" & Port}))
             m_main.IsBackground = True
             m_main.Start()
+            Connect()
+            Form = Application.OpenForms.OfType(Of frmRemoteInterface)().Single()
+        End Sub
+
+        Private Sub Connect()
             For i As Integer = 0 To 299
                 Try
                     m_client = New TcpClient("127.0.0.1", Port)
@@ -36,7 +41,19 @@ Namespace Remote
             m_stream = m_client.GetStream()
             m_stream.ReadTimeout = 20000
             ReadToPrompt()
-            Form = Application.OpenForms.OfType(Of frmRemoteInterface)().Single()
+        End Sub
+
+        ''' <summary>Sends one command line and, once it is echoed, drops the connection with a reset, then connects again.</summary>
+        Public Sub SendAndReset(ByVal command As String)
+            Dim bytes() As Byte = Encoding.ASCII.GetBytes(command & vbCr & vbLf)
+            m_stream.Write(bytes, 0, bytes.Length)
+            Dim echoed As Integer = 0
+            Do While echoed < command.Length
+                echoed += m_stream.Read(bytes, 0, bytes.Length)
+            Loop
+            m_client.LingerState = New LingerOption(True, 0)
+            m_client.Close()
+            Connect()
         End Sub
 
         ''' <summary>Sends one command line and gives the reply that comes after its echo ("" if none).</summary>
@@ -134,6 +151,13 @@ Namespace Remote
             m_remote.Form.Invoke(New MethodInvoker(AddressOf button.PerformClick))
             Dim panel As Form = Application.OpenForms.OfType(Of API_viewer.API_viewer_Form)().Except(before).Single()
             panel.Invoke(New MethodInvoker(AddressOf panel.Close))
+        End Sub
+
+        ''' <summary>A client that resets its connection before the reply leaves the server serving the next one.</summary>
+        <Fact>
+        Public Sub ServesTheNextClientAfterAConnectionReset()
+            m_remote.SendAndReset("FREC " & Path.Combine(Path.GetTempPath(), "NoSuchRemoteFile.xml"))
+            Assert.Equal("File name not found", m_remote.Send("ERR?"))
         End Sub
 
         ''' <summary>Each failing command leaves its error; ERR? gives them in order, then "No error".</summary>
