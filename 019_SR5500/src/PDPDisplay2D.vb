@@ -107,41 +107,41 @@ Friend Class PDPDisplay2D
         Monitor.Enter(m_Fader)
         Try
 
-        ' With no paths the list is left as it was. With every path disabled it ends up empty and
-        ' dSum stays 0.
-        If m_Fader.Channel(m_iChannel).NumPaths > 0 Then
-            Dim dSum As Double = 0
-            Dim pathobj As PathObj
-            Dim dPathRelPathLoss As Double
+            ' With no paths the list is left as it was. With every path disabled it ends up empty and
+            ' dSum stays 0.
+            If m_Fader.Channel(m_iChannel).NumPaths > 0 Then
+                Dim dSum As Double = 0
+                Dim pathobj As PathObj
+                Dim dPathRelPathLoss As Double
 
-            SyncLock m_Chart
-            m_RelPathLossValues.Clear()
+                SyncLock m_Chart
+                    m_RelPathLossValues.Clear()
 
-            For i = 0 To m_Fader.Channel(m_iChannel).NumPaths - 1
-                pathobj = m_Fader.Channel(m_iChannel).Path(i)
+                    For i = 0 To m_Fader.Channel(m_iChannel).NumPaths - 1
+                        pathobj = m_Fader.Channel(m_iChannel).Path(i)
 
-                If pathobj.IsEnabled Then
-                    ' Each loss in dB becomes linear power, and the list is then normalized to the
-                    ' total. For example, losses of 0 and 3 dB give 1 and 0.501, with a sum of
-                    ' 1.501. That yields -1.76 dB and -4.77 dB, whose linear values add up to 1.
-                    dPathRelPathLoss = 10 ^ (pathobj.RelPathLoss / -10)
+                        If pathobj.IsEnabled Then
+                            ' Each loss in dB becomes linear power, and the list is then normalized to the
+                            ' total. For example, losses of 0 and 3 dB give 1 and 0.501, with a sum of
+                            ' 1.501. That yields -1.76 dB and -4.77 dB, whose linear values add up to 1.
+                            dPathRelPathLoss = 10 ^ (pathobj.RelPathLoss / -10)
 
-                    m_RelPathLossValues.Add(dPathRelPathLoss)
+                            m_RelPathLossValues.Add(dPathRelPathLoss)
 
-                    dSum = dSum + dPathRelPathLoss
-                End If
+                            dSum = dSum + dPathRelPathLoss
+                        End If
 
-                pathobj = Nothing
-            Next
+                        pathobj = Nothing
+                    Next
 
-            For i = 0 To m_RelPathLossValues.Count - 1
-                m_RelPathLossValues(i) = 10 * System.Math.Log10(CDbl(m_RelPathLossValues(i)) / dSum)
-            Next
-            End SyncLock
-        End If
+                    For i = 0 To m_RelPathLossValues.Count - 1
+                        m_RelPathLossValues(i) = 10 * System.Math.Log10(CDbl(m_RelPathLossValues(i)) / dSum)
+                    Next
+                End SyncLock
+            End If
 
         Finally
-        Monitor.Exit(m_Fader)
+            Monitor.Exit(m_Fader)
         End Try
     End Sub
 

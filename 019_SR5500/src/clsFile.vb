@@ -1109,10 +1109,10 @@ Public Class clsFile
         ' The shared value and label change together under a lock. The value only ever
         ' increases: a request for 10 after 80 is ignored, and the label then stays as it was.
         SyncLock m_ProgressParamLock
-        If ProgressbarVal < val Then
-            ProgressbarVal = val
-            ProgressbarLabel = lbl
-        End If
+            If ProgressbarVal < val Then
+                ProgressbarVal = val
+                ProgressbarLabel = lbl
+            End If
         End SyncLock
     End Sub
     Private Sub finishProgressBar()

@@ -326,12 +326,12 @@ Partial Public Class frmMain
 
         ' Value and label are written together under a lock.
         SyncLock m_ProgressParamLock
-        ' Values only ever go up. A call with 40 after 60 is dropped along with its label, so a
-        ' later step cannot be overwritten by an earlier one.
-        If ProgressbarVal < val Then ' not to override the next thread setting
-            ProgressbarVal = val
-            ProgressbarLabel = lbl
-        End If
+            ' Values only ever go up. A call with 40 after 60 is dropped along with its label, so a
+            ' later step cannot be overwritten by an earlier one.
+            If ProgressbarVal < val Then ' not to override the next thread setting
+                ProgressbarVal = val
+                ProgressbarLabel = lbl
+            End If
         End SyncLock
     End Sub
 
