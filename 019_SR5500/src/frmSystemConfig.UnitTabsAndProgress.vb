@@ -227,6 +227,7 @@ Partial Public Class frmSystemConfig
         End If
     End Sub
 
+    Private ReadOnly m_ProgressParamLock As New Object()
     Private Sub setProgressbarParam(ByVal iVal As Integer, ByVal lbl As String)
         '********************************
         'Function: Setting the value of ProgressBar, the Bar and the Label.
@@ -234,23 +235,22 @@ Partial Public Class frmSystemConfig
         '            Lbl (Value to update the label in the Progress bar).
         'Returns: N/A.
         '********************************
-        If m_ProgressBarThread.IsAlive = False Then
+        If (m_ProgressBarThread.ThreadState And System.Threading.ThreadState.Unstarted) <> 0 Then
             m_ProgressBarThread.Start()
-            ' The thread was just started, so the nested call finds it alive and does not start it
-            ' again.
+            ' The thread was just started, so the nested call finds it started and does not start
+            ' it again.
             setProgressbarParam(5, "Setup ...")
         End If
 
-        ' Value and label are written while the progress thread is suspended, so it reads them as
-        ' a pair.
-        m_ProgressBarThread.Suspend()
-        ' Progress only moves forward. A call below the current value is dropped along with its
-        ' label; after 40, a call with 30 changes nothing.
-        If MainMod.ProgressbarVal < iVal Then
-            MainMod.ProgressbarVal = iVal
-            MainMod.ProgressbarLabel = lbl
-        End If
-        m_ProgressBarThread.Resume()
+        ' Value and label are written together under a lock.
+        SyncLock m_ProgressParamLock
+            ' Progress only moves forward. A call below the current value is dropped along with its
+            ' label; after 40, a call with 30 changes nothing.
+            If MainMod.ProgressbarVal < iVal Then
+                MainMod.ProgressbarVal = iVal
+                MainMod.ProgressbarLabel = lbl
+            End If
+        End SyncLock
 
     End Sub
 

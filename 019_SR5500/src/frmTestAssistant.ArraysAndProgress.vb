@@ -113,24 +113,24 @@ Partial Public Class frmTestAssistant
     End Sub
 
 
+    Private ReadOnly m_ProgressParamLock As New Object()
     Private Sub setProgressbarParam(ByVal val As Integer, ByVal lbl As String)
-        ' If the thread isn't running yet, this starts it and recurses once with 5. The thread is
-        ' then alive, so the recursion ends there.
-        If Not m_ProgressBarThread.IsAlive Then
+        ' If the thread hasn't been started yet, this starts it and recurses once with 5. The
+        ' thread is then started, so the recursion ends there.
+        If (m_ProgressBarThread.ThreadState And System.Threading.ThreadState.Unstarted) <> 0 Then
             m_ProgressBarThread.Start()
             Call setProgressbarParam(5, "Setup ...")
         End If
-        ' Both fields are written while the progress thread is suspended, so that thread never
-        ' sees a new value paired with an old label, or the reverse. Resume must always follow, or
-        ' the progress window stays frozen.
-        m_ProgressBarThread.Suspend()
-        ' Progress only moves forward. A lower value is dropped along with its label; at 40, a
-        ' call with 30 keeps 40 and the old text.
-        If (ProgressbarVal < val) Then
-            ProgressbarVal = val
-            ProgressbarLabel = lbl
-        End If
-        m_ProgressBarThread.Resume()
+        ' Both fields are written together under a lock, so the progress thread never sees a new
+        ' value paired with an old label, or the reverse.
+        SyncLock m_ProgressParamLock
+            ' Progress only moves forward. A lower value is dropped along with its label; at 40, a
+            ' call with 30 keeps 40 and the old text.
+            If (ProgressbarVal < val) Then
+                ProgressbarVal = val
+                ProgressbarLabel = lbl
+            End If
+        End SyncLock
     End Sub
 
     Private Sub finishProgressBar()
