@@ -545,7 +545,6 @@ namespace SysaVo.ChartFX.Borders {
 			Graphics gp = g.gx.Graphics;
 			Bitmap bmp = null;
 
-			l = 1;
 			if (this.maskImages != null) {
 				bmp = this.maskImages[i];
 				if ((options & BorderFlags.TileMask) == 0 || l == 0) {
