@@ -117,8 +117,7 @@ namespace SysaVo.ChartFX
         if(m_margins != null)
             m_document.DefaultPageSettings.Margins = m_margins;
 
-        // Handlers are added only when the document is created here; an assigned document prints
-        // nothing unless its owner wires them.
+        // The Document setter wires the same handlers to an assigned document.
         m_document.BeginPrint += new PrintEventHandler(PrintBegin);
         m_document.EndPrint += new PrintEventHandler(PrintEnd);
         m_document.PrintPage += new PrintPageEventHandler(PrintPage);
@@ -146,6 +145,12 @@ namespace SysaVo.ChartFX
                 m_document.Dispose();
 
             m_document = value;
+            if (m_document != null)
+            {
+                m_document.BeginPrint += new PrintEventHandler(PrintBegin);
+                m_document.EndPrint += new PrintEventHandler(PrintEnd);
+                m_document.PrintPage += new PrintPageEventHandler(PrintPage);
+            }
         }
     }
 
