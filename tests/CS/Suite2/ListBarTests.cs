@@ -41,6 +41,36 @@ namespace SR5500.Tests.CS.Suite2
         }
 
         [Fact]
+        public void ItemChangeIsReportedOnceAfterItsGroupJoinsTheBar()
+        {
+            UltraLicenseProvider.GrantedForTests = true;
+            try
+            {
+                using (var bar = new UltraListBar())
+                {
+                    var group = new Group();
+                    Item item = group.Items.Add("readme", "Readme");
+                    bar.Groups.Add((object)group);
+                    int changes = 0, groupChanges = 0;
+                    group.Items.SubObjectPropChanged += info => changes++;
+                    group.SubObjectPropChanged += info => groupChanges++;
+
+                    item.Text = "Read me";
+                    Assert.Equal(1, changes);
+                    Assert.Equal(1, groupChanges);
+                    group.Items.Remove(item);
+                    changes = 0;
+                    item.Text = "Gone";
+                    Assert.Equal(0, changes);
+                }
+            }
+            finally
+            {
+                UltraLicenseProvider.GrantedForTests = false;
+            }
+        }
+
+        [Fact]
         public void LargeIconItemTextIsCentredInTheItem()
         {
             UltraLicenseProvider.GrantedForTests = true;

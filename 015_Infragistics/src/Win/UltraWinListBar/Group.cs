@@ -231,7 +231,8 @@ namespace Infragistics.Win.UltraWinListBar
 
 		/// <summary>
 		/// Called after deserialization or when the group is added. It reconnects items and
-		/// appearance holders that the deserialization constructor left unattached.
+		/// appearance holders that the deserialization constructor left unattached; items that the
+		/// Items getter hooked already stay hooked once.
 		/// </summary>
 		internal void AttachOwner( UltraListBar control )
 		{
@@ -240,6 +241,7 @@ namespace Infragistics.Win.UltraWinListBar
 			if (this.items != null)
 			{
 				this.items.AttachToGroup( this );
+				this.items.SubObjectPropChanged -= this.SubObjectPropChangeHandler;
 				this.items.SubObjectPropChanged += this.SubObjectPropChangeHandler;
 			}				
 

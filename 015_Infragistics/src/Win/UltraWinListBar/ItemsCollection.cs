@@ -113,8 +113,8 @@ namespace Infragistics.Win.UltraWinListBar
 
         /// <summary>
         /// This is called after deserialization to bind the collection and its items to their real
-        /// group and to hook up change forwarding. Calling it twice adds the handler to each item
-        /// twice.
+        /// group and to hook up change forwarding. Add has hooked each item already, so the handler
+        /// is unhooked first and each item stays hooked once.
         /// </summary>
         internal void AttachToGroup(Group newGroup)
         {
@@ -124,6 +124,7 @@ namespace Infragistics.Win.UltraWinListBar
                 this[i].SetGroup(newGroup);
 
                 //Wire event handler to new collection
+                this[i].SubObjectPropChanged -= new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
                 this[i].SubObjectPropChanged += new SubObjectPropChangeEventHandler(this.SubObjectPropChangeHandler);
             }
         }
