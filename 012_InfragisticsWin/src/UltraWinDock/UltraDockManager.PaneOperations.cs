@@ -74,7 +74,7 @@ namespace Infragistics.Win.UltraWinDock
 			if (this.ShouldSerializeDefaultPaneSettings() || source.ShouldSerializeDefaultPaneSettings())
 				this.DefaultPaneSettings.InitializeFrom(source.paneSettings);
 
-			if (this.ShouldSerializeDefaultPaneSettings() || source.ShouldSerializeDefaultPaneSettings())
+			if (this.ShouldSerializeDefaultGroupSettings() || source.ShouldSerializeDefaultGroupSettings())
 				this.DefaultGroupSettings.InitializeFrom(source.groupSettings);
 
 			//DockAreas

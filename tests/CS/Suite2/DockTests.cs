@@ -1,4 +1,5 @@
 using System.Drawing;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using Infragistics.Shared;
@@ -41,6 +42,23 @@ namespace SR5500.Tests.CS.Suite2
                 Assert.Same(form, dockingArea.Parent);
                 Assert.Equal(DockStyle.Left, dockingArea.Dock);
                 Assert.True(box.Parent.Bounds.Height > 0 && box.Visible);
+            }
+        }
+
+        [Fact]
+        public void LoadedLayoutKeepsItsDefaultGroupSettingsWhenItsPaneSettingsAreDefault()
+        {
+            using (UltraDockManager source = NewManager())
+            using (UltraDockManager target = NewManager())
+            using (var stream = new MemoryStream())
+            {
+                source.DefaultGroupSettings.TabLocation = Location.Bottom;
+                source.SaveAsBinary(stream);
+                stream.Position = 0;
+
+                target.LoadFromBinary(stream);
+
+                Assert.Equal(Location.Bottom, target.DefaultGroupSettings.TabLocation);
             }
         }
 
