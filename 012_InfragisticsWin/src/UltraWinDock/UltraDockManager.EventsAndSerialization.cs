@@ -1017,35 +1017,32 @@ namespace Infragistics.Win.UltraWinDock
         }
 
 		/// <summary>
-		/// Layout setup runs only at run time. CompleteInitialization comes first so that the
-		/// snapshot taken by SaveState reflects the finished pane layout rather than a partially
-		/// built one.
+		/// Layout setup runs at design time as well as at run time; at design time the snapshot
+		/// taken by SaveState is what BeginInit restores. CompleteInitialization comes first so
+		/// that the snapshot reflects the finished pane layout rather than a partially built one.
 		/// </summary>
 		void ISupportInitialize.EndInit()
 		{
 
-			if (!this.DesignMode)
+			this.CompleteInitialization();
+
+			// A failed snapshot must not stop initialization. When it fails, LoadState later
+			// finds no buffer, or the buffer left from an earlier call, and returns without
+			// restoring.
+			try
 			{
-				this.CompleteInitialization();
-
-				// A failed snapshot must not stop initialization. When it fails, LoadState later
-				// finds no buffer, or the buffer left from an earlier call, and returns without
-				// restoring.
-				try
-				{
-					this.SaveState();
-				}
-				catch
-				{
-					// skip any errors so we don't cause any havoc while loading/unloading. 
-					// e.g. User removes and then adds the docking manager
-					//
-				}
-
-				// The AllowDrop warning is scheduled last, after initialization. It is shown on a
-				// later message-queue pass, not during EndInit.
-				this.ScheduleAllowDropCheck();
+				this.SaveState();
 			}
+			catch
+			{
+				// skip any errors so we don't cause any havoc while loading/unloading. 
+				// e.g. User removes and then adds the docking manager
+				//
+			}
+
+			// The AllowDrop warning is scheduled last, after initialization. It is shown on a
+			// later message-queue pass, not during EndInit, and never at design time.
+			this.ScheduleAllowDropCheck();
 		}
 		#endregion
 	}

@@ -1,3 +1,5 @@
+using System;
+using System.ComponentModel;
 using System.Drawing;
 using System.IO;
 using System.Linq;
@@ -109,6 +111,24 @@ namespace SR5500.Tests.CS.Suite2
         }
 
         [Fact]
+        public void ManagerInitializedInTheDesignerLaysOutItsPanes()
+        {
+            using (var form = new Form { Size = new Size(600, 400) })
+            using (UltraDockManager manager = NewManager())
+            {
+                manager.Site = new DesignerSite(manager);
+                ((ISupportInitialize)manager).BeginInit();
+                manager.HostControl = form;
+                var box = new TextBox();
+                manager.DockAreas.Add(DockedLocation.DockedLeft).Panes.Add(new DockableControlPane("log", "Log", box));
+                ((ISupportInitialize)manager).EndInit();
+                form.Show();
+
+                Assert.IsType<DockableWindow>(box.Parent);
+            }
+        }
+
+        [Fact]
         public void ManagerDisabledBeforeItHasAHostShowsDisabledTabAreas()
         {
             using (var form = new Form { Size = new Size(600, 400) })
@@ -135,6 +155,16 @@ namespace SR5500.Tests.CS.Suite2
             {
                 UltraLicenseProvider.GrantedForTests = false;
             }
+        }
+
+        private sealed class DesignerSite : ISite
+        {
+            public DesignerSite(IComponent component) { Component = component; }
+            public IComponent Component { get; }
+            public IContainer Container => null;
+            public bool DesignMode => true;
+            public string Name { get; set; }
+            public object GetService(Type serviceType) => null;
         }
     }
 }
