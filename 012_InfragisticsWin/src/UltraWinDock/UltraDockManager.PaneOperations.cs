@@ -1226,8 +1226,8 @@ namespace Infragistics.Win.UltraWinDock
 			{
 				// The group is only walked when some control pane in it has a remembered parent of
 				// the requested kind.
-				if ( (floating && group.HasControlPaneWithDockedParent) ||
-				     (!floating && group.HasControlPaneWithFloatingParent ) )
+				if ( (floating && group.HasControlPaneWithFloatingParent) ||
+				     (!floating && group.HasControlPaneWithDockedParent ) )
 				{
 					for( int i = group.Panes.Count - 1; i >= 0; i-- )
 					{
