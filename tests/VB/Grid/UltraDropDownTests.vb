@@ -37,6 +37,24 @@ Namespace Grid
         End Sub
 
         <Fact>
+        Public Sub AnAssignedOverrideReportsItsChangesToTheDropDown()
+            Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
+            Try
+                Using dropDown As New UltraDropDown()
+                    Dim newOverride As New UltraGridOverride()
+                    dropDown.DisplayLayout.Override = newOverride
+                    Dim changes As Integer = 0
+                    AddHandler dropDown.PropertyChanged, Sub(sender, e) changes += 1
+
+                    newOverride.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
+                    Assert.Equal(1, changes)
+                End Using
+            Finally
+                Infragistics.Shared.UltraLicenseProvider.GrantedForTests = False
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub RemovingTwoSummariesDropsBothValues()
             Infragistics.Shared.UltraLicenseProvider.GrantedForTests = True
             Try
