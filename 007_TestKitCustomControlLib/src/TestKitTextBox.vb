@@ -755,9 +755,9 @@ End Class
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
-            'If there is a minus sign, and it's not at the beginning, remove characters until the
+            'In numeric input, if there is a minus sign, and it's not at the beginning, remove characters until the
             '   minus sign is at the beginning of the string.  (Negative-only numeric parameters.)
-            If Me.Text.IndexOf("-") <> -1 Then
+            If Me.m_InputType = InputTypes.NumericInput AndAlso Me.Text.IndexOf("-") <> -1 Then
                 If Me.Text.IndexOf("-") <> 0 Then
                     ' Assigning Text re-enters this handler, which then finds the minus at index
                     ' 0. The outer call goes on with the trimmed text, so "12-5" becomes "-5".

@@ -33,6 +33,14 @@ Public Class TestKitTextBoxTests
     End Sub
 
     <Fact>
+    Public Sub StringInputKeepsTheTextBeforeAHyphen()
+        Using box As New CommittingTextBox()
+            box.Text = "well-known"
+            Assert.Equal("well-known", box.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CommitRaisesParamValueChangedAndFormatsTheValue()
         Using box = NumericBox()
             box.ParmID = "CH1_OUT"
