@@ -728,9 +728,7 @@ Public Class APIInterface
 							Catch exp As Miroria.WirelessChEmulator.Errors.MiroriaException
 								Return exp.ToString
 							End Try
-						' The ID matched here begins with a space, so plain "SuiteUnsync"
-						' reaches Case Else. The setter matches the same spelling.
-						Case " SuiteUnsync"
+						Case "SuiteUnsync"
 							Try
 								m_API.Unsync()
 								Return "Unsynced"			 '  No need to modify return value.
@@ -805,7 +803,7 @@ Public Class APIInterface
 							Throw New ReadOnlyParameterException("Sync is a Read-Only parameter.")
 						Case "SuiteSyncDebug"
 							Throw New ReadOnlyParameterException("Sync_Debug is a Read-Only parameter.")
-						Case " SuiteUnsync"
+						Case "SuiteUnsync"
 							Throw New ReadOnlyParameterException("Unsync is a Read-Only parameter.")
 						Case "SuitePlayerState"
 							Throw New ReadOnlyParameterException("SUITE_PLAYER_STATE is a Read-Only parameter.")

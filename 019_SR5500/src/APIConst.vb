@@ -142,7 +142,7 @@ Public Module APIConst
     'STATUS: Suite level constants
     Public Const SUITE_SYNC As String = "SuiteSync"
     Public Const SUITE_SYNC_Debug As String = "SuiteSyncDebug"
-    Public Const SUITE_UNSYNC As String = " SuiteUnsync"
+    Public Const SUITE_UNSYNC As String = "SuiteUnsync"
     Public Const SUITE_PLAYER_STATE As String = "SuitePlayerState"
     Public Const SUITE_RENUM_START_SYS As String = "SuiteRenumberSystem"
     Public Const SUITE_SET_LAST_SYS As String = "SetLastSystem"

@@ -56,6 +56,25 @@ Public Class APIInterfaceTests
         Assert.Equal(Miroria.WirelessChEmulator.CorrModeType.Component, api.API.Unit(0).Correlation.RayleighCorrMode)
     End Sub
 
+    ''' <summary>The suite's unsync parameter unsynchronizes the suite.</summary>
+    <Fact>
+    Public Sub SuiteUnsyncLeavesTheSuiteUnsynchronized()
+        Dim api As New APIInterface
+        MainMod.APIInterface = api
+        api.API.Sync(False)
+        Dim answer As String = Nothing
+        Dim caller As New System.Threading.Thread(Sub() answer = api.SuiteParamete("SuiteUnsync"))
+        caller.Start()
+        ' An unknown ID brings up the program's modal message: it is closed, as its user would.
+        While Not caller.Join(500)
+            For Each message As frmMessage In Jobs2.MainProgram.OpenForms().OfType(Of frmMessage)()
+                If message.IsHandleCreated Then message.BeginInvoke(New Action(AddressOf message.Close))
+            Next
+        End While
+        Assert.Equal("Unsynced", answer)
+        Assert.False(api.API.IsInSync)
+    End Sub
+
     ''' <summary>A Doppler frequency entered while velocities are shown in mi/h reads back as entered.</summary>
     <Fact>
     Public Sub ADopplerFrequencyKeepsItsValueInAnyVelocityUnit()
