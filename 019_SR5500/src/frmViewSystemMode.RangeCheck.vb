@@ -184,7 +184,7 @@ Partial Public Class frmViewSystemMode
         ElseIf sender Is txtbChPra3_1 Then
             Select Case localAPIInterface.Parameter("FaderChanConfig")
                 Case APIConv.ChanConfigToString(clsHardwareManager.ChannelConfigModes.SingleChannel)
-                    bCheckResult = m_CalcChParam.dual_rx_ChEq3_RangeCheck_C1(txtbChPra3_1.Text, txtbChPra3_2.Text, localAPIInterface)
+                    bCheckResult = m_CalcChParam.singleChEq3_RangeCheck_C1(txtbChPra3_1.Text, txtbChPra3_2.Text, localAPIInterface)
                     If Not bCheckResult Then
                         Return bCheckResult
                     End If
