@@ -594,14 +594,16 @@ Public Class clsFile
                                 If myReader.IsEmptyElement Then
 
                                 End If
-                            ' Skip jumps over the whole element, children included.
+                            ' Closing a subtree reader jumps over the whole element, children
+                            ' included, and leaves the reader on its end, so the loop's Read
+                            ' goes on with the node that follows.
                             Case "DEESoftwareOptions"
-                                myReader.Skip()
+                                myReader.ReadSubtree().Close()
                                 If myReader.IsEmptyElement Then
 
                                 End If
                             Case "GenericSoftware"
-                                myReader.Skip()
+                                myReader.ReadSubtree().Close()
                                 If myReader.IsEmptyElement Then
 
                                 End If

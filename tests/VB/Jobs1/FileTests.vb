@@ -78,6 +78,33 @@ Namespace Jobs1
             End Try
         End Sub
 
+        ''' <summary>Test assistant settings that follow a DEE options element in a file are read back for their own unit.</summary>
+        <Fact>
+        Public Sub TestkitSettingsAfterADEEOptionsElementKeepTheirUnit()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N") & ".wce")
+            Try
+                Using unit As New StandIn("127.0.1.85"), program As New Program("127.0.1.85")
+                    program.Connect()
+                    program.Run(Sub()
+                                    MainMod.FileManager.FileName = file
+                                    MainMod.FileManager.Save()
+                                End Sub)
+                    ' The second unit's settings name another technology and follow a DEE options element.
+                    Dim xml As String = System.IO.File.ReadAllText(file)
+                    Dim at As Integer = xml.IndexOf("<Technology>", xml.IndexOf("""Unit 1"""))
+                    xml = xml.Substring(0, at) & "<Technology>2" & xml.Substring(xml.IndexOf("</Technology>", at))
+                    System.IO.File.WriteAllText(file, xml.Replace("<SoftwareOptions InstrumentHandle=""Unit 1"">", "<SoftwareOptions InstrumentHandle=""Unit 1""><DEESoftwareOptions />"))
+                    Dim technology As Integer = MainMod.TestAssistant(0).Technology
+                    program.Run(Sub() MainMod.FileManager.Open(file))
+                    program.AssertNoMessage()
+                    Assert.Equal(technology, MainMod.TestAssistant(0).Technology)
+                    Assert.NotEqual(technology, MainMod.TestAssistant(1).Technology)
+                End Using
+            Finally
+                System.IO.File.Delete(file)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub CancelledSavesLeaveTheChangesUnsaved()
             Using unit As New StandIn("127.0.1.72"), program As New Program("127.0.1.72")
