@@ -49,6 +49,24 @@ Namespace Jobs2
             End Using
         End Sub
 
+        ''' <summary>With no user equipment set, picking a real entry keeps that entry, not the one after it.</summary>
+        <Fact>
+        Public Sub AUserEquipmentPickedBehindThePlaceholderIsKept()
+            Using unit As New StandIn("127.0.1.86"), program As New MainProgram(New String() {"127.0.1.86"})
+                program.Connect()
+                program.Run(Sub()
+                                MainMod.TestAssistant(0).Technology = clsTestManager.enumUserTechLow.GSM
+                                MainMod.TestAssistant(0).UserEquip = -1
+                            End Sub)
+                program.Click("MenuToolsTestAssistant")
+                Dim assistant As frmTestAssistant = program.WaitForForm(Of frmTestAssistant)()
+                Assert.Equal("Mobile", program.Run(Function()
+                                                       Choose(assistant.cmbUUTU1, "Mobile")
+                                                       Return assistant.cmbUUTU1.Text
+                                                   End Function))
+            End Using
+        End Sub
+
         ''' <summary>WiMAX, the only technology of the mid band, stays chosen when the band moves up and back.</summary>
         <Fact>
         Public Sub WiMAXStaysChosenAcrossBands()
