@@ -65,6 +65,41 @@ Namespace Jobs2
             End Using
         End Sub
 
+        ''' <summary>Arming refused because the PC's address is not one of this machine's: the multi-instrument panel is enabled again and the unit numbered back to 0.</summary>
+        <Fact>
+        Public Sub DEEArmRefusedForAnAddressNotOfThisPCUndoesTheMultiInstrumentSetup()
+            Using unit As New StandIn("127.0.1.97"), program As New MainProgram(New String() {"127.0.1.97"}, "DEBUG")
+                program.Connect()
+                Dim ssx As String = WriteStateFile(Path.Combine(Path.GetTempPath(), "Jobs2Refused.ssx"), -60, -50)
+                program.Click("MenuViewDEE")
+                Dim dee As frmViewDEE = program.WaitForForm(Of frmViewDEE)()
+                program.Press(dee.cmdBrowseU1)
+                program.ChooseFile(ssx)
+                MainProgram.WaitFor(Function() program.Run(Function() dee.lblTotStates.Text) = "2", 30)
+                program.Form.BeginInvoke(New Action(Sub()
+                                                        MainProgram.Raise(dee.lblOf, "OnClick", EventArgs.Empty)
+                                                        dee.txtbPritatroPass.Text = "MultiInstSyncAct"
+                                                    End Sub))
+                Assert.StartsWith("DEE for multi instance of GUI in sync mode with single unit setup", program.CloseMessage())
+                program.Run(Sub()
+                                dee.chkbMultiInsSync.Checked = True
+                                dee.rbtSecMultiInsSync.Checked = True
+                                dee.chbLastGroup.Checked = False
+                                MainMod.IPOfThisMachine = "192.0.2.1"
+                            End Sub)
+                program.Press(dee.cmdArm)
+                Dim compile As frmDEECompile = program.WaitForForm(Of frmDEECompile)()
+                MainProgram.WaitFor(Function() program.Run(Function() compile.cmdEnterDEE.Enabled), 30)
+                program.Press(compile.cmdEnterDEE)
+                MainProgram.WaitFor(Function() unit.Query("unit:num?") = "4", 30)
+                Assert.StartsWith("The IP Address that is set for this PC is not on the list", program.CloseMessage())
+                MainProgram.WaitFor(Function() program.Run(Function() dee.pnlMultiInsSync.Enabled), 30)
+                Assert.Equal("0", unit.Query("unit:num?"))
+                File.Delete(ssx)
+                File.Delete(Path.Combine(Directory.GetCurrentDirectory(), "Ins0_Unit1_default_SR5500API_NoWCEFile.smc"))
+            End Using
+        End Sub
+
     End Class
 
     ''' <summary>An anonymous FTP server (Debian's python3-pyftpdlib) serving a folder, as the PC serves the compiled DEE files.</summary>
