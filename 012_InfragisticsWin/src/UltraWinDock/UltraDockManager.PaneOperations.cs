@@ -44,6 +44,7 @@ namespace Infragistics.Win.UltraWinDock
 			// Panes are repositioned before any settings are replaced.
 			this.RepositionAllPanes();
 
+			bool oldIsCopying = this.isCopying;
 			this.isCopying = true;
 
 			// The handler is removed from the outgoing object so that it no longer raises change
@@ -150,7 +151,6 @@ namespace Infragistics.Win.UltraWinDock
 
 			// isCopying is held true while the base properties are set and is then restored to its
 			// saved value.
-			bool oldIsCopying = this.isCopying;
 			this.isCopying = true;
             
             base.SupportThemes = source.SupportThemes;
