@@ -692,9 +692,9 @@ namespace Infragistics.Win.UltraWinDock
 				foreach ( DockablePaneBase child in group.Panes )
 				{
 					if ( pane.DockedState == DockedState.Floating )
-						pane.SetFloatingParent( null );
+						child.SetFloatingParent( null );
 					else
-						pane.SetDockedParent( null );
+						child.SetDockedParent( null );
 
 					this.RemovePaneRecursive( child );
 				}
