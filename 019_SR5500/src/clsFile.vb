@@ -663,8 +663,7 @@ Public Class clsFile
                                     sTechnology = myReader.Value
                                     ' StrComp compares the version strings character by character.
                                     ' "1.20.0" counts as newer than "1.1.0" because '2' > '1' at
-                                    ' the third character. "1.9.0" also counts as not older than
-                                    ' "1.20.0".
+                                    ' the third character.
                                     If StrComp(sSchemeVersion, "1.1.0") < 0 Then
 
                                         ' The band used here was set from the hardware in the loop
@@ -781,7 +780,7 @@ Public Class clsFile
                                         ' Files older than schema 1.20.0 number channels from 1,
                                         ' so "2" becomes index 1. Newer files, as written by
                                         ' NewSaveXmlData, store 0 and 1 directly.
-                                        If StrComp(sSchemeVersion, "1.20.0") < 0 Then
+                                        If String.IsNullOrEmpty(sSchemeVersion) OrElse New Version(sSchemeVersion) < New Version("1.20.0") Then
                                             iChanNum = CInt(sChanCat) - 1
                                         Else
                                             iChanNum = CInt(sChanCat)

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports SR5500
 Imports SR5500.Tests.VB.Remote
 
@@ -99,6 +100,31 @@ Namespace Jobs1
                     program.AssertNoMessage()
                     Assert.Equal(technology, MainMod.TestAssistant(0).Technology)
                     Assert.NotEqual(technology, MainMod.TestAssistant(1).Technology)
+                End Using
+            Finally
+                System.IO.File.Delete(file)
+            End Try
+        End Sub
+
+        ''' <summary>A file of schema 1.3.0 numbers its channels from 1: its second channel's settings are read back for the second channel.</summary>
+        <Fact>
+        Public Sub ChannelsOfASchema13FileKeepTheirChannel()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N") & ".wce")
+            Try
+                Using unit As New StandIn("127.0.1.133"), program As New Program("127.0.1.133")
+                    program.Connect()
+                    program.Run(Sub()
+                                    MainMod.FileManager.FileName = file
+                                    MainMod.FileManager.Save()
+                                End Sub)
+                    ' Each unit's second channel becomes "2" with other interferer units, its first "1".
+                    Dim xml As String = System.IO.File.ReadAllText(file).Replace("<SchemaVersion>1.20.0<", "<SchemaVersion>1.3.0<")
+                    xml = Regex.Replace(xml, "FaderChannelIndex=""1""(.*?)>C/N<", "FaderChannelIndex=""2""$1>C/No<", RegexOptions.Singleline)
+                    System.IO.File.WriteAllText(file, xml.Replace("FaderChannelIndex=""0""", "FaderChannelIndex=""1"""))
+                    program.Run(Sub() MainMod.FileManager.Open(file))
+                    program.AssertNoMessage()
+                    Assert.Equal("C/N", MainMod.APIInterface.InterferenceParameter("InterfPowerUnits", 0))
+                    Assert.Equal("C/No", MainMod.APIInterface.InterferenceParameter("InterfPowerUnits", 1))
                 End Using
             Finally
                 System.IO.File.Delete(file)
