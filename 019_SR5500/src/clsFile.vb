@@ -269,6 +269,7 @@ Public Class clsFile
                 End If
             End If
         Loop
+        sSSXFile.Close()
 
         Return iMaxStateNum + 1
 

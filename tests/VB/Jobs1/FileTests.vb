@@ -131,6 +131,20 @@ Namespace Jobs1
             End Try
         End Sub
 
+        ''' <summary>Counting the states in a state file leaves the file free for others to open.</summary>
+        <Fact>
+        Public Sub CountingTheStatesOfAFileLeavesItFree()
+            Dim file As String = Path.Combine(Path.GetTempPath(), "Jobs1Files" & Guid.NewGuid().ToString("N") & ".ssx")
+            Try
+                System.IO.File.WriteAllText(file, "<States><Instrument InstrumentHandle=""0"" /><Instrument InstrumentHandle=""2"" /></States>")
+                Assert.Equal(3, clsFile.GetNumStatesFromSSXFile(file))
+                Using stream As New FileStream(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                End Using
+            Finally
+                System.IO.File.Delete(file)
+            End Try
+        End Sub
+
         <Fact>
         Public Sub CancelledSavesLeaveTheChangesUnsaved()
             Using unit As New StandIn("127.0.1.72"), program As New Program("127.0.1.72")
