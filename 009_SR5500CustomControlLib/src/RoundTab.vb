@@ -224,10 +224,11 @@ Public Class RoundTab
         End Get
         Set(ByVal Value As String)
             m_iTabCapt = Value
-            ' paintControl reads tcapt(0) to tcapt(NumTabs - 1), so the string must yield at least
-            ' NumTabs pieces. An empty string yields one empty caption. '&' before a character
-            ' marks its access key.
+            ' paintControl reads tcapt(0) to tcapt(NumTabs - 1); tabs beyond the pieces get Nothing
+            ' captions, as after NumTabs grows. An empty string yields one empty caption. '&'
+            ' before a character marks its access key.
             tcapt = m_iTabCapt.Split(New Char() {"|"c})
+            If tcapt.Length < m_iNumTabs Then ReDim Preserve tcapt(m_iNumTabs)
             Invalidate()
         End Set
     End Property
@@ -908,7 +909,9 @@ Public Class RoundTab
         Dim I As Integer
         Dim tabArgs As TabChangeEventArgs
         For I = 0 To m_iNumTabs - 1
-            If Windows.Forms.Control.IsMnemonic(charCode, tcapt(I)) And m_abIsTabEnabled(I) Then
+            ' A tab with no caption piece has a Nothing caption; Mono's IsMnemonic throws on Nothing
+            ' where Windows returns False, so it is given as an empty string.
+            If Windows.Forms.Control.IsMnemonic(charCode, tcapt(I) & "") And m_abIsTabEnabled(I) Then
                 ' select new tab
                 If I = m_iTabSel Then
                     ' Already the selected tab: just take focus
